@@ -1,0 +1,60 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Configuration
+Imports System.IO
+
+' The program's start: settings, database, session, and the main window with its menu.
+Partial Module PrivSoc30
+
+    ''' <summary>A screen on the main window's menu: its title, its class name and how it opens.</summary>
+    Friend Class Tela
+        Public Titulo As String
+        Public Nome As String
+        Public Abre As Func(Of Form)
+    End Class
+
+    ''' <summary>The screens a user opens directly, in menu order.</summary>
+    Friend ReadOnly Telas As New List(Of Tela)
+
+    <STAThread()>
+    Public Sub Main(ByVal args() As String)
+        Application.EnableVisualStyles()
+        Dim cfg As Specialized.NameValueCollection = ConfigurationManager.AppSettings
+        Inicia(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cfg("BancoDados")), cfg("CodEmpresa"), cfg("Usuario"))
+        CriaJanelaPrincipal()
+        If args.Length > 0 Then AbreTela(args(0))
+        Application.Run(FMDI)
+    End Sub
+
+    ''' <summary>Makes the database file from PrvSoc30.sql when it is absent, opens it and fills the session.</summary>
+    Public Sub Inicia(ByVal pBanco As String, ByVal pCodEmpresa As String, ByVal pUsuario As String)
+        Dim novo As Boolean = Not File.Exists(pBanco)
+        HSIS.BDConexao = New ADODB.Connection
+        HSIS.BDConexao.Open(pBanco)
+        If novo Then HSIS.BDConexao.Execute(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PrvSoc30.sql")))
+        HSIS.BDClasse = 2
+        HSIS.CodEmpresa = pCodEmpresa
+        HSIS.Usuario = pUsuario
+    End Sub
+
+    ''' <summary>Creates the main window with one menu entry for each screen of Telas.</summary>
+    Public Sub CriaJanelaPrincipal()
+        FMDI = New JanelaMDI
+        For Each t As Tela In Telas
+            Dim nome As String = t.Nome
+            FMDI.AdicionaTela(t.Titulo, Sub() AbreTela(nome))
+        Next
+    End Sub
+
+    ''' <summary>Opens the screen whose class name or title is given, inside the main window.</summary>
+    Public Function AbreTela(ByVal pNome As String) As Form
+        Dim t As Tela = Telas.Find(Function(x) String.Equals(x.Nome, pNome, StringComparison.OrdinalIgnoreCase) OrElse x.Titulo = pNome)
+        If t Is Nothing Then Return Nothing
+        Dim f As Form = t.Abre()
+        f.MdiParent = FMDI
+        f.Show()
+        Return f
+    End Function
+
+End Module

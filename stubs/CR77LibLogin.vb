@@ -1,0 +1,22 @@
+' Stand-in for CR77LibLogin, the maker's sign-in service. It signs nobody in: the program's start
+' fills HSIS (the session) from its settings, and the configured user holds the privileges.
+Namespace CR77LibLogin
+
+    ''' <summary>The session: open database, its dialect class, company, user and work folder.</summary>
+    Public Class Sessao
+        Public BDConexao As ADODB.Connection
+        Public BDClasse As Short
+        Public CodEmpresa As String = ""
+        Public NomeEmpresa As String = ""
+        Public Usuario As String = ""
+        Public NroEstacao As Integer
+        Public VERSAO As String = "3.0"
+        Public MostraTituloTBar As Boolean = True
+        Public DiretorioTemp As String = IO.Path.GetTempPath()
+    End Class
+
+    Public Module modLogin
+        Public HSIS As New Sessao
+    End Module
+
+End Namespace
