@@ -2,6 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Configuration
+Imports System.Globalization
 Imports System.IO
 
 ' The program's start: settings, database, session, and the main window with its menu.
@@ -15,7 +16,8 @@ Partial Module PrivSoc30
     End Class
 
     ''' <summary>The screens a user opens directly, in menu order.</summary>
-    Friend ReadOnly Telas As New List(Of Tela)
+    Friend ReadOnly Telas As New List(Of Tela) From {
+        New Tela With {.Titulo = "Cadastro de Benefícios Previdenciários", .Nome = "f77CadBenefPrevid", .Abre = Function() New f77CadBenefPrevid}}
 
     <STAThread()>
     Public Sub Main(ByVal args() As String)
@@ -27,8 +29,13 @@ Partial Module PrivSoc30
         Application.Run(FMDI)
     End Sub
 
-    ''' <summary>Makes the database file from PrvSoc30.sql when it is absent, opens it and fills the session.</summary>
+    ''' <summary>
+    ''' Makes the database file from PrvSoc30.sql when it is absent, opens it, fills the session and
+    ''' creates the shared objects of CR77Lib. The program works in Brazilian Portuguese.
+    ''' </summary>
     Public Sub Inicia(ByVal pBanco As String, ByVal pCodEmpresa As String, ByVal pUsuario As String)
+        CultureInfo.DefaultThreadCurrentCulture = New CultureInfo("pt-BR")
+        Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.DefaultThreadCurrentCulture
         Dim novo As Boolean = Not File.Exists(pBanco)
         HSIS.BDConexao = New ADODB.Connection
         HSIS.BDConexao.Open(pBanco)
@@ -36,6 +43,11 @@ Partial Module PrivSoc30
         HSIS.BDClasse = 2
         HSIS.CodEmpresa = pCodEmpresa
         HSIS.Usuario = pUsuario
+        oErr = New CRErro80.CRErros
+        oLib = New CRLib80.CRBiblioteca
+        oModObj = New CR77Lib.ModObj
+        oSQL = New CRSql80.CRSql
+        oAudit = New CR77Lib.Auditoria
     End Sub
 
     ''' <summary>Creates the main window with one menu entry for each screen of Telas.</summary>

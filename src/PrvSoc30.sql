@@ -16,3 +16,23 @@ CREATE TABLE CAD_BENEF_PREVIDENCIA (
   cbpSAObservacao VARCHAR(255), cbpMDCpfAnt VARCHAR(11), cbpMDNrBeneficioAnt VARCHAR(20), cbpMDDtAltCpf DATETIME,
   cbpMDObservacao VARCHAR(255), cbpSUCnpjOrgaoSuc VARCHAR(14), cbpSUNovoCpf VARCHAR(11),
   PRIMARY KEY (cbpCodPessoa, cbpNroSeqlBenef));
+
+CREATE TABLE FILIAL (
+  filCodEmpresa VARCHAR(10) NOT NULL, filNroFilial SMALLINT NOT NULL, filNomeFilial VARCHAR(100), filHabilitado SMALLINT DEFAULT 0,
+  PRIMARY KEY (filCodEmpresa, filNroFilial));
+
+CREATE TABLE PESSOA_FIS_FUNC (
+  pffCodPessoa INTEGER PRIMARY KEY, pffCodCargo VARCHAR(20), pffESMatrESocial INTEGER, pffESMatrESocialTx VARCHAR(30));
+
+-- Code tables by name (TPBNPRPP benefit types, TPCEBNPR cessation reasons ...), read by pick lists and descriptions.
+CREATE TABLE CAD_CARACTERISTICA (
+  carTabela VARCHAR(10) NOT NULL, carCodigo VARCHAR(10) NOT NULL, carDescricao VARCHAR(255),
+  PRIMARY KEY (carTabela, carCodigo));
+
+-- The audit log written by oAudit.CR_Registra.
+CREATE TABLE AUDITORIA (audData DATETIME, audUsuario VARCHAR(30), audCodEmpresa VARCHAR(10), audTexto VARCHAR(500));
+
+-- Event generation control: events whose data changed since they were generated.
+CREATE TABLE ESO_CTR_GER_EVENTO (
+  CodEmpresa VARCHAR(10) NOT NULL, Evento VARCHAR(10) NOT NULL, Alterado SMALLINT DEFAULT 0,
+  PRIMARY KEY (CodEmpresa, Evento));

@@ -139,6 +139,84 @@ Partial Friend Class f77CadBenefPrevid
 
     End Sub
 
+    ''' <summary>
+    ''' Saves the benefit on the screen: copies the controls into oCadBnfPrev (the reverse of
+    ''' sMostraTela), then BuscaChave and Salva(lfModoEdicao), 1 inserting and 2 updating. On
+    ''' success it audits, reloads the tree and returns to view mode.
+    ''' </summary>
+    Private Sub sSalva()
+
+        On Error GoTo Trata_Erro
+
+        With oCadBnfPrev
+
+            .CodPessoa = lCodPessoa
+            .NroSeqlBenef = CShort(Val(txNroSeq.Text))
+            .MatrESocial = txMatrESocial.Text
+            .CnpjOrigem = oModObj.GetTextBoxValue(txeCNPJOrigem)
+            .SACnpjOrgaoAnt = oModObj.GetTextBoxValue(txeSACnpjOrgaoAnt)
+            .NroBenef = txNroBenef.Text
+            .TipoBenef = txTipoBenef.Text
+            .DataInicio = fDataTela(txeDataInicio)
+            .TpPlanRP = CShort(cbTpPlanRP.ItemData(cbTpPlanRP.ListIndex))
+            .IndSitBenef = CShort(cbIndSitBenef.ItemData(cbIndSitBenef.ListIndex))
+            .DtPublic = fDataTela(txeDtPublic)
+            .SANrBeneficioAnt = txSAnrBeneficioAnt.Text
+            .MDNrBeneficioAnt = txMDnrBeneficioAnt.Text
+            .SADtTransf = fDataTela(txeSAdtTransf)
+            .MDDtAltCpf = fDataTela(txeMDdtAltCPF)
+            .SUCnpjOrgaoSuc = oModObj.GetTextBoxValue(txeSUCnpjOrgaoSuc)
+            .DescrSitOrigem = txDescrSitOrigem.Text
+            .IndDecJud = chkIndDecJud.Value
+
+            ' The first option is 1 (Vitalícia) and the second 2 (Temporária), as sMostraTela reads them.
+            .TpPenMorte = If(opTpPenMorte(0).Value, 1, If(opTpPenMorte(1).Value, 2, 0))
+            .PenMorteCpfInst = oModObj.GetTextBoxValue(txePenMorteCpfInst)
+            .PenMorteDtObito = fDataTela(txePenMorteDtObito)
+
+            .IndSuspensao = chkIndSuspensao.Value
+            ' The first option is 1 (Não Recadastro) and the second 99 (Outros Motivos).
+            .MtvSuspensao = If(opMtvSuspensao(0).Value, 1, If(opMtvSuspensao(1).Value, 99, 0))
+            .MDCpfAnt = oModObj.GetTextBoxValue(txeMDCpfAnt)
+            .SUNovoCpf = oModObj.GetTextBoxValue(txeSUNovoCpf)
+            .DescrSuspensao = txDescrSuspensao.Text
+            .SAObservacao = txSAObservacao.Text
+            .MDObservacao = txMDObservacao.Text
+
+            .DataAlteracao = fDataTela(txeDataAlteracao)
+            .DataFim = fDataTela(txeDataFim)
+            .MotivoFim = txMotivoFim.Text
+            .DtTermBenefIn = fDataTela(txeDtTermBenefAnterior)
+            .MtvTermBenefIn = txMotivoFimAnterior.Text
+            .DtEfetivReativ = fDataTela(txeDtEfetivReativ)
+            .DtEfeitoReativ = fDataTela(txeDtEfeitReativ)
+
+            .BuscaChave()
+            .Salva(lfModoEdicao)
+
+            If .Retorno = 0 Then
+                Call oAudit.CR_Registra("Cad.Benefícios Previdenciários/Individual/" & If(lfModoEdicao = 1, "Inclui", "Altera") & "/Matr:" & oModObj.CR_fGetMatrExterna(lCodPessoa) & " Nro.Seql.Benef./TipoBenef.: " & txNroSeq.Text & "/" & txTipoBenef.Text)
+                lfModoEdicao = 0
+                Call o_CarregaMatriculas()
+                sSetBotoesEdit(False)
+            End If
+
+        End With
+
+        Exit Sub
+
+Trata_Erro:
+
+        Dim iAux As Short
+        iAux = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Salva", 0)
+
+    End Sub
+
+    ''' <summary>The date typed in a box as dd/mm/yyyy, or "" when it is not a date.</summary>
+    Private Function fDataTela(ByVal pCaixa As VBLibrary.VB6MaskEdBox) As String
+        Return If(VB6Methods.IsDate6(pCaixa.FormattedText), pCaixa.FormattedText, "")
+    End Function
+
     ' Trata o estado dos botões conforme o modo de operação
     '
     Private Sub sSetBotoesEdit(ByVal pModo As Boolean)

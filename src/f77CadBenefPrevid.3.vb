@@ -214,15 +214,6 @@ Partial Class f77CadBenefPrevid
         End If
 
     End Sub
-    Private Sub texDtEfeitReativ_Change() Handles txeDtEfeitReativ.Change
-        If Not lfLoading Then
-            If lfModoEdicao <> 1 Then
-                lfModoEdicao = 2
-            End If
-            Call sSetBotoesEdit(True)
-        End If
-
-    End Sub
 
     Private Sub txePenMorteCpfInst_Change() Handles txePenMorteCpfInst.Change
         If Not lfLoading Then
@@ -305,7 +296,7 @@ Partial Class f77CadBenefPrevid
     End Sub
 
 
-    Private Sub txMotivoFim_Change()
+    Private Sub txMotivoFim_Change() Handles txMotivoFim.Change
         If Not lfLoading Then
             If lfModoEdicao <> 1 Then
                 lfModoEdicao = 2
@@ -314,7 +305,7 @@ Partial Class f77CadBenefPrevid
         End If
     End Sub
 
-    Private Sub txMotivoFimAnterior_Change()
+    Private Sub txMotivoFimAnterior_Change() Handles txMotivoFimAnterior.Change
         If Not lfLoading Then
             If lfModoEdicao <> 1 Then
                 lfModoEdicao = 2
@@ -473,7 +464,7 @@ Partial Class f77CadBenefPrevid
 		opMtvSuspensao = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)(New VBLibrary.VB6OptionButton() {opMtvSuspensao_002, opMtvSuspensao_001, opMtvSuspensao_000})
 		Label2 = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6Label)(New VBLibrary.VB6Label() {Label2_003, Label2_002, Label2_000})
 		opTpPenMorte = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)(New VBLibrary.VB6OptionButton() {opTpPenMorte_002, opTpPenMorte_001, opTpPenMorte_000})
-		cmdPLst = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6CommandButton)(New VBLibrary.VB6CommandButton() {cmdPLst_001, cmdPLst_000})
+		cmdPLst = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6CommandButton)(New VBLibrary.VB6CommandButton() {cmdPLst_002, cmdPLst_001, cmdPLst_000})
 		Label72 = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6Label)(New VBLibrary.VB6Label() {Label72_041})
 		Label1 = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6Label)(New VBLibrary.VB6Label() {Label1_001, Label1_000})
 		opOrdem = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)(New VBLibrary.VB6OptionButton() {opOrdem_001, opOrdem_000})

@@ -656,6 +656,9 @@ Err_Renamed:
                     Condic = Condic & " AND cbpDataAlteracao BETWEEN @" & mDataSelInicio
                     Condic = Condic & " AND @" & mDataSelFinal
                 ElseIf mTipoEnquadramento = 3 Then
+                    Condic = Condic & " AND cbpDataFim BETWEEN @" & mDataSelInicio
+                    Condic = Condic & " AND @" & mDataSelFinal
+                ElseIf mTipoEnquadramento = 4 Then
                     Condic = Condic & " AND cbpDtEfetivReativ BETWEEN @" & mDataSelInicio
                     Condic = Condic & " AND @" & mDataSelFinal
                 End If
@@ -1096,6 +1099,7 @@ Inicio_Gravacao:
             mCnx.Execute(oSQL.CR_SQLGerado, , -1)
         Else
             Call CR77Lib.oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
         End If
         oSQL = Nothing

@@ -1,13 +1,24 @@
 Imports System.IO
 
-''' <summary>Each test starts from a fresh database file made from src/PrvSoc30.sql.</summary>
+''' <summary>
+''' Each test starts from a fresh database file made from src/PrvSoc30.sql, opens screens as the
+''' menu does and answers the message boxes itself, keeping what they said.
+''' </summary>
 Public MustInherit Class TesteBase
     Implements IDisposable
 
     Protected ReadOnly Banco As String = Path.Combine(Path.GetTempPath(), "prvsoc30-" & Guid.NewGuid().ToString("N") & ".db")
+    ''' <summary>The messages shown, in order.</summary>
+    Protected ReadOnly Mensagens As New List(Of String)
+    ''' <summary>The answer the test gives to every message box.</summary>
+    Protected Resposta As MsgBoxResult = MsgBoxResult.Yes
 
     Protected Sub New()
-        VBLibrary.VB6Methods.Responder = Nothing
+        VBLibrary.VB6Methods.Responder = Function(texto, estilo, titulo)
+                                             Mensagens.Add(texto)
+                                             Return Resposta
+                                         End Function
+        CRPLst80.PL.Escolha = Nothing
         PrivSoc30.Inicia(Banco, "1", "ADMIN")
     End Sub
 
@@ -16,7 +27,29 @@ Public MustInherit Class TesteBase
         Return CR77LibLogin.HSIS.BDConexao.Execute(texto)
     End Function
 
+    Protected Function Conta(ByVal tabela As String, Optional ByVal filtro As String = "1 = 1") As Integer
+        Return CInt(Sql("SELECT count(*) AS n FROM " & tabela & " WHERE " & filtro)("n").Value)
+    End Function
+
+    ''' <summary>Opens a screen from the main window's menu, as a user would.</summary>
+    Protected Function Abre(ByVal titulo As String) As Form
+        PrivSoc30.CriaJanelaPrincipal()
+        CR77LibView.FMDI.Show()
+        For Each item As ToolStripMenuItem In CR77LibView.FMDI.mnuTelas.DropDownItems
+            If item.Text = titulo Then item.PerformClick()
+        Next
+        Application.DoEvents()
+        Return CR77LibView.FMDI.MdiChildren(0)
+    End Function
+
+    ''' <summary>Presses a key on a control, as the keyboard does.</summary>
+    Protected Shared Sub Tecla(ByVal controle As Control, ByVal k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controle, {New KeyEventArgs(k)})
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        If CR77LibView.FMDI IsNot Nothing Then CR77LibView.FMDI.Dispose()
+        CR77LibView.FMDI = Nothing
         CR77LibLogin.HSIS.BDConexao.Close()
         File.Delete(Banco)
     End Sub

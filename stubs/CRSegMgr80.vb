@@ -1,0 +1,12 @@
+' Stand-in for CRSegMgr80, the maker's security library: the privilege kinds the screens ask for.
+Namespace CRSegMgr80
+
+    Public Enum crEnumPrivilegios
+        PRIV_ACESSA = 1
+        PRIV_INSERE = 2
+        PRIV_ALTERA = 3
+        PRIV_REMOVE = 4
+        PRIV_MONTA = 5
+    End Enum
+
+End Namespace

@@ -1,0 +1,15 @@
+' Stand-in for CR_IntegraSoc_S, the maker's eSocial integration library: the module L_LIB with the
+' privilege keys and the globals an opener sets before opening a screen.
+Namespace CR_IntegraSoc_S
+
+    ''' <summary>The privilege keys of the screens.</summary>
+    Public Class ChavesPrivilegio
+        Public PagDiver As String = "PagDiver"
+        Public CadBenPrev As String = "CadBenPrev"
+    End Class
+
+    Public Module L_LIB
+        Public P_Priv As New ChavesPrivilegio
+    End Module
+
+End Namespace
