@@ -17,7 +17,17 @@ Partial Module PrivSoc30
 
     ''' <summary>The screens a user opens directly, in menu order.</summary>
     Friend ReadOnly Telas As New List(Of Tela) From {
-        New Tela With {.Titulo = "Cadastro de Benefícios Previdenciários", .Nome = "f77CadBenefPrevid", .Abre = Function() New f77CadBenefPrevid}}
+        New Tela With {.Titulo = "Cadastro de Benefícios Previdenciários", .Nome = "f77CadBenefPrevid", .Abre = Function() New f77CadBenefPrevid},
+        New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
+        New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, CShort(Val(InputBox("Filial", "Processo eSocial"))), InputBox("Número do processo", "Processo eSocial"))}}
+
+    ''' <summary>Opens the process screen as its opener does: mode 0 a new process, other the process of the branch and number.</summary>
+    Friend Function AbreProcesso(ByVal pModo As Short, ByVal pNroFilial As Short, ByVal pNrProcesso As String) As Form
+        L_LIB.P_eprModoAbre = pModo
+        L_LIB.P_eprNroFilial = pNroFilial
+        L_LIB.P_eprNrProcesso = pNrProcesso
+        Return New f77ProcessoCadastroEdita
+    End Function
 
     <STAThread()>
     Public Sub Main(ByVal args() As String)
@@ -48,6 +58,7 @@ Partial Module PrivSoc30
         oModObj = New CR77Lib.ModObj
         oSQL = New CRSql80.CRSql
         oAudit = New CR77Lib.Auditoria
+        oFAD = New CR77Lib.OpcoesModulo
     End Sub
 
     ''' <summary>Creates the main window with one menu entry for each screen of Telas.</summary>

@@ -4,8 +4,6 @@ Imports VBLibrary.ConstantesVb
 Partial Friend Class f77ProcessoCadastroEdita
     Inherits VBLibrary.VB6Form
 
-    Private CodMnIBGEformat$
-    Private CodMnIBGEmask$
 
     Private Sub Form_Load() Handles MyBase.Load
         Dim i As Short

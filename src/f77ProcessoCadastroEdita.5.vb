@@ -1,5 +1,4 @@
 Imports VB = Microsoft.VisualBasic
-Imports CR_IntegraSoc_S = CR_IntegraSoc_S.ObjCR_IntegraSoc_S
 Imports CRCadPes80.CLS.CCRCadPes
 Imports CRCadPes80.CLS.CCRCadPes.CCRCadPesci
 Imports ADODB
@@ -239,7 +238,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao.ItemData(Me.cbIndDecisao.NewIndex) = 2
             Me.cbIndDecisao.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao.ItemData(Me.cbIndDecisao.NewIndex) = 3
+            Me.cbIndDecisao.ItemData(Me.cbIndDecisao.NewIndex) = 4
             Me.cbIndDecisao.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao.ItemData(Me.cbIndDecisao.NewIndex) = 5
             Me.cbIndDecisao.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -268,7 +267,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao1.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao1.ItemData(Me.cbIndDecisao1.NewIndex) = 2
             Me.cbIndDecisao1.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao1.ItemData(Me.cbIndDecisao1.NewIndex) = 3
+            Me.cbIndDecisao1.ItemData(Me.cbIndDecisao1.NewIndex) = 4
             Me.cbIndDecisao1.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao1.ItemData(Me.cbIndDecisao1.NewIndex) = 5
             Me.cbIndDecisao1.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -296,7 +295,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao2.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao2.ItemData(Me.cbIndDecisao2.NewIndex) = 2
             Me.cbIndDecisao2.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao2.ItemData(Me.cbIndDecisao2.NewIndex) = 3
+            Me.cbIndDecisao2.ItemData(Me.cbIndDecisao2.NewIndex) = 4
             Me.cbIndDecisao2.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao2.ItemData(Me.cbIndDecisao2.NewIndex) = 5
             Me.cbIndDecisao2.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -321,7 +320,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao3.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao3.ItemData(Me.cbIndDecisao3.NewIndex) = 2
             Me.cbIndDecisao3.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao3.ItemData(Me.cbIndDecisao3.NewIndex) = 3
+            Me.cbIndDecisao3.ItemData(Me.cbIndDecisao3.NewIndex) = 4
             Me.cbIndDecisao3.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao3.ItemData(Me.cbIndDecisao3.NewIndex) = 5
             Me.cbIndDecisao3.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -346,7 +345,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao4.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao4.ItemData(Me.cbIndDecisao4.NewIndex) = 2
             Me.cbIndDecisao4.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao4.ItemData(Me.cbIndDecisao4.NewIndex) = 3
+            Me.cbIndDecisao4.ItemData(Me.cbIndDecisao4.NewIndex) = 4
             Me.cbIndDecisao4.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao4.ItemData(Me.cbIndDecisao4.NewIndex) = 5
             Me.cbIndDecisao4.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -371,7 +370,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao5.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao5.ItemData(Me.cbIndDecisao5.NewIndex) = 2
             Me.cbIndDecisao5.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao5.ItemData(Me.cbIndDecisao5.NewIndex) = 3
+            Me.cbIndDecisao5.ItemData(Me.cbIndDecisao5.NewIndex) = 4
             Me.cbIndDecisao5.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao5.ItemData(Me.cbIndDecisao5.NewIndex) = 5
             Me.cbIndDecisao5.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -396,7 +395,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao6.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao6.ItemData(Me.cbIndDecisao6.NewIndex) = 2
             Me.cbIndDecisao6.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao6.ItemData(Me.cbIndDecisao6.NewIndex) = 3
+            Me.cbIndDecisao6.ItemData(Me.cbIndDecisao6.NewIndex) = 4
             Me.cbIndDecisao6.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao6.ItemData(Me.cbIndDecisao6.NewIndex) = 5
             Me.cbIndDecisao6.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -421,7 +420,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao7.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao7.ItemData(Me.cbIndDecisao7.NewIndex) = 2
             Me.cbIndDecisao7.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao7.ItemData(Me.cbIndDecisao7.NewIndex) = 3
+            Me.cbIndDecisao7.ItemData(Me.cbIndDecisao7.NewIndex) = 4
             Me.cbIndDecisao7.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao7.ItemData(Me.cbIndDecisao7.NewIndex) = 5
             Me.cbIndDecisao7.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -446,7 +445,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao8.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao8.ItemData(Me.cbIndDecisao8.NewIndex) = 2
             Me.cbIndDecisao8.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao8.ItemData(Me.cbIndDecisao8.NewIndex) = 3
+            Me.cbIndDecisao8.ItemData(Me.cbIndDecisao8.NewIndex) = 4
             Me.cbIndDecisao8.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao8.ItemData(Me.cbIndDecisao8.NewIndex) = 5
             Me.cbIndDecisao8.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -471,7 +470,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao9.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao9.ItemData(Me.cbIndDecisao9.NewIndex) = 2
             Me.cbIndDecisao9.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao9.ItemData(Me.cbIndDecisao9.NewIndex) = 3
+            Me.cbIndDecisao9.ItemData(Me.cbIndDecisao9.NewIndex) = 4
             Me.cbIndDecisao9.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao9.ItemData(Me.cbIndDecisao9.NewIndex) = 5
             Me.cbIndDecisao9.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -497,7 +496,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao10.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao10.ItemData(Me.cbIndDecisao10.NewIndex) = 2
             Me.cbIndDecisao10.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao10.ItemData(Me.cbIndDecisao10.NewIndex) = 3
+            Me.cbIndDecisao10.ItemData(Me.cbIndDecisao10.NewIndex) = 4
             Me.cbIndDecisao10.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao10.ItemData(Me.cbIndDecisao10.NewIndex) = 5
             Me.cbIndDecisao10.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -522,7 +521,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao11.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao11.ItemData(Me.cbIndDecisao11.NewIndex) = 2
             Me.cbIndDecisao11.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao11.ItemData(Me.cbIndDecisao11.NewIndex) = 3
+            Me.cbIndDecisao11.ItemData(Me.cbIndDecisao11.NewIndex) = 4
             Me.cbIndDecisao11.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao11.ItemData(Me.cbIndDecisao11.NewIndex) = 5
             Me.cbIndDecisao11.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -547,7 +546,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao12.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao12.ItemData(Me.cbIndDecisao12.NewIndex) = 2
             Me.cbIndDecisao12.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao12.ItemData(Me.cbIndDecisao12.NewIndex) = 3
+            Me.cbIndDecisao12.ItemData(Me.cbIndDecisao12.NewIndex) = 4
             Me.cbIndDecisao12.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao12.ItemData(Me.cbIndDecisao12.NewIndex) = 5
             Me.cbIndDecisao12.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -572,7 +571,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao13.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao13.ItemData(Me.cbIndDecisao13.NewIndex) = 2
             Me.cbIndDecisao13.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao13.ItemData(Me.cbIndDecisao13.NewIndex) = 3
+            Me.cbIndDecisao13.ItemData(Me.cbIndDecisao13.NewIndex) = 4
             Me.cbIndDecisao13.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao13.ItemData(Me.cbIndDecisao13.NewIndex) = 5
             Me.cbIndDecisao13.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -597,7 +596,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao14.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao14.ItemData(Me.cbIndDecisao14.NewIndex) = 2
             Me.cbIndDecisao14.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao14.ItemData(Me.cbIndDecisao14.NewIndex) = 3
+            Me.cbIndDecisao14.ItemData(Me.cbIndDecisao14.NewIndex) = 4
             Me.cbIndDecisao14.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao14.ItemData(Me.cbIndDecisao14.NewIndex) = 5
             Me.cbIndDecisao14.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -622,7 +621,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao15.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao15.ItemData(Me.cbIndDecisao15.NewIndex) = 2
             Me.cbIndDecisao15.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao15.ItemData(Me.cbIndDecisao15.NewIndex) = 3
+            Me.cbIndDecisao15.ItemData(Me.cbIndDecisao15.NewIndex) = 4
             Me.cbIndDecisao15.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao15.ItemData(Me.cbIndDecisao15.NewIndex) = 5
             Me.cbIndDecisao15.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")
@@ -649,7 +648,7 @@ Partial Class f77ProcessoCadastroEdita
             Me.cbIndDecisao16.AddItem("02 - Depósito Judicial do Montante Integral")
             Me.cbIndDecisao16.ItemData(Me.cbIndDecisao16.NewIndex) = 2
             Me.cbIndDecisao16.AddItem("04 - Antecipação de Tutela")
-            Me.cbIndDecisao16.ItemData(Me.cbIndDecisao16.NewIndex) = 3
+            Me.cbIndDecisao16.ItemData(Me.cbIndDecisao16.NewIndex) = 4
             Me.cbIndDecisao16.AddItem("05 - Liminar em Medida Cautelar")
             Me.cbIndDecisao16.ItemData(Me.cbIndDecisao16.NewIndex) = 5
             Me.cbIndDecisao16.AddItem("08 - Sentença em Mandado de Segurança Favorável ao Contribuinte")

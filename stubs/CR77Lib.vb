@@ -20,6 +20,7 @@ Namespace CR77Lib
         Public oModObj As ModObj
         Public oSQL As CRSql80.CRSql
         Public oAudit As Auditoria
+        Public oFAD As OpcoesModulo
         Public MATRIC As New ConfigMatric
 
         ''' <summary>The signed-in user holds every privilege.</summary>
@@ -46,6 +47,16 @@ Namespace CR77Lib
         Public Sub CR_Registra(ByVal pTexto As Object)
             Consulta("INSERT INTO AUDITORIA (audData, audUsuario, audCodEmpresa, audTexto) VALUES (?, ?, ?, ?)", Now, HSIS.Usuario, HSIS.CodEmpresa, CStr(pTexto))
         End Sub
+    End Class
+
+    ''' <summary>The modules' options, from OPCAO_MODULO.</summary>
+    Public Class OpcoesModulo
+        ''' <summary>The option's value in pValor ("" when absent); 0 when it exists.</summary>
+        Public Function CR_fGetOpcaoModulo(ByVal pModulo As Integer, ByVal pOpcao As Integer, ByRef pValor As String) As Short
+            Dim rs As ADODB.Recordset = Consulta("SELECT opmConteudo FROM OPCAO_MODULO WHERE opmCodModulo = ? AND opmNroSequencial = ?", pModulo, pOpcao)
+            pValor = If(rs.EOF, "", CStr(rs("opmConteudo").Value))
+            Return If(rs.EOF, 1S, 0S)
+        End Function
     End Class
 
     ''' <summary>Lookups over the register tables.</summary>
@@ -92,8 +103,19 @@ Namespace CR77Lib
                 pCombo.ItemData(pCombo.NewIndex) = CInt(rs("filNroFilial").Value)
                 rs.MoveNext()
             Loop
-            If pCombo.ListCount > 0 Then pCombo.ListIndex = 0
         End Sub
+
+        ''' <summary>The company's eSocial parameter n, from ESO_PARAMETRO_EMPRESA; "" when absent.</summary>
+        Public Function CR_f77GetParamEmpESocial(ByVal pCodEmpresa As String, ByVal pNumero As Integer) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT EmpConteudoParam FROM ESO_PARAMETRO_EMPRESA WHERE EmpCodEmpresa = ? AND EmpNroSequencial = ?", pCodEmpresa, pNumero)
+            Return If(rs.EOF, "", CStr(rs("EmpConteudoParam").Value))
+        End Function
+
+        ''' <summary>Whether the table has the column; "*" asks whether the table exists.</summary>
+        Public Function CR_f77ExisteColunaTabela(ByVal pTabela As String, ByVal pColuna As String) As Boolean
+            Dim rs As ADODB.Recordset = Consulta("SELECT count(*) AS n FROM pragma_table_info(?) WHERE ? = '*' OR name = ?", pTabela, pColuna, pColuna)
+            Return CInt(rs("n").Value) > 0
+        End Function
 
         ''' <summary>The edit mask of a kind (4 CNPJ, 6 CPF, 12 IBGE municipality); 0 when it exists.</summary>
         Public Function CR_fGetMascEdicao(ByVal pTipo As Integer, ByVal pEscopo As String, ByRef pMascara As String, ByRef pFormato As String) As Integer

@@ -18,6 +18,15 @@ Namespace CRErro80
             {275, "CPF inválido."},
             {535, "Competência inválida."}}
 
+        ''' <summary>The texts of the error codes the code shows with no description of its own.</summary>
+        Private Shared ReadOnly Erros As New Dictionary(Of Integer, String) From {
+            {15, "Registro já cadastrado."},
+            {45, "Registro não cadastrado."},
+            {1002, "Conexão com o banco de dados não informada."},
+            {1019, "Erro na tradução do SQL."},
+            {1020, "Tipo do banco de dados não informado."},
+            {1024, "Chave não pesquisada antes da gravação."}}
+
         ''' <summary>Shows message n and returns the user's answer.</summary>
         Public Function CR_Msg(ByVal Numero As Integer, Optional ByVal Estilo As Integer = 0, Optional ByVal Titulo As String = "") As Integer
             Dim texto As String = Nothing
@@ -27,6 +36,7 @@ Namespace CRErro80
 
         ''' <summary>Shows an error and returns the answer: Retry (4) or Ignore (5) when the style offers them.</summary>
         Public Function CR_ExibeErros(ByVal Codigo As Integer, ByVal Descricao As String, Optional ByVal Estilo As Integer = 16, Optional ByVal Titulo As String = "", Optional ByVal Tipo As Integer = 0) As Integer
+            If Descricao = "" Then Erros.TryGetValue(Codigo, Descricao)
             Return MsgBox6("Erro " & Codigo & ": " & Descricao, CType(Estilo, MsgBoxStyle), Titulo)
         End Function
 

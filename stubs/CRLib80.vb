@@ -2,6 +2,17 @@
 Namespace CRLib80
 
     Public Class CRBiblioteca
+        ''' <summary>A date as a SQLite date literal; NULL when it is not a date.</summary>
+        Public Function CR_FormatDataEdit(ByVal pData As Object, ByVal pTipoBanco As Short, ByVal pFormato As String) As String
+            If Not IsDate(pData) Then Return "NULL"
+            Return CRSql80.CRSql.DataSql(CDate(pData))
+        End Function
+
+        ''' <summary>Text made safe inside a SQL literal: quotes doubled.</summary>
+        Public Function CR_fCheckTexto(ByVal pTexto As String) As String
+            Return Replace(pTexto, "'", "''")
+        End Function
+
         ''' <summary>A stored amount as a Double.</summary>
         Public Function CR_fFormataValor(ByVal pValor As Object) As Double
             Return CDbl(pValor)

@@ -30,17 +30,32 @@ Namespace CRPLst80
         Public Tipo As crEnumTipoPickList
         Public Titulo As String = ""
         Public Sql As String = ""
+        Public TituloCol1 As String = "Código"
+        Public TituloCol2 As String = "Descrição"
+        Public TituloCol3 As String = ""
+        Public Campo1 As String = ""
+        Public Campo2 As String = ""
+        Public Campo3 As String = ""
+        Public SqlOrdAlfa As String = ""
         Public Retorno1 As String = ""
         Public Retorno2 As String = ""
+        Public Retorno3 As String = ""
 
-        ''' <summary>Shows the list; the chosen row's columns go to Retorno1 and Retorno2.</summary>
+        ''' <summary>
+        ''' Shows the list: the code table named by Sql, or for crTipoPLDesc the columns Campo1 to
+        ''' Campo3 of the query "Sql SqlOrdAlfa". The chosen row's columns go to Retorno1 to Retorno3.
+        ''' </summary>
         Public Sub Ativa()
             Dim linhas As New List(Of String())
             Try
                 Dim rs As ADODB.Recordset
-                Dim cmd As New ADODB.Command With {.ActiveConnection = DBConexao, .CommandText = "SELECT carCodigo, carDescricao FROM CAD_CARACTERISTICA WHERE carTabela = ? ORDER BY carCodigo"}
-                cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, Sql))
-                rs = cmd.Execute()
+                If Tipo = crEnumTipoPickList.crTipoPLDesc Then
+                    rs = DBConexao.Execute("SELECT " & Campo1 & ", " & Campo2 & If(Campo3 = "", "", ", " & Campo3) & " FROM " & Sql & " " & SqlOrdAlfa)
+                Else
+                    Dim cmd As New ADODB.Command With {.ActiveConnection = DBConexao, .CommandText = "SELECT carCodigo, carDescricao FROM CAD_CARACTERISTICA WHERE carTabela = ? ORDER BY carCodigo"}
+                    cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, Sql))
+                    rs = cmd.Execute()
+                End If
                 Do While Not rs.EOF
                     Dim linha(rs.Fields.Count - 1) As String
                     For c As Integer = 0 To rs.Fields.Count - 1
@@ -59,6 +74,7 @@ Namespace CRPLst80
             Else
                 Retorno1 = linhas(escolhida)(0)
                 Retorno2 = linhas(escolhida)(1)
+                Retorno3 = If(linhas(escolhida).Length > 2, linhas(escolhida)(2), "")
                 RaiseEvent Change(Indice, True)
             End If
         End Sub
@@ -66,8 +82,9 @@ Namespace CRPLst80
         Private Function MostraLista(ByVal pLinhas As List(Of String())) As Integer
             Using f As New Form With {.Text = Titulo, .Size = New Size(500, 400), .StartPosition = FormStartPosition.CenterScreen}
                 Dim lista As New ListView With {.View = View.Details, .FullRowSelect = True, .Dock = DockStyle.Fill, .MultiSelect = False}
-                lista.Columns.Add("Código", 100)
-                lista.Columns.Add("Descrição", 360)
+                lista.Columns.Add(TituloCol1, 100)
+                lista.Columns.Add(TituloCol2, 260)
+                If TituloCol3 <> "" Then lista.Columns.Add(TituloCol3, 100)
                 For Each l As String() In pLinhas
                     lista.Items.Add(New ListViewItem(l))
                 Next

@@ -10,6 +10,10 @@ Namespace CR_IntegraSoc_S
 
     Public Module L_LIB
         Public P_Priv As New ChavesPrivilegio
+        ''' <summary>How f77ProcessoCadastroEdita opens: 0 a new process, other the process below.</summary>
+        Public P_eprModoAbre As Short
+        Public P_eprNroFilial As Short
+        Public P_eprNrProcesso As String = ""
     End Module
 
 End Namespace

@@ -245,6 +245,8 @@ Namespace VBLibrary
         Inherits MaskedTextBox
 
         Public ClipMode As MSMask.ClipModeConstants
+        ''' <summary>VB6's display format when the box has no focus; kept, the mask shows the value.</summary>
+        Public Format As String
 
         Public Event Change()
         Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
@@ -389,6 +391,7 @@ Namespace VBLibrary
 
         Private ReadOnly mItemData As New List(Of Integer)
         Public NewIndex As Integer = -1
+        Public ItemDataValues As Integer()
 
         Public Shadows Event Click()
 
@@ -649,6 +652,10 @@ Namespace VBLibrary
         Public Sub DoEvents6()
             Application.DoEvents()
         End Sub
+    End Module
+
+    Public Module ConstantesVb
+        Public Const vbKeyReturn As Short = 13
     End Module
 
     Public Module VB6VariantMethods
