@@ -18,6 +18,7 @@ Partial Module PrivSoc30
     ''' <summary>The screens a user opens directly, in menu order.</summary>
     Friend ReadOnly Telas As New List(Of Tela) From {
         New Tela With {.Titulo = "Cadastro de Benefícios Previdenciários", .Nome = "f77CadBenefPrevid", .Abre = Function() New f77CadBenefPrevid},
+        New Tela With {.Titulo = "S-1070 - Tabela de Processos", .Nome = "f77ESOS1070TabProcessos", .Abre = Function() New f77ESOS1070TabProcessos},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
         New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, CShort(Val(InputBox("Filial", "Processo eSocial"))), InputBox("Número do processo", "Processo eSocial"))}}
 
@@ -34,6 +35,7 @@ Partial Module PrivSoc30
         Application.EnableVisualStyles()
         Dim cfg As Specialized.NameValueCollection = ConfigurationManager.AppSettings
         Inicia(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cfg("BancoDados")), cfg("CodEmpresa"), cfg("Usuario"))
+        vCaminhoCertificado = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cfg("Certificado"))
         CriaJanelaPrincipal()
         If args.Length > 0 Then AbreTela(args(0))
         Application.Run(FMDI)
@@ -59,6 +61,8 @@ Partial Module PrivSoc30
         oSQL = New CRSql80.CRSql
         oAudit = New CR77Lib.Auditoria
         oFAD = New CR77Lib.OpcoesModulo
+        oEmp = New CR77Lib.Empresa
+        oProgresso = New CR77Lib.Progresso
     End Sub
 
     ''' <summary>Creates the main window with one menu entry for each screen of Telas.</summary>

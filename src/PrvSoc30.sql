@@ -19,6 +19,7 @@ CREATE TABLE CAD_BENEF_PREVIDENCIA (
 
 CREATE TABLE FILIAL (
   filCodEmpresa VARCHAR(10) NOT NULL, filNroFilial SMALLINT NOT NULL, filNomeFilial VARCHAR(100), filHabilitado SMALLINT DEFAULT 0,
+  filCGCCompleto VARCHAR(14), filCPFNumero VARCHAR(11),
   PRIMARY KEY (filCodEmpresa, filNroFilial));
 
 CREATE TABLE PESSOA_FIS_FUNC (
@@ -32,9 +33,10 @@ CREATE TABLE CAD_CARACTERISTICA (
 -- The audit log written by oAudit.CR_Registra.
 CREATE TABLE AUDITORIA (audData DATETIME, audUsuario VARCHAR(30), audCodEmpresa VARCHAR(10), audTexto VARCHAR(500));
 
--- Event generation control: events whose data changed since they were generated.
+-- Event generation control: events generated, events whose data changed since, the S-1000 receipt.
 CREATE TABLE ESO_CTR_GER_EVENTO (
-  CodEmpresa VARCHAR(10) NOT NULL, Evento VARCHAR(10) NOT NULL, Alterado SMALLINT DEFAULT 0,
+  CodEmpresa VARCHAR(10) NOT NULL, Evento VARCHAR(10) NOT NULL, Alterado SMALLINT DEFAULT 0, Gerado SMALLINT DEFAULT 0,
+  nrReciboRetorno VARCHAR(40),
   PRIMARY KEY (CodEmpresa, Evento));
 
 -- The states (code table ESTADO).
@@ -93,3 +95,70 @@ CREATE TABLE ESO_PROCESSO_ESOCIAL (
   eprCodSusp VARCHAR(14),
   eprIndMatProc SMALLINT,
   PRIMARY KEY (eprCodEmpresa, eprNroFilial, eprNrProcesso));
+
+-- The companies: empTipoEmpresa 1 CNPJ, other CPF.
+CREATE TABLE EMPRESA (empCodEmpresa VARCHAR(10) PRIMARY KEY, empNome VARCHAR(100), empTipoEmpresa VARCHAR(1));
+
+-- The branches' eSocial parameters by number (1 first eSocial month, 20 legal nature, 630 environment).
+CREATE TABLE ESO_PARAMETRO_FILIAL (
+  FilCodEmpresa VARCHAR(10) NOT NULL, FilNroFilial SMALLINT NOT NULL, FilNroSequencial SMALLINT NOT NULL, FilConteudoParam VARCHAR(255),
+  PRIMARY KEY (FilCodEmpresa, FilNroFilial, FilNroSequencial));
+
+-- S-1070 events (process table), one row per process and operation of a generation.
+CREATE TABLE ESO_S1070_TAB_PROCESSO (
+  DataGeracao DATETIME NOT NULL,
+  HoraGeracao VARCHAR(8) NOT NULL,
+  CodEmpresa VARCHAR(10) NOT NULL,
+  NroFilial SMALLINT NOT NULL,
+  IdentProcesso VARCHAR(22) NOT NULL,
+  idChvProcesso VARCHAR(10) NOT NULL,
+  Operacao VARCHAR(1) NOT NULL,
+  IndExportacao VARCHAR(1),
+  Exportado VARCHAR(1),
+  Evento VARCHAR(6),
+  versao VARCHAR(10),
+  idEvento VARCHAR(36),
+  tpAmb SMALLINT,
+  procEmi SMALLINT,
+  verProc VARCHAR(20),
+  tpInscricao SMALLINT,
+  nrInscricao VARCHAR(14),
+  dtIniValidade VARCHAR(7),
+  dtFimValidade VARCHAR(7),
+  tpProcesso VARCHAR(1),
+  nrProcesso VARCHAR(21),
+  indSusp SMALLINT,
+  dtDecisao DATETIME,
+  indDeposito SMALLINT,
+  ufVara VARCHAR(2),
+  codMunicipio VARCHAR(7),
+  idVara VARCHAR(14),
+  indAuditoria SMALLINT,
+  nroRecibo VARCHAR(40),
+  dtIniNovaValidadeAlt VARCHAR(7),
+  dtFimNovaValidadeAlt VARCHAR(7),
+  indMatProc SMALLINT,
+  codSusp VARCHAR(14),
+  observacao VARCHAR(255),
+  codSusp1 VARCHAR(14), indSusp1 SMALLINT, dtDecisao1 DATETIME, indDeposito1 SMALLINT,
+  codSusp2 VARCHAR(14), indSusp2 SMALLINT, dtDecisao2 DATETIME, indDeposito2 SMALLINT,
+  codSusp3 VARCHAR(14), indSusp3 SMALLINT, dtDecisao3 DATETIME, indDeposito3 SMALLINT,
+  codSusp4 VARCHAR(14), indSusp4 SMALLINT, dtDecisao4 DATETIME, indDeposito4 SMALLINT,
+  codSusp5 VARCHAR(14), indSusp5 SMALLINT, dtDecisao5 DATETIME, indDeposito5 SMALLINT,
+  codSusp6 VARCHAR(14), indSusp6 SMALLINT, dtDecisao6 DATETIME, indDeposito6 SMALLINT,
+  codSusp7 VARCHAR(14), indSusp7 SMALLINT, dtDecisao7 DATETIME, indDeposito7 SMALLINT,
+  codSusp8 VARCHAR(14), indSusp8 SMALLINT, dtDecisao8 DATETIME, indDeposito8 SMALLINT,
+  codSusp9 VARCHAR(14), indSusp9 SMALLINT, dtDecisao9 DATETIME, indDeposito9 SMALLINT,
+  codSusp10 VARCHAR(14), indSusp10 SMALLINT, dtDecisao10 DATETIME, indDeposito10 SMALLINT,
+  codSusp11 VARCHAR(14), indSusp11 SMALLINT, dtDecisao11 DATETIME, indDeposito11 SMALLINT,
+  codSusp12 VARCHAR(14), indSusp12 SMALLINT, dtDecisao12 DATETIME, indDeposito12 SMALLINT,
+  codSusp13 VARCHAR(14), indSusp13 SMALLINT, dtDecisao13 DATETIME, indDeposito13 SMALLINT,
+  codSusp14 VARCHAR(14), indSusp14 SMALLINT, dtDecisao14 DATETIME, indDeposito14 SMALLINT,
+  codSusp15 VARCHAR(14), indSusp15 SMALLINT, dtDecisao15 DATETIME, indDeposito15 SMALLINT,
+  codSusp16 VARCHAR(14), indSusp16 SMALLINT, dtDecisao16 DATETIME, indDeposito16 SMALLINT,
+  codSusp17 VARCHAR(14), indSusp17 SMALLINT, dtDecisao17 DATETIME, indDeposito17 SMALLINT,
+  codSusp18 VARCHAR(14), indSusp18 SMALLINT, dtDecisao18 DATETIME, indDeposito18 SMALLINT,
+  codSusp19 VARCHAR(14), indSusp19 SMALLINT, dtDecisao19 DATETIME, indDeposito19 SMALLINT,
+  codSusp20 VARCHAR(14), indSusp20 SMALLINT, dtDecisao20 DATETIME, indDeposito20 SMALLINT,
+  ChaveAlteracao VARCHAR(40),
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, IdentProcesso, idChvProcesso, Operacao));

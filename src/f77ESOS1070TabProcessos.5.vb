@@ -85,8 +85,8 @@ Partial Friend Class f77ESOS1070TabProcessos
 
                 M = If(.indAuditoria = 1, "Contribuinte", "Outra Entidade")
 
-                ' vtESTipoDecisao is read at indexes 1 to 92. K stays empty when no code matches.
-                For I = 1 To 92
+                ' vtESTipoDecisao is read from index 1 to its end. K stays empty when no code matches.
+                For I = 1 To UBound(vtESTipoDecisao)
 
                     'Se Existe o Tipo de Decisão com Decisão Judicial, verifica se Suspensão deve ser demonstrada
                     If .indSusp = vtESTipoDecisao(I).CodTipo Then

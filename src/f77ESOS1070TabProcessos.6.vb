@@ -93,6 +93,12 @@ Partial Class f77ESOS1070TabProcessos
         End If
 
         ' For an empty batch, bExportado stays False, so the "no XML" message is shown.
+        ' The output folder is checked before any row is marked exported.
+        If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
+            VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation)
+            Exit Sub
+        End If
+
         If Not rsTab.EOF Then
             ' The flag starts True once there is at least one row. Any generation or signing
             ' failure clears it for the whole run, even though other files were written.
@@ -508,14 +514,6 @@ Partial Class f77ESOS1070TabProcessos
 
                     I.EvtTabProcesso.infoProcesso.Item = oEvtTabProcInE
 
-                End If
-
-                ' The output folder is checked inside the loop, after the current row was already
-                ' marked. Leaving here skips the progress termination and the recordset close at
-                ' the end of the method.
-                If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
-                    VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation)
-                    Exit Sub
                 End If
 
                 ' The output folder is created when it does not exist yet.

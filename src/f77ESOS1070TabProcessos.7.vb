@@ -100,7 +100,7 @@ Partial Friend Class f77ESOS1070TabProcessos
                                 If .Retorno = 0 Then
                                     ' The process identifier is split after its first character
                                     ' for the audit text, e.g. "21234" is written as "2-1234".
-                                    Call CR77Lib.oAudit.CR_Registra("S1070 Lotações/Inclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Processo " & Left(.IdentProcesso, 1) & "-" & Mid$(.IdentProcesso, 2))
+                                    Call CR77Lib.oAudit.CR_Registra("S1070 Processos/Inclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Processo " & Left(.IdentProcesso, 1) & "-" & Mid$(.IdentProcesso, 2))
                                     Call CmdBusca_Click()
                                     Call CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.CR_Buscar)
                                 End If
@@ -124,7 +124,7 @@ Partial Friend Class f77ESOS1070TabProcessos
                             Call .Salva(2)
                             '------------------------------------------------------------------
                             If .Retorno = 0 Then
-                                Call CR77Lib.oAudit.CR_Registra("S1070 Lotações/Edita/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Processo " & Left(.IdentProcesso, 1) & "-" & Mid$(.IdentProcesso, 2) & lsMsgAporte)
+                                Call CR77Lib.oAudit.CR_Registra("S1070 Processos/Edita/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Processo " & Left(.IdentProcesso, 1) & "-" & Mid$(.IdentProcesso, 2) & lsMsgAporte)
                                 Call CmdBusca_Click()
                                 Call CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.CR_Buscar)
                             End If
@@ -174,9 +174,7 @@ Partial Friend Class f77ESOS1070TabProcessos
                     .Exclui()
 
                     If .Retorno = 0 Then
-                        ' idChvProcesso is always "0" at this point, so the process part of this
-                        ' audit line always reads "0-".
-                        Call CR77Lib.oAudit.CR_Registra("S1070 Processos/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Processo " & Left(.idChvProcesso, 1) & "-" & Mid$(.idChvProcesso, 2))
+                        Call CR77Lib.oAudit.CR_Registra("S1070 Processos/Exclui/Data-Hora " & .DataGeracao & "-" & .HoraGeracao & " /Empresa " & .CodEmpresa & " /Filial " & .NroFilial & " /Processo " & Left(.IdentProcesso, 1) & "-" & Mid$(.IdentProcesso, 2))
                         Call CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.CR_Buscar)
                         Call sLimpaCampos()
                         Call sMontaGrid()

@@ -129,6 +129,7 @@ Partial Friend Class f77ESOS1070TabProcessos
         sSQL = sSQL & " SELECT * FROM ESO_S1070_TAB_PROCESSO"
         sSQL = sSQL & " WHERE DataGeracao = @" & DataGeracao
         sSQL = sSQL & " AND HoraGeracao = $[" & HoraGeracao & "]"
+        sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
         ' The query runs only if CR_Traduz succeeds. Otherwise the error is shown and the function
         ' returns before anything is saved, reloaded or cleared.
         If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then

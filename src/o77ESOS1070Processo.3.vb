@@ -596,8 +596,8 @@ L1:
 			End If
 			vSQL = vSQL & "indDeposito20 = %" & CStr(mIndDeposito20) & ","
 			vSQL = vSQL & "ChaveAlteracao =$[" & mChaveAlteracao & "]"
-			' The row is located by the first six columns of the INSERT list. None of them may be
-			' added to the SET list above, or the key of the row would change.
+			' The row is located by the first seven columns of the INSERT list, as in BuscaChave. None
+			' of them may be added to the SET list above, or the key of the row would change.
 			vSQL = vSQL & " WHERE "
 			' As informações abaixo contidas no bloco identificado por [WHERE], não irão ser
 			' alteradas.
@@ -607,6 +607,7 @@ L1:
 			vSQL = vSQL & " AND NroFilial = %" & CStr(mNroFilial)
 			vSQL = vSQL & " AND IdentProcesso =$[" & mIdentProcesso & "]"
 			vSQL = vSQL & " AND idChvProcesso =$[" & midChvProcesso & "]"
+			vSQL = vSQL & " AND Operacao =$[" & mOperacao & "]"
 
 		End If
 

@@ -183,7 +183,9 @@ Namespace ADODB
             Using cmd As SqliteCommand = ActiveConnection.Conexao.CreateCommand()
                 cmd.CommandText = CommandText
                 For Each p As Parameter In Parameters
-                    cmd.Parameters.Add(New SqliteParameter With {.Value = If(p.Value, DBNull.Value)})
+                    ' Dates go as the same text the SQL literals hold: yyyy-MM-dd[ HH:mm:ss].
+                    Dim v As Object = If(TypeOf p.Value Is Date, CRSql80.CRSql.DataSql(CDate(p.Value)).Trim("'"c), p.Value)
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = If(v, DBNull.Value)})
                 Next
                 Return Recordset.Carrega(cmd, Nothing)
             End Using

@@ -21,11 +21,64 @@ Namespace CR77Lib
         Public oSQL As CRSql80.CRSql
         Public oAudit As Auditoria
         Public oFAD As OpcoesModulo
+        Public oEmp As Empresa
+        Public oProgresso As Progresso
         Public MATRIC As New ConfigMatric
 
         ''' <summary>The signed-in user holds every privilege.</summary>
         Public Function CR_f76ChecaUsrPriv(ByVal pChave As String, ByVal pPrivilegio As CRSegMgr80.crEnumPrivilegios, ByVal pExibe As Integer) As Boolean
             Return HSIS.Usuario <> ""
+        End Function
+
+        ''' <summary>The company's eSocial employer number: the CNPJ root (8 digits) unless the legal nature is public administration (1xxx).</summary>
+        Public Function ESO_NrInsc_NatJur(ByVal pTpInsc As Short, ByVal pNatJur As Double, ByVal pNrInsc As String) As String
+            If pTpInsc = 1 AndAlso Not (pNatJur >= 1000 AndAlso pNatJur < 2000) Then Return Strings.Left(pNrInsc, 8)
+            Return pNrInsc
+        End Function
+
+        ''' <summary>The rows of an event table in one generation; pSomentePendentes "1" counts the ones not yet exported.</summary>
+        Public Function ESO_ContaReg(ByVal pData As Object, ByVal pHora As String, ByVal pCodEmpresa As String, ByVal pTabela As String, ByVal pSomentePendentes As String) As Integer
+            Return CInt(Consulta("SELECT count(*) AS n FROM " & pTabela & " WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ?" & If(pSomentePendentes = "1", " AND (Exportado IS NULL OR Exportado <> 'S')", ""), CDate(pData), pHora, pCodEmpresa)("n").Value)
+        End Function
+
+        ''' <summary>A date for an XML field, or Empty when the value is not a date.</summary>
+        Public Function ESO_Valida_Data(ByVal pValor As Object) As Object
+            If Not IsDate(pValor) Then Return Nothing
+            Return CDate(pValor)
+        End Function
+
+        ''' <summary>A text for an XML field: trimmed and cut to pTamanho characters.</summary>
+        Public Function ESO_Valida_Texto(ByVal pValor As Object, ByVal pTamanho As Integer) As String
+            Return Strings.Left(Trim(CStr(pValor)), pTamanho)
+        End Function
+
+        ''' <summary>A state as eSocial writes it: the two capital letters.</summary>
+        Public Function CR_f77GetUFeSocial(ByVal pUF As String) As String
+            Return UCase(Trim(pUF))
+        End Function
+
+        ''' <summary>True when the company has no S-1000 receipt (ESO_CTR_GER_EVENTO).</summary>
+        Public Function ESO_Valida_Sem_Retorno_S1000() As Boolean
+            Dim rs As ADODB.Recordset = Consulta("SELECT nrReciboRetorno FROM ESO_CTR_GER_EVENTO WHERE CodEmpresa = ? AND Evento = 'S-1000'", HSIS.CodEmpresa)
+            Return rs.EOF OrElse IsDBNull(rs("nrReciboRetorno").Value) OrElse CStr(rs("nrReciboRetorno").Value) = ""
+        End Function
+
+        ''' <summary>
+        ''' The grid as a spreadsheet: a CSV file (cells separated by ";") in the work folder, named
+        ''' after pNome. Excel, which would open it, is not here.
+        ''' </summary>
+        Public Function GridToXcell(ByVal pGrade As VB6MSFlexGrid, ByVal pNome As String) As String
+            Dim arquivo As String = HSIS.DiretorioTemp & pNome & ".csv"
+            Dim linhas As New List(Of String)
+            For r As Integer = 0 To pGrade.Rows - 1
+                Dim celulas As New List(Of String)
+                For c As Integer = 0 To pGrade.Cols - 1
+                    celulas.Add(pGrade.TextMatrix(r, c).Replace(";", ","))
+                Next
+                linhas.Add(String.Join(";", celulas))
+            Next
+            IO.File.WriteAllLines(arquivo, linhas, Text.Encoding.UTF8)
+            Return arquivo
         End Function
 
         ''' <summary>There is no help file here; the screens keep their own HelpContextID.</summary>
@@ -46,6 +99,56 @@ Namespace CR77Lib
     Public Class Auditoria
         Public Sub CR_Registra(ByVal pTexto As Object)
             Consulta("INSERT INTO AUDITORIA (audData, audUsuario, audCodEmpresa, audTexto) VALUES (?, ?, ?, ?)", Now, HSIS.Usuario, HSIS.CodEmpresa, CStr(pTexto))
+        End Sub
+    End Class
+
+    ''' <summary>The company register (EMPRESA): CR_BuscaEmpresas loads CR_CodEmpresa; CR_Retorno 0 found.</summary>
+    Public Class Empresa
+        Public CR_CodEmpresa As String = ""
+        Public CR_TotalSet As Boolean
+        Public CR_Retorno As Short
+        Public CR_TipoEmpresa As String = ""
+        Public CR_BDClasse As Short
+        Public CR_BDConexao As ADODB.Connection
+        Public CR_TempPath As String = ""
+
+        Public Sub CR_BuscaEmpresas()
+            Dim rs As ADODB.Recordset = Consulta("SELECT empTipoEmpresa FROM EMPRESA WHERE empCodEmpresa = ?", CR_CodEmpresa)
+            CR_Retorno = If(rs.EOF, 1S, 0S)
+            CR_TipoEmpresa = If(rs.EOF, "", CStr(rs("empTipoEmpresa").Value))
+        End Sub
+    End Class
+
+    ''' <summary>The progress window of a long run.</summary>
+    Public Class Progresso
+        Public CR_iAtivaGlobal As Boolean
+        Public CR_iPermiteInterromper As Boolean
+        Public CR_iTituloJanela As String = ""
+        Public CR_iTituloProcesso As String = ""
+        Private mJanela As Form
+        Private mBarra As ProgressBar
+        Private mTexto As Label
+
+        ''' <summary>Shows the step and the percentage done; 0 (the run goes on).</summary>
+        Public Function CR_SetProgresso(ByVal pTexto As String, ByVal pPercentual As Double) As Short
+            If mJanela Is Nothing OrElse mJanela.IsDisposed Then
+                mJanela = New Form With {.Size = New Size(420, 120), .FormBorderStyle = FormBorderStyle.FixedDialog, .StartPosition = FormStartPosition.CenterScreen}
+                mBarra = New ProgressBar With {.Dock = DockStyle.Bottom}
+                mTexto = New Label With {.Dock = DockStyle.Fill}
+                mJanela.Controls.Add(mTexto)
+                mJanela.Controls.Add(mBarra)
+                mJanela.Show()
+            End If
+            mJanela.Text = CR_iTituloJanela
+            mTexto.Text = CR_iTituloProcesso & vbNewLine & pTexto
+            mBarra.Value = CInt(Math.Max(0, Math.Min(100, pPercentual)))
+            Application.DoEvents()
+            Return 0
+        End Function
+
+        Public Sub CR_Termina()
+            If mJanela IsNot Nothing Then mJanela.Close()
+            mJanela = Nothing
         End Sub
     End Class
 
@@ -88,9 +191,46 @@ Namespace CR77Lib
             Return CInt(rs("mteNroMatrExterno").Value)
         End Function
 
+        ''' <summary>
+        ''' An eSocial event Id: "ID", the kind of inscription, the number completed to 14 digits,
+        ''' the date and time and a sequence within that second.
+        ''' </summary>
+        Public Function CR_f77GetIdEvento(ByVal pTpInsc As Short, ByVal pNrInsc As String, ByRef pEvento As String) As String
+            Dim agora As String = Now.ToString("yyyyMMddHHmmss")
+            If agora <> mSegundoId Then mSequenciaId = 0
+            mSegundoId = agora
+            mSequenciaId += 1
+            Return "ID" & pTpInsc & Strings.Left(pNrInsc & "00000000000000", 14) & agora & Format(mSequenciaId, "00000")
+        End Function
+        Private mSegundoId As String = ""
+        Private mSequenciaId As Integer
+
+        ''' <summary>The branch's name.</summary>
+        Public Function CR_f77GetNomeFilial(ByVal pCodEmpresa As String, ByVal pNroFilial As Short) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT filNomeFilial FROM FILIAL WHERE filCodEmpresa = ? AND filNroFilial = ?", pCodEmpresa, pNroFilial)
+            Return If(rs.EOF, "", CStr(rs("filNomeFilial").Value))
+        End Function
+
+        ''' <summary>
+        ''' True (with a message) when the event may not be generated yet: every event but S-1000
+        ''' needs the company's S-1000 generated first.
+        ''' </summary>
+        Public Function CR_f77CtrGerEventoPrevio(ByVal pEvento As String) As Boolean
+            If pEvento = "S-1000" Then Return False
+            If CInt(Consulta("SELECT count(*) AS n FROM ESO_CTR_GER_EVENTO WHERE CodEmpresa = ? AND Evento = 'S-1000' AND Gerado = 1", HSIS.CodEmpresa)("n").Value) > 0 Then Return False
+            MsgBox6("O evento S-1000 da empresa deve ser gerado antes do evento " & pEvento & ".", MsgBoxStyle.Critical, "Crítica")
+            Return True
+        End Function
+
+        ''' <summary>Marks the event as generated, with its data up to date.</summary>
+        Public Sub CR_f77CtrGerEventoSet(ByVal pEvento As String)
+            Consulta("INSERT OR REPLACE INTO ESO_CTR_GER_EVENTO (CodEmpresa, Evento, Alterado, Gerado, nrReciboRetorno) VALUES (?, ?, 0, 1, (SELECT nrReciboRetorno FROM ESO_CTR_GER_EVENTO WHERE CodEmpresa = ? AND Evento = ?))", HSIS.CodEmpresa, pEvento, HSIS.CodEmpresa, pEvento)
+        End Sub
+
         ''' <summary>Marks the event as having changed data since it was last generated.</summary>
         Public Sub CR_f77CtrGerEventoAlt(ByVal pEvento As String)
-            Consulta("INSERT OR REPLACE INTO ESO_CTR_GER_EVENTO (CodEmpresa, Evento, Alterado) VALUES (?, ?, 1)", HSIS.CodEmpresa, pEvento)
+            Consulta("INSERT OR IGNORE INTO ESO_CTR_GER_EVENTO (CodEmpresa, Evento) VALUES (?, ?)", HSIS.CodEmpresa, pEvento)
+            Consulta("UPDATE ESO_CTR_GER_EVENTO SET Alterado = 1 WHERE CodEmpresa = ? AND Evento = ?", HSIS.CodEmpresa, pEvento)
         End Sub
 
         ''' <summary>Fills a combo with the company's branches (ItemData = branch); mode 3 starts with "TODAS".</summary>

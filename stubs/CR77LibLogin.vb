@@ -15,6 +15,11 @@ Namespace CR77LibLogin
         Public DiretorioTemp As String = IO.Path.GetTempPath()
     End Class
 
+    ''' <summary>The database classes HSIS.BDClasse tells apart.</summary>
+    Public Enum ClasseADO
+        prvAccess = 0
+    End Enum
+
     Public Module modLogin
         Public HSIS As New Sessao
     End Module

@@ -1,7 +1,37 @@
 ' Stand-in for CRLib80, the maker's utility library (oLib): check digits and value formats.
+Imports VBLibrary
+
 Namespace CRLib80
 
+    Public Enum crEnumValCompetencia
+        crEnumValCompetenciaValida = 0
+        crEnumValComptOK = 0
+        crValCompOK = 0
+        crvalidacompetencia_CompAbaixo = 1
+        crValCompInvalida = 2
+    End Enum
+
     Public Class CRBiblioteca
+        ''' <summary>The text typed in a masked box, without literals and prompts.</summary>
+        Public Shared Function GetTextBoxValue(ByVal pCaixa As VB6MaskEdBox) As String
+            Return CR77Lib.oModObj.GetTextBoxValue(pCaixa)
+        End Function
+
+        ''' <summary>0 when pCompetencia is a month as yyyymm (from 1900 on).</summary>
+        Public Function CR_fValidaCompetencia(ByVal pCompetencia As String) As crEnumValCompetencia
+            If pCompetencia Like "######" AndAlso Val(Mid(pCompetencia, 5, 2)) >= 1 AndAlso Val(Mid(pCompetencia, 5, 2)) <= 12 AndAlso Val(Strings.Left(pCompetencia, 4)) >= 1900 Then Return crEnumValCompetencia.crValCompOK
+            Return crEnumValCompetencia.crValCompInvalida
+        End Function
+
+        Public Function CR_fUltimoDiaMes(ByVal pMes As Short, ByVal pAno As Short) As Short
+            Return CShort(Date.DaysInMonth(pAno, pMes))
+        End Function
+
+        ''' <summary>A date (or dd/mm/yyyy text) as a SQLite date literal.</summary>
+        Public Function CR_FormatData(ByVal pData As Object, Optional ByVal pBDClasse As Short = 2) As String
+            Return CR_FormatDataEdit(pData, pBDClasse, "")
+        End Function
+
         ''' <summary>A date as a SQLite date literal; NULL when it is not a date.</summary>
         Public Function CR_FormatDataEdit(ByVal pData As Object, ByVal pTipoBanco As Short, ByVal pFormato As String) As String
             If Not IsDate(pData) Then Return "NULL"

@@ -3,9 +3,13 @@ Namespace CRSegMgr80
 
     Public Enum crEnumPrivilegios
         PRIV_ACESSA = 1
+        crConsultar = 1
         PRIV_INSERE = 2
+        priv_GRAVA = 2
         PRIV_ALTERA = 3
+        CR_Alterar = 3
         PRIV_REMOVE = 4
+        CR_Excluir = 4
         PRIV_MONTA = 5
     End Enum
 

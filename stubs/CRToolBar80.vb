@@ -1,5 +1,5 @@
-' Stand-in for CRToolBar80, the maker's toolbar control: the buttons INCLUI, SALVA, CANCELA, EDITA,
-' EXCLUI, IMPRIME and BUSCA (positions 1 to 7 of CR_SetBarra's mask) and SAI, raising Clicado with
+' Stand-in for CRToolBar80, the maker's toolbar control: the buttons INCLUI, EDITA, EXCLUI, SALVA,
+' CANCELA, IMPRIME and BUSCA (positions 1 to 7 of CR_SetBarra's mask) and SAI, raising Clicado with
 ' the button's key when one is clicked.
 Imports VBLibrary
 
@@ -49,8 +49,11 @@ Namespace CRToolBar80
 
         Public Event Clicado(ByVal Button As VB6Button)
 
-        Private Shared ReadOnly Chaves As String() = {"INCLUI", "SALVA", "CANCELA", "EDITA", "EXCLUI", "IMPRIME", "BUSCA", "SAI"}
-        Private Shared ReadOnly Titulos As String() = {"Incluir", "Salvar", "Cancelar", "Editar", "Excluir", "Imprimir", "Buscar", "Sair"}
+        ''' <summary>The keys in the toolbar's order, which is the order of CR_SetBarra's mask.</summary>
+        Private Shared ReadOnly Chaves As String() = {"INCLUI", "EDITA", "EXCLUI", "SALVA", "CANCELA", "IMPRIME", "BUSCA", "SAI"}
+        Private Shared ReadOnly Titulos As String() = {"Incluir", "Editar", "Excluir", "Salvar", "Cancelar", "Imprimir", "Buscar", "Sair"}
+        ''' <summary>The key of each crEnumTBBotoes value (1 to 8).</summary>
+        Private Shared ReadOnly ChavePorBotao As String() = {"", "INCLUI", "SALVA", "CANCELA", "EDITA", "EXCLUI", "IMPRIME", "BUSCA", "SAI"}
         Private ReadOnly mBarra As New ToolStrip With {.Dock = DockStyle.Fill, .GripStyle = ToolStripGripStyle.Hidden}
 
         Public Sub New()
@@ -63,7 +66,7 @@ Namespace CRToolBar80
         End Sub
 
         Private Function Botao(ByVal pBotao As crEnumTBBotoes) As ToolStripItem
-            Return mBarra.Items(CInt(pBotao) - 1)
+            Return mBarra.Items(ChavePorBotao(CInt(pBotao)))
         End Function
 
         ''' <summary>One character per button 1 to 7: 0 hidden, 1 enabled, 2 disabled.</summary>
@@ -86,7 +89,7 @@ Namespace CRToolBar80
 
         ''' <summary>Clicks the button, as the user would: a disabled button does nothing.</summary>
         Public Sub CR_ClicaBotao(ByVal pBotao As crEnumTBBotoes)
-            If Botao(pBotao).Enabled Then RaiseEvent Clicado(New VB6Button(Chaves(CInt(pBotao) - 1)))
+            If Botao(pBotao).Enabled Then RaiseEvent Clicado(New VB6Button(ChavePorBotao(CInt(pBotao))))
         End Sub
 
         ''' <summary>The buttons have no pictures here, so their titles always show.</summary>

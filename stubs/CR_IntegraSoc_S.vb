@@ -6,6 +6,7 @@ Namespace CR_IntegraSoc_S
     Public Class ChavesPrivilegio
         Public PagDiver As String = "PagDiver"
         Public CadBenPrev As String = "CadBenPrev"
+        Public Processo As String = "Processo"
     End Class
 
     Public Module L_LIB

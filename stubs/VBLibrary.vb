@@ -98,6 +98,13 @@ Namespace VBLibrary
             End Set
         End Property
 
+        ''' <summary>Unqualified Left(s, n) inside a screen: the string function, not Form.Left.</summary>
+        Public Overloads ReadOnly Property Left(ByVal Texto As String, ByVal Tamanho As Integer) As String
+            Get
+                Return Strings.Left(Texto, Tamanho)
+            End Get
+        End Property
+
         Public Property MousePointer As VBRUN.MousePointerConstants
             Get
                 Return If(Cursor Is Cursors.WaitCursor, VBRUN.MousePointerConstants.vbHourglass, VBRUN.MousePointerConstants.vbDefault)
@@ -221,6 +228,15 @@ Namespace VBLibrary
             Focus()
         End Sub
 
+        Public Property Locked As Boolean
+            Get
+                Return [ReadOnly]
+            End Get
+            Set(ByVal value As Boolean)
+                [ReadOnly] = value
+            End Set
+        End Property
+
         Public Property SelStart As Integer
             Get
                 Return SelectionStart
@@ -262,6 +278,24 @@ Namespace VBLibrary
             RaiseEvent KeyDown(codigo, shift)
             MyBase.OnKeyDown(e)
         End Sub
+
+        Public Property SelStart As Integer
+            Get
+                Return SelectionStart
+            End Get
+            Set(ByVal value As Integer)
+                SelectionStart = value
+            End Set
+        End Property
+
+        Public Property SelLength As Integer
+            Get
+                Return SelectionLength
+            End Get
+            Set(ByVal value As Integer)
+                SelectionLength = value
+            End Set
+        End Property
 
         ''' <summary>The text with its literals; "" when nothing was typed.</summary>
         Public ReadOnly Property FormattedText As String
@@ -446,6 +480,41 @@ Namespace VBLibrary
             Get
                 Return CStr(Items(Index))
             End Get
+        End Property
+    End Class
+
+    ''' <summary>A list; Click follows every change of the selected item, by the user or by code.</summary>
+    Public Class VB6ListBox
+        Inherits ListBox
+
+        Public Shadows Event Click()
+
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            RaiseEvent Click()
+        End Sub
+
+        Public Sub AddItem(ByVal Item As String, Optional ByVal Index As Integer = -1)
+            Items.Insert(If(Index < 0, Items.Count, Index), Item)
+        End Sub
+
+        Public Sub Clear()
+            Items.Clear()
+        End Sub
+
+        Public ReadOnly Property ListCount As Integer
+            Get
+                Return Items.Count
+            End Get
+        End Property
+
+        Public Property Selected(ByVal Index As Integer) As Boolean
+            Get
+                Return GetSelected(Index)
+            End Get
+            Set(ByVal value As Boolean)
+                SetSelected(Index, value)
+            End Set
         End Property
     End Class
 
@@ -652,6 +721,79 @@ Namespace VBLibrary
         Public Sub DoEvents6()
             Application.DoEvents()
         End Sub
+
+        ''' <summary>The name of the file or folder at Caminho, or "" when there is none.</summary>
+        Public Function Dir6(ByVal Caminho As String, Optional ByVal Atributos As FileAttribute = FileAttribute.Normal) As String
+            Dim c As String = Caminho.TrimEnd("\"c, "/"c)
+            If IO.File.Exists(c) OrElse (Atributos = FileAttribute.Directory AndAlso IO.Directory.Exists(c)) Then Return IO.Path.GetFileName(c)
+            Return ""
+        End Function
+    End Module
+
+    ''' <summary>VB6 functions reached as VB6.Format, VB6.Len and VB6.StrDup (a class, so that Len and Format stay the Visual Basic ones elsewhere).</summary>
+    Public NotInheritable Class VB6
+        Public Shared Function Format(ByVal Expression As Object, Optional ByVal Style As String = "") As String
+            Return Format6(Expression, Style)
+        End Function
+
+        Public Shared Function Len(ByVal Expression As Object) As Integer
+            Return Len6(Expression)
+        End Function
+
+        Public Shared Function StrDup(ByVal Number As Integer, ByVal Character As String) As String
+            Return Strings.StrDup(Number, Character)
+        End Function
+
+        Public Shared Function MsgBox(ByVal Prompt As Object, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal Title As Object = Nothing) As MsgBoxResult
+            Return MsgBox6(Prompt, Buttons, Title)
+        End Function
+    End Class
+
+    ''' <summary>VB6's DoEvents, Timer (seconds since midnight) and MsgBox, which goes through MsgBox6.</summary>
+    Public Module Support
+        Public Function MsgBox(ByVal Prompt As Object, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal Title As Object = Nothing) As MsgBoxResult
+            Return MsgBox6(Prompt, Buttons, Title)
+        End Function
+
+        Public Sub DoEvents()
+            Application.DoEvents()
+        End Sub
+
+        Public ReadOnly Property Timer As Double
+            Get
+                Return DateAndTime.Timer
+            End Get
+        End Property
+    End Module
+
+    Public Module VB6ArrayMethods
+        ''' <summary>The upper bound of the dimension (1-based); -1 for an empty array.</summary>
+        Public Function UBound6(ByVal Matriz As Array, Optional ByVal Dimensao As Integer = 1) As Integer
+            If Matriz Is Nothing Then Return -1
+            Return Matriz.GetUpperBound(Dimensao - 1)
+        End Function
+
+        ''' <summary>A new array of indices Inferior to Superior (empty when Superior is below Inferior).</summary>
+        Public Sub Redim6(Of T)(ByRef Matriz As T(), ByVal Inferior As Integer, ByVal Superior As Integer)
+            Matriz = New T(Superior) {}
+        End Sub
+
+        ''' <summary>The array resized to Superior, keeping its elements.</summary>
+        Public Sub RedimPreserve6(Of T)(ByRef Matriz As T(), ByVal Inferior As Integer, ByVal Superior As Integer)
+            ReDim Preserve Matriz(Superior)
+        End Sub
+    End Module
+
+    Public Module VB6Support
+        ''' <summary>A copy of the array (its elements are structures, so the copy is deep).</summary>
+        Public Function CloneArray6(Of T)(ByVal Matriz As T(), Optional ByVal Profunda As Boolean = False) As T()
+            Return If(Matriz Is Nothing, Nothing, CType(Matriz.Clone(), T()))
+        End Function
+
+        ''' <summary>The colour of an OLE (BGR) colour number.</summary>
+        Public Function FromOleColor6(ByVal Cor As Integer) As Color
+            Return ColorTranslator.FromOle(Cor)
+        End Function
     End Module
 
     Public Module ConstantesVb
@@ -659,6 +801,9 @@ Namespace VBLibrary
     End Module
 
     Public Module VB6VariantMethods
+        ''' <summary>VB6's Empty: no value.</summary>
+        Public ReadOnly Empty6 As Object = Nothing
+
         Public Function DateDiff6(ByVal Interval As String, ByVal Date1 As Object, ByVal Date2 As Object, Optional ByVal DayOfWeek As FirstDayOfWeek = FirstDayOfWeek.Sunday, Optional ByVal WeekOfYear As FirstWeekOfYear = FirstWeekOfYear.Jan1) As Long
             Return DateDiff(Interval, CDate(Date1), CDate(Date2), DayOfWeek, WeekOfYear)
         End Function
@@ -734,6 +879,734 @@ Namespace VBLibrary
         Public Enum LabelEditConstants
             TvwAutomatic = 0
             TvwManual = 1
+        End Enum
+    End Namespace
+
+    ' Stand-in for the VB6 MSFlexGrid control of the VB6 migration library (VBLibrary), drawn on a
+    ' Windows Forms UserControl. Only the members that src calls, with VB6 MSFlexGrid rules:
+    ' - sizes the code uses as VB6 values are twips (15 to a pixel): ColWidth and Height;
+    ' - setting Row resets RowSel, setting Col resets ColSel; Text is the cell (Row, Col);
+    ' - CellPicture, CellBackColor and CellFontBold act on the cell (Row, Col);
+    ' - a bad Row, Col or TextMatrix index raises VB6's error (30009, 30010, 381).
+    ' The code calls both the property forms ColWidth(c) = w, ColAlignment(c) = a,
+    ' FixedAlignment(c) = a, TextMatrix(r, c) and the accessor forms set_ColWidth(c, w),
+    ' set_ColAlignment, set_FixedAlignment, get_TextMatrix, set_TextMatrix. One VB class can't hold
+    ' a property ColWidth and a method set_ColWidth (the property declares that name itself), so the
+    ' properties live in VB6MSFlexGridBase and VB6MSFlexGrid adds the methods with Shadows.
+
+    ''' <summary>What the code reads from any VB6 control through CType(x, VB6Control).</summary>
+    Public Interface VB6Control
+        Property Name As String
+        ''' <summary>Height in twips.</summary>
+        ReadOnly Property Height As Integer
+    End Interface
+
+    ''' <summary>Cell store and the indexed properties of VB6MSFlexGrid (see the file's head).</summary>
+    Public MustInherit Class VB6MSFlexGridBase
+        Inherits UserControl
+
+        Friend Class Cell
+            Public Text As String = ""
+            Public Picture As Image
+            Public BackColor As Color = Color.Empty
+            Public Bold As Boolean
+        End Class
+
+        Friend Class Column
+            Public Width As Integer = -1  ' twips; -1 = default width
+            Public Align As MSFlexGridLib.AlignmentSettings = MSFlexGridLib.AlignmentSettings.flexAlignGeneral
+            Public FixedAlign As MSFlexGridLib.AlignmentSettings = MSFlexGridLib.AlignmentSettings.flexAlignLeftCenter
+            Public Merge As Boolean
+        End Class
+
+        Friend Const DefaultColWidthTwips As Integer = 960
+        Friend ReadOnly CellRows As New List(Of Cell())
+        Friend ReadOnly Columns As New List(Of Column)
+        Friend ColCount As Integer
+
+        Protected Sub New()
+            ResizeCells(2, 2)
+        End Sub
+
+        ''' <summary>Sets the row and column counts, keeping what still fits.</summary>
+        Friend Sub ResizeCells(rows As Integer, cols As Integer)
+            If rows < 0 OrElse cols < 0 Then Err.Raise(380, , "Invalid property value")
+            While Columns.Count < cols : Columns.Add(New Column) : End While
+            If Columns.Count > cols Then Columns.RemoveRange(cols, Columns.Count - cols)
+            If cols <> ColCount Then
+                For i = 0 To CellRows.Count - 1
+                    Dim r = CellRows(i)
+                    ReDim Preserve r(cols - 1)
+                    CellRows(i) = r
+                Next
+                ColCount = cols
+            End If
+            While CellRows.Count < rows : CellRows.Add(New Cell(cols - 1) {}) : End While
+            If CellRows.Count > rows Then CellRows.RemoveRange(rows, CellRows.Count - rows)
+            Changed()
+        End Sub
+
+        Friend Function GetCell(row As Integer, col As Integer, create As Boolean) As Cell
+            If row < 0 OrElse row >= CellRows.Count OrElse col < 0 OrElse col >= ColCount Then
+                Err.Raise(381, , "Subscript out of range")
+            End If
+            Dim c = CellRows(row)(col)
+            If c Is Nothing AndAlso create Then
+                c = New Cell
+                CellRows(row)(col) = c
+            End If
+            Return c
+        End Function
+
+        Friend Function GetColumn(col As Integer) As Column
+            If col < 0 OrElse col >= ColCount Then Err.Raise(381, , "Subscript out of range")
+            Return Columns(col)
+        End Function
+
+        ''' <summary>Called after every change to what is shown.</summary>
+        Friend Overridable Sub Changed()
+            Invalidate()
+        End Sub
+
+        ''' <summary>Cell text of any cell, fixed or not.</summary>
+        Public Property TextMatrix(row As Integer, col As Integer) As String
+            Get
+                Dim c = GetCell(row, col, False)
+                Return If(c Is Nothing, "", c.Text)
+            End Get
+            Set(value As String)
+                GetCell(row, col, True).Text = If(value, "")
+                Changed()
+            End Set
+        End Property
+
+        ''' <summary>Column width in twips; -1 restores the default.</summary>
+        Public Property ColWidth(col As Integer) As Integer
+            Get
+                Dim w = GetColumn(col).Width
+                Return If(w < 0, DefaultColWidthTwips, w)
+            End Get
+            Set(value As Integer)
+                GetColumn(col).Width = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property ColAlignment(col As Integer) As MSFlexGridLib.AlignmentSettings
+            Get
+                Return GetColumn(col).Align
+            End Get
+            Set(value As MSFlexGridLib.AlignmentSettings)
+                GetColumn(col).Align = value
+                Changed()
+            End Set
+        End Property
+
+        ''' <summary>Alignment of the column's fixed cells.</summary>
+        Public Property FixedAlignment(col As Integer) As MSFlexGridLib.AlignmentSettings
+            Get
+                Return GetColumn(col).FixedAlign
+            End Get
+            Set(value As MSFlexGridLib.AlignmentSettings)
+                GetColumn(col).FixedAlign = value
+                Changed()
+            End Set
+        End Property
+
+        ''' <summary>Stored only: VB6 merges nothing while MergeCells is 0, and nothing here sets it.</summary>
+        Public Property MergeCol(col As Integer) As Boolean
+            Get
+                Return GetColumn(col).Merge
+            End Get
+            Set(value As Boolean)
+                GetColumn(col).Merge = value
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>VB6 MSFlexGrid stand-in.</summary>
+    Public Class VB6MSFlexGrid
+        Inherits VB6MSFlexGridBase
+        Implements ISupportInitialize, VB6Control
+
+        Private Const FixedRows As Integer = 1
+        Private _fixedCols As Integer = 1
+        Private _row As Integer = 1, _col As Integer = 1, _rowSel As Integer = 1, _colSel As Integer = 1
+        Private _boldFont As Font
+        Private ReadOnly _vBar As New VScrollBar
+        Private ReadOnly _hBar As New HScrollBar
+
+        ''' <summary>Raised by a user's click, after Row/Col/RowSel/ColSel moved to the clicked cell.</summary>
+        Public Shadows Event Click()
+        Public Event DblClick()
+
+        Public Sub New()
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint Or
+                     ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or
+                     ControlStyles.Selectable, True)
+            BackColor = SystemColors.Window
+            ForeColor = SystemColors.WindowText
+            _vBar.Visible = False
+            _hBar.Visible = False
+            AddHandler _vBar.ValueChanged, Sub() Invalidate()
+            AddHandler _hBar.ValueChanged, Sub() Invalidate()
+            Controls.Add(_vBar)
+            Controls.Add(_hBar)
+        End Sub
+
+        ' ---- accessor forms the code calls directly ----
+        Public Shadows Function get_TextMatrix(row As Integer, col As Integer) As String
+            Return TextMatrix(row, col)
+        End Function
+        Public Shadows Sub set_TextMatrix(row As Integer, col As Integer, value As String)
+            TextMatrix(row, col) = value
+        End Sub
+        Public Shadows Sub set_ColWidth(col As Integer, value As Integer)
+            ColWidth(col) = value
+        End Sub
+        Public Shadows Sub set_ColAlignment(col As Integer, value As MSFlexGridLib.AlignmentSettings)
+            ColAlignment(col) = value
+        End Sub
+        Public Shadows Sub set_FixedAlignment(col As Integer, value As MSFlexGridLib.AlignmentSettings)
+            FixedAlignment(col) = value
+        End Sub
+
+        ' ---- size and current cell ----
+        Public Property Rows As Integer
+            Get
+                Return CellRows.Count
+            End Get
+            Set(value As Integer)
+                ResizeCells(value, ColCount)
+                If _row >= value Then _row = Math.Max(0, value - 1)
+                If _rowSel >= value Then _rowSel = Math.Max(0, value - 1)
+                Changed()
+            End Set
+        End Property
+
+        Public Property Cols As Integer
+            Get
+                Return ColCount
+            End Get
+            Set(value As Integer)
+                ResizeCells(CellRows.Count, value)
+                If _col >= value Then _col = Math.Max(0, value - 1)
+                If _colSel >= value Then _colSel = Math.Max(0, value - 1)
+                Changed()
+            End Set
+        End Property
+
+        Public Property FixedCols As Integer
+            Get
+                Return _fixedCols
+            End Get
+            Set(value As Integer)
+                _fixedCols = value
+                Changed()
+            End Set
+        End Property
+
+        ''' <summary>Current row; setting it also sets RowSel.</summary>
+        Public Property Row As Integer
+            Get
+                Return _row
+            End Get
+            Set(value As Integer)
+                If value < 0 OrElse value >= Rows Then Err.Raise(30009, , "Invalid Row value")
+                _row = value
+                _rowSel = value
+                Changed()
+            End Set
+        End Property
+
+        ''' <summary>Current column; setting it also sets ColSel.</summary>
+        Public Property Col As Integer
+            Get
+                Return _col
+            End Get
+            Set(value As Integer)
+                If value < 0 OrElse value >= Cols Then Err.Raise(30010, , "Invalid Col value")
+                _col = value
+                _colSel = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property RowSel As Integer
+            Get
+                Return _rowSel
+            End Get
+            Set(value As Integer)
+                If value < 0 OrElse value >= Rows Then Err.Raise(30009, , "Invalid Row value")
+                _rowSel = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property ColSel As Integer
+            Get
+                Return _colSel
+            End Get
+            Set(value As Integer)
+                If value < 0 OrElse value >= Cols Then Err.Raise(30010, , "Invalid Col value")
+                _colSel = value
+                Changed()
+            End Set
+        End Property
+
+        ''' <summary>Text of the current cell (Row, Col).</summary>
+        Public Shadows Property Text As String
+            Get
+                Return TextMatrix(_row, _col)
+            End Get
+            Set(value As String)
+                TextMatrix(_row, _col) = value
+            End Set
+        End Property
+
+        ''' <summary>Height in twips, as the VB6 code reads it (Rows = Height / 230).</summary>
+        Public Shadows Property Height As Integer Implements VB6Control.Height
+            Get
+                Return MyBase.Height * 15
+            End Get
+            Set(value As Integer)
+                MyBase.Height = value \ 15
+            End Set
+        End Property
+
+        Private Property VB6Control_Name As String Implements VB6Control.Name
+            Get
+                Return Name
+            End Get
+            Set(value As String)
+                Name = value
+            End Set
+        End Property
+
+        ' ---- the current cell ----
+        ''' <summary>Picture of the current cell: returns the very object assigned.</summary>
+        Public Property CellPicture As Image
+            Get
+                Dim c = GetCell(_row, _col, False)
+                Return If(c Is Nothing, Nothing, c.Picture)
+            End Get
+            Set(value As Image)
+                GetCell(_row, _col, True).Picture = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property CellBackColor As Color
+            Get
+                Dim c = GetCell(_row, _col, False)
+                Return If(c Is Nothing, Color.Empty, c.BackColor)
+            End Get
+            Set(value As Color)
+                GetCell(_row, _col, True).BackColor = value
+                Changed()
+            End Set
+        End Property
+
+        Public Property CellFontBold As Boolean
+            Get
+                Dim c = GetCell(_row, _col, False)
+                Return c IsNot Nothing AndAlso c.Bold
+            End Get
+            Set(value As Boolean)
+                GetCell(_row, _col, True).Bold = value
+                Changed()
+            End Set
+        End Property
+
+        ' ---- methods ----
+        ''' <summary>Adds a row from tab-separated cell texts, at the end or before row index.</summary>
+        Public Sub AddItem(item As String, Optional index As Integer = -1)
+            If index < -1 OrElse index > Rows Then Err.Raise(30009, , "Invalid Row value")
+            Dim cells(ColCount - 1) As Cell
+            Dim parts = If(item, "").Split(ControlChars.Tab)
+            For c = 0 To Math.Min(parts.Length, ColCount) - 1
+                cells(c) = New Cell With {.Text = parts(c)}
+            Next
+            If index = -1 Then CellRows.Add(cells) Else CellRows.Insert(index, cells)
+            Changed()
+        End Sub
+
+        ''' <summary>Empties every cell (text, picture, format); Rows, Cols and columns stay.</summary>
+        Public Sub Clear()
+            For i = 0 To CellRows.Count - 1
+                CellRows(i) = New Cell(ColCount - 1) {}
+            Next
+            Changed()
+        End Sub
+
+        ' ---- stored settings (the grid draws whatever they say; see OnPaint) ----
+        ''' <summary>Stored; the grid paints even while it is False (the designers leave it so).</summary>
+        Public Property Redraw As Boolean = True
+        Public Property FormatString As String
+        Public Property AllowBigSelection As Boolean = True
+        Public Property AllowUserResizing As MSFlexGridLib.AllowUserResizeSettings
+        Public Property Appearance As MSFlexGridLib.AppearanceSettings = MSFlexGridLib.AppearanceSettings.flex3D
+        Public Property FocusRect As MSFlexGridLib.FocusRectSettings = MSFlexGridLib.FocusRectSettings.flexFocusLight
+        Public Property GridLines As MSFlexGridLib.GridLineSettings = MSFlexGridLib.GridLineSettings.flexGridFlat
+        Public Property GridLinesFixed As MSFlexGridLib.GridLineSettings = MSFlexGridLib.GridLineSettings.flexGridInset
+        Public Property GridLineWidth As Integer = 1
+        Public Property HighLight As MSFlexGridLib.HighLightSettings = MSFlexGridLib.HighLightSettings.flexHighlightAlways
+        Public Property SelectionMode As MSFlexGridLib.SelectionModeSettings
+        ' Colors: Color.Empty (what the designers set) means the default.
+        Public Property BackColorBkg As Color
+        Public Property BackColorFixed As Color
+        Public Property BackColorSel As Color
+        Public Property ForeColorFixed As Color
+        Public Property ForeColorSel As Color
+        Public Property GridColor As Color
+        Public Property GridColorFixed As Color
+
+        Public Shadows Property BorderStyle As MSFlexGridLib.BorderStyleSettings
+            Get
+                Return If(MyBase.BorderStyle = System.Windows.Forms.BorderStyle.None,
+                          MSFlexGridLib.BorderStyleSettings.flexBorderNone,
+                          MSFlexGridLib.BorderStyleSettings.flexBorderSingle)
+            End Get
+            Set(value As MSFlexGridLib.BorderStyleSettings)
+                MyBase.BorderStyle = If(value = MSFlexGridLib.BorderStyleSettings.flexBorderNone,
+                                        System.Windows.Forms.BorderStyle.None,
+                                        System.Windows.Forms.BorderStyle.FixedSingle)
+            End Set
+        End Property
+
+        Private Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Private Sub EndInit() Implements ISupportInitialize.EndInit
+            Changed()
+        End Sub
+
+        ' ---- layout ----
+        Friend Overrides Sub Changed()
+            If _vBar Is Nothing Then Return ' during the base constructor
+            LayoutBars()
+            Invalidate()
+        End Sub
+
+        Private ReadOnly Property RowPx As Integer
+            Get
+                Return Math.Max(16, Font.Height + 3) ' VB6: 240 twips for 8 pt
+            End Get
+        End Property
+
+        Private Function ColPx(c As Integer) As Integer
+            Return ColWidth(c) \ 15
+        End Function
+
+        Private ReadOnly Property NFixedRows As Integer
+            Get
+                Return Math.Min(FixedRows, Rows)
+            End Get
+        End Property
+
+        Private ReadOnly Property NFixedCols As Integer
+            Get
+                Return Math.Max(0, Math.Min(_fixedCols, Cols))
+            End Get
+        End Property
+
+        Private Function FixedWidthPx() As Integer
+            Dim w = 0
+            For c = 0 To NFixedCols - 1 : w += ColPx(c) : Next
+            Return w
+        End Function
+
+        ''' <summary>The area for cells, without the scroll bars.</summary>
+        Private Function ViewSize() As Size
+            Return New Size(ClientSize.Width - If(_vBar.Visible, _vBar.Width, 0),
+                            ClientSize.Height - If(_hBar.Visible, _hBar.Height, 0))
+        End Function
+
+        Private Sub LayoutBars()
+            Dim totalW = 0
+            For c = 0 To Cols - 1 : totalW += ColPx(c) : Next
+            Dim totalH = Rows * RowPx
+            Dim cw = ClientSize.Width, ch = ClientSize.Height
+            Dim needH = totalW > cw
+            Dim needV = totalH > ch - If(needH, _hBar.Height, 0)
+            If needV AndAlso Not needH Then needH = totalW > cw - _vBar.Width
+            _vBar.Visible = needV
+            _hBar.Visible = needH
+            Dim view = ViewSize()
+            If needV Then
+                _vBar.SetBounds(cw - _vBar.Width, 0, _vBar.Width, view.Height)
+                Dim scrollRows = Rows - NFixedRows
+                Dim shown = Math.Max(1, (view.Height - NFixedRows * RowPx) \ RowPx)
+                _vBar.Minimum = 0
+                _vBar.Maximum = Math.Max(0, scrollRows - 1)
+                _vBar.LargeChange = shown
+                _vBar.SmallChange = 1
+                If _vBar.Value > Math.Max(0, scrollRows - shown) Then _vBar.Value = Math.Max(0, scrollRows - shown)
+            Else
+                _vBar.Value = 0
+            End If
+            If needH Then
+                _hBar.SetBounds(0, ch - _hBar.Height, view.Width, _hBar.Height)
+                Dim fixedW = FixedWidthPx()
+                Dim scrollW = totalW - fixedW
+                Dim shownW = Math.Max(1, view.Width - fixedW)
+                _hBar.Minimum = 0
+                _hBar.Maximum = Math.Max(0, scrollW - 1)
+                _hBar.LargeChange = shownW
+                _hBar.SmallChange = 20
+                If _hBar.Value > Math.Max(0, scrollW - shownW) Then _hBar.Value = Math.Max(0, scrollW - shownW)
+            Else
+                _hBar.Value = 0
+            End If
+        End Sub
+
+        Protected Overrides Sub OnResize(e As EventArgs)
+            MyBase.OnResize(e)
+            Changed()
+        End Sub
+
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            MyBase.OnFontChanged(e)
+            If _boldFont IsNot Nothing Then _boldFont.Dispose()
+            _boldFont = Nothing
+            Changed()
+        End Sub
+
+        ''' <summary>Pixel rectangle of a cell as now scrolled.</summary>
+        Private Function CellRect(r As Integer, c As Integer) As Rectangle
+            Dim y = If(r < NFixedRows, r * RowPx, (r - _vBar.Value) * RowPx)
+            Dim x = 0
+            For i = 0 To c - 1 : x += ColPx(i) : Next
+            If c >= NFixedCols Then x -= _hBar.Value
+            Return New Rectangle(x, y, ColPx(c), RowPx)
+        End Function
+
+        ''' <summary>Cell under a point, or False when the point is on no cell.</summary>
+        Private Function HitTest(p As Point, ByRef r As Integer, ByRef c As Integer) As Boolean
+            Dim view = ViewSize()
+            If p.X < 0 OrElse p.Y < 0 OrElse p.X >= view.Width OrElse p.Y >= view.Height Then Return False
+            Dim fixedH = NFixedRows * RowPx
+            r = If(p.Y < fixedH, p.Y \ RowPx, (p.Y - fixedH) \ RowPx + NFixedRows + _vBar.Value)
+            If r >= Rows Then Return False
+            Dim fixedW = FixedWidthPx()
+            Dim x = If(p.X < fixedW, p.X, p.X + _hBar.Value)
+            Dim left = 0
+            For i = 0 To Cols - 1
+                If i = NFixedCols AndAlso p.X < fixedW Then Exit For
+                Dim w = ColPx(i)
+                If w > 0 AndAlso x >= left AndAlso x < left + w Then
+                    c = i
+                    Return True
+                End If
+                left += w
+            Next
+            Return False
+        End Function
+
+        ' ---- user input ----
+        Private _pressed As Boolean
+
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            MyBase.OnMouseDown(e)
+            If CanFocus Then Focus()
+            _pressed = e.Button = MouseButtons.Left AndAlso e.Clicks = 1
+            If Not _pressed Then Return
+            Dim r, c As Integer
+            ' As in VB6, a click on a fixed cell doesn't move the current cell.
+            If HitTest(e.Location, r, c) AndAlso r >= NFixedRows AndAlso c >= NFixedCols Then
+                _row = r : _rowSel = r
+                _col = c : _colSel = c
+                Changed()
+            End If
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            If Not _pressed Then Return
+            _pressed = False
+            RaiseEvent Click()
+        End Sub
+
+        Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
+            MyBase.OnMouseDoubleClick(e)
+            If e.Button = MouseButtons.Left Then RaiseEvent DblClick()
+        End Sub
+
+        Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
+            MyBase.OnMouseWheel(e)
+            If Not _vBar.Visible Then Return
+            Dim maxV = Math.Max(0, _vBar.Maximum - _vBar.LargeChange + 1)
+            _vBar.Value = Math.Max(0, Math.Min(maxV, _vBar.Value - Math.Sign(e.Delta) * 3))
+        End Sub
+
+        Protected Overrides Sub OnGotFocus(e As EventArgs)
+            MyBase.OnGotFocus(e)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnLostFocus(e As EventArgs)
+            MyBase.OnLostFocus(e)
+            Invalidate()
+        End Sub
+
+        ' ---- painting ----
+        Private Shared Function Pick(c As Color, fallback As Color) As Color
+            Return If(c.IsEmpty, fallback, c)
+        End Function
+
+        Private Function IsSelected(r As Integer, c As Integer) As Boolean
+            Select Case HighLight
+                Case MSFlexGridLib.HighLightSettings.flexHighlightNever : Return False
+                Case MSFlexGridLib.HighLightSettings.flexHighlightWithFocus : If Not Focused Then Return False
+            End Select
+            If r < Math.Min(_row, _rowSel) OrElse r > Math.Max(_row, _rowSel) Then Return False
+            If SelectionMode = MSFlexGridLib.SelectionModeSettings.flexSelectionByRow Then Return True
+            Return c >= Math.Min(_col, _colSel) AndAlso c <= Math.Max(_col, _colSel)
+        End Function
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Dim g = e.Graphics
+            Dim view = ViewSize()
+            g.Clear(Pick(BackColorBkg, SystemColors.AppWorkspace))
+            If _hBar.Visible AndAlso _vBar.Visible Then
+                g.FillRectangle(SystemBrushes.Control, view.Width, view.Height,
+                                ClientSize.Width - view.Width, ClientSize.Height - view.Height)
+            End If
+            Dim fixedH = NFixedRows * RowPx, fixedW = FixedWidthPx()
+            Dim firstRow = NFixedRows + _vBar.Value
+            Dim lastRow = Math.Min(Rows - 1, firstRow + Math.Max(0, view.Height - fixedH) \ RowPx)
+            ' Four regions: scrolling cells, fixed rows, fixed columns, the fixed corner.
+            For Each fixedRow In {False, True}
+                For Each fixedCol In {False, True}
+                    Dim clip = Rectangle.FromLTRB(If(fixedCol, 0, fixedW), If(fixedRow, 0, fixedH),
+                                                  If(fixedCol, Math.Min(fixedW, view.Width), view.Width),
+                                                  If(fixedRow, Math.Min(fixedH, view.Height), view.Height))
+                    If clip.Width <= 0 OrElse clip.Height <= 0 Then Continue For
+                    g.SetClip(clip)
+                    Dim r0 = If(fixedRow, 0, firstRow), r1 = If(fixedRow, NFixedRows - 1, lastRow)
+                    Dim c0 = If(fixedCol, 0, NFixedCols), c1 = If(fixedCol, NFixedCols - 1, Cols - 1)
+                    For r = r0 To r1
+                        For c = c0 To c1
+                            Dim rc = CellRect(r, c)
+                            If rc.Width <= 0 OrElse rc.Right < clip.Left Then Continue For
+                            If rc.Left > clip.Right Then Exit For
+                            DrawCell(g, r, c, rc, fixedRow OrElse fixedCol)
+                        Next
+                    Next
+                Next
+            Next
+            g.ResetClip()
+            MyBase.OnPaint(e)
+        End Sub
+
+        Private Sub DrawCell(g As Graphics, r As Integer, c As Integer, rc As Rectangle, isFixed As Boolean)
+            Dim cell = CellRows(r)(c)
+            Dim sel = Not isFixed AndAlso IsSelected(r, c)
+            Dim back, fore As Color
+            If isFixed Then
+                back = Pick(BackColorFixed, SystemColors.Control)
+                fore = Pick(ForeColorFixed, SystemColors.ControlText)
+            ElseIf sel Then
+                back = Pick(BackColorSel, SystemColors.Highlight)
+                fore = Pick(ForeColorSel, SystemColors.HighlightText)
+            Else
+                back = If(cell Is Nothing OrElse cell.BackColor.IsEmpty, BackColor, cell.BackColor)
+                fore = ForeColor
+            End If
+            Using b As New SolidBrush(back)
+                g.FillRectangle(b, rc)
+            End Using
+            If cell IsNot Nothing Then
+                If cell.Picture IsNot Nothing Then
+                    Dim s = cell.Picture.Size
+                    Dim k = Math.Min(1.0, Math.Min(rc.Width / Math.Max(1, s.Width), rc.Height / Math.Max(1, s.Height)))
+                    Dim w = CInt(s.Width * k), h = CInt(s.Height * k)
+                    g.DrawImage(cell.Picture, rc.X + (rc.Width - w) \ 2, rc.Y + (rc.Height - h) \ 2, w, h)
+                End If
+                If cell.Text <> "" Then
+                    Dim align = If(isFixed, Columns(c).FixedAlign, Columns(c).Align)
+                    Dim h, v As StringAlignment
+                    If align = MSFlexGridLib.AlignmentSettings.flexAlignGeneral OrElse align < 0 OrElse align > 9 Then
+                        h = If(IsNumeric(cell.Text), StringAlignment.Far, StringAlignment.Near)
+                        v = StringAlignment.Center
+                    Else
+                        h = CType(CInt(align) \ 3, StringAlignment)
+                        v = CType(CInt(align) Mod 3, StringAlignment)
+                    End If
+                    If cell.Bold AndAlso _boldFont Is Nothing Then _boldFont = New Font(Font, FontStyle.Bold)
+                    Using sf As New StringFormat(StringFormatFlags.NoWrap) With {.Alignment = h, .LineAlignment = v, .Trimming = StringTrimming.None},
+                          tb As New SolidBrush(fore)
+                        g.DrawString(cell.Text, If(cell.Bold, _boldFont, Font), tb,
+                                     New RectangleF(rc.X + 2, rc.Y + 1, rc.Width - 4, rc.Height - 2), sf)
+                    End Using
+                End If
+            End If
+            Using p As New Pen(If(isFixed, Pick(GridColorFixed, SystemColors.ControlDark), Pick(GridColor, Color.Silver)))
+                g.DrawLine(p, rc.Right - 1, rc.Top, rc.Right - 1, rc.Bottom - 1)
+                g.DrawLine(p, rc.Left, rc.Bottom - 1, rc.Right - 1, rc.Bottom - 1)
+            End Using
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing AndAlso _boldFont IsNot Nothing Then _boldFont.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+    End Class
+
+    Namespace MSFlexGridLib
+        ' Values as in VB6's MSFlexGrid (MSFLXGRD.OCX).
+        Public Enum AlignmentSettings
+            flexAlignLeftTop = 0
+            flexAlignLeftCenter = 1
+            flexAlignLeftBottom = 2
+            flexAlignCenterTop = 3
+            flexAlignCenterCenter = 4
+            flexAlignCenterBottom = 5
+            flexAlignRightTop = 6
+            flexAlignRightCenter = 7
+            flexAlignRightBottom = 8
+            flexAlignGeneral = 9
+        End Enum
+
+        Public Enum AllowUserResizeSettings
+            flexResizeNone = 0
+            flexResizeColumns = 1
+            flexResizeRows = 2
+            flexResizeBoth = 3
+        End Enum
+
+        Public Enum AppearanceSettings
+            flexFlat = 0
+            flex3D = 1
+        End Enum
+
+        Public Enum BorderStyleSettings
+            flexBorderNone = 0
+            flexBorderSingle = 1
+        End Enum
+
+        Public Enum FocusRectSettings
+            flexFocusNone = 0
+            flexFocusLight = 1
+            flexFocusHeavy = 2
+        End Enum
+
+        Public Enum GridLineSettings
+            flexGridNone = 0
+            flexGridFlat = 1
+            flexGridInset = 2
+            flexGridRaised = 3
+        End Enum
+
+        Public Enum HighLightSettings
+            flexHighlightNever = 0
+            flexHighlightAlways = 1
+            flexHighlightWithFocus = 2
+        End Enum
+
+        Public Enum SelectionModeSettings
+            flexSelectionFree = 0
+            flexSelectionByRow = 1
+            flexSelectionByColumn = 2
         End Enum
     End Namespace
 

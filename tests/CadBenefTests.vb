@@ -7,7 +7,7 @@ Public Class CadBenefTests
     Private Const Titulo As String = "Cadastro de Benefícios Previdenciários"
 
     Public Sub New()
-        Sql("INSERT INTO FILIAL VALUES ('1', 1, 'Matriz', 0); INSERT INTO FILIAL VALUES ('1', 2, 'Filial Sul', 0)")
+        Sql("INSERT INTO FILIAL (filCodEmpresa, filNroFilial, filNomeFilial, filHabilitado) VALUES ('1', 1, 'Matriz', 0), ('1', 2, 'Filial Sul', 0)")
         Sql("INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNomeExtenso, mteNroMatrExterno) VALUES (10, '1', 1, 'Ana Souza', 501), (20, '1', 2, 'Bruno Lima', 502)")
         Sql("INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffESMatrESocialTx) VALUES (10, 'ES-501'), (20, 'ES-502')")
         Sql("INSERT INTO CAD_CARACTERISTICA VALUES ('TPBNPRPP', '0101', 'Aposentadoria por idade'), ('TPBNPRPP', '0601', 'Pensão por morte'), ('TPCEBNPR', '01', 'Óbito'), ('TPCEBNPR', '07', 'Outros')")

@@ -3,7 +3,7 @@ Public Class ProcessoTests
     Inherits TesteBase
 
     Public Sub New()
-        Sql("INSERT INTO FILIAL VALUES ('1', 1, 'Matriz', 0); INSERT INTO FILIAL VALUES ('1', 2, 'Filial Sul', 0)")
+        Sql("INSERT INTO FILIAL (filCodEmpresa, filNroFilial, filNomeFilial, filHabilitado) VALUES ('1', 1, 'Matriz', 0), ('1', 2, 'Filial Sul', 0)")
         Sql("INSERT INTO CAD_MUNICIPIO VALUES ('SP', 'Campinas', '3509502'), ('SP', 'Santos', '3548500'), ('RJ', 'Niterói', '3303302')")
         Sql("INSERT INTO ESO_PROCESSO_ESOCIAL (eprCodEmpresa, eprNroFilial, eprNrProcesso, eprTpProcesso, eprDtInicio, eprIndDecisao, eprIndDeposito, eprUFVaraProcJud, eprCodMunicProcJud, eprIdVaraProcJud, eprIndAutoriaProcJud, eprObservacao1, eprObservacao2, eprHabilitado, eprCodSusp, eprIndMatProc, eprCodSusp1, eprIndDecisao1) " &
             "VALUES ('1', 2, '00012345620245030001', 2, '2024-02-01', 5, 2, 'RJ', '3303302', '12', 1, 'Primeira', ' parte', 0, '1001', 1, '2002', 8)")
