@@ -42,8 +42,17 @@ CREATE TABLE ESO_CTR_GER_EVENTO (
 -- The states (code table ESTADO).
 INSERT INTO CAD_CARACTERISTICA VALUES ('ESTADO', 'AC', 'Acre'), ('ESTADO', 'AL', 'Alagoas'), ('ESTADO', 'AP', 'Amapá'), ('ESTADO', 'AM', 'Amazonas'), ('ESTADO', 'BA', 'Bahia'), ('ESTADO', 'CE', 'Ceará'), ('ESTADO', 'DF', 'Distrito Federal'), ('ESTADO', 'ES', 'Espírito Santo'), ('ESTADO', 'GO', 'Goiás'), ('ESTADO', 'MA', 'Maranhão'), ('ESTADO', 'MT', 'Mato Grosso'), ('ESTADO', 'MS', 'Mato Grosso do Sul'), ('ESTADO', 'MG', 'Minas Gerais'), ('ESTADO', 'PA', 'Pará'), ('ESTADO', 'PB', 'Paraíba'), ('ESTADO', 'PR', 'Paraná'), ('ESTADO', 'PE', 'Pernambuco'), ('ESTADO', 'PI', 'Piauí'), ('ESTADO', 'RJ', 'Rio de Janeiro'), ('ESTADO', 'RN', 'Rio Grande do Norte'), ('ESTADO', 'RS', 'Rio Grande do Sul'), ('ESTADO', 'RO', 'Rondônia'), ('ESTADO', 'RR', 'Roraima'), ('ESTADO', 'SC', 'Santa Catarina'), ('ESTADO', 'SP', 'São Paulo'), ('ESTADO', 'SE', 'Sergipe'), ('ESTADO', 'TO', 'Tocantins');
 
--- Municipalities by state and IBGE code, for the process register's pick list.
+-- Municipalities by state and IBGE code, for the process register's pick list; the postal
+-- localities (LOC_IN_TIPO_LOC 'M' the municipalities) serve it instead when module 1 option 5 says so.
 CREATE TABLE CAD_MUNICIPIO (Estado VARCHAR(2), Denominacao VARCHAR(100), CodMunIBGE VARCHAR(7));
+CREATE TABLE CAD_END_LOCALIDADE (LOC_IN_TIPO_LOC VARCHAR(1), UFE_SG VARCHAR(2), LOC_NO VARCHAR(100), MUN_NU VARCHAR(7));
+
+-- The edit masks by kind (4 CNPJ, 6 CPF, 12 IBGE municipality code) and scope.
+CREATE TABLE MASCARA_EDICAO (
+  mscTipo SMALLINT NOT NULL, mscEscopo VARCHAR(10) NOT NULL, mscMascara VARCHAR(30), mscFormato VARCHAR(30),
+  PRIMARY KEY (mscTipo, mscEscopo));
+INSERT INTO MASCARA_EDICAO VALUES (4, 'global', '00\.000\.000\/0000\-00', '00\.000\.000\/0000\-00'),
+  (6, 'global', '000\.000\.000\-00', '000\.000\.000\-00'), (12, 'global', '0000000', '0000000');
 
 -- The company's eSocial parameters by number (1 the responsible branch, 4 the XML folder ...).
 CREATE TABLE ESO_PARAMETRO_EMPRESA (

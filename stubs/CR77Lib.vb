@@ -257,14 +257,12 @@ Namespace CR77Lib
             Return CInt(rs("n").Value) > 0
         End Function
 
-        ''' <summary>The edit mask of a kind (4 CNPJ, 6 CPF, 12 IBGE municipality); 0 when it exists.</summary>
+        ''' <summary>The edit mask of a kind (4 CNPJ, 6 CPF, 12 IBGE municipality) from MASCARA_EDICAO; 0 when it exists.</summary>
         Public Function CR_fGetMascEdicao(ByVal pTipo As Integer, ByVal pEscopo As String, ByRef pMascara As String, ByRef pFormato As String) As Integer
-            Select Case pTipo
-                Case 4 : pMascara = "00\.000\.000\/0000\-00" : pFormato = "00\.000\.000\/0000\-00"
-                Case 6 : pMascara = "000\.000\.000\-00" : pFormato = "000\.000\.000\-00"
-                Case 12 : pMascara = "0000000" : pFormato = "0000000"
-                Case Else : Return 1
-            End Select
+            Dim rs As ADODB.Recordset = Consulta("SELECT mscMascara, mscFormato FROM MASCARA_EDICAO WHERE mscTipo = ? AND mscEscopo = ?", pTipo, pEscopo)
+            If rs.EOF Then Return 1
+            pMascara = CStr(rs("mscMascara").Value)
+            pFormato = CStr(rs("mscFormato").Value)
             Return 0
         End Function
     End Class

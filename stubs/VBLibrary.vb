@@ -690,7 +690,7 @@ Namespace VBLibrary
 
         Public Function MsgBox6(ByVal Prompt As Object, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal Title As Object = Nothing) As MsgBoxResult
             If Responder IsNot Nothing Then Return Responder(CStr(Prompt), Buttons, CStr(Title))
-            Return MsgBox(Prompt, Buttons, Title)
+            Return Interaction.MsgBox(Prompt, Buttons, Title)
         End Function
 
         ''' <summary>VB6 Format: in a date, mm is the month and nn or mm after h the minutes.</summary>
