@@ -135,18 +135,8 @@ Namespace ADODB
             End Get
         End Property
 
-        Public ReadOnly Property RecordCount As Integer
-            Get
-                Return mLinhas.Count
-            End Get
-        End Property
-
         Public Sub MoveNext()
             Posiciona(mPos + 1)
-        End Sub
-
-        Public Sub MoveFirst()
-            Posiciona(0)
         End Sub
 
         Public Sub Close()

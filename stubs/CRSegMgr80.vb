@@ -6,7 +6,6 @@ Namespace CRSegMgr80
         crConsultar = 1
         PRIV_INSERE = 2
         priv_GRAVA = 2
-        PRIV_ALTERA = 3
         CR_Alterar = 3
         PRIV_REMOVE = 4
         CR_Excluir = 4

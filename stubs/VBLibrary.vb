@@ -12,7 +12,6 @@ Namespace VBLibrary
         Transparent = 0
         vb6Transparent = 0
         vbTransparent = 0
-        VB6Opaque = 1
     End Enum
 
     Public Enum VB6AppearanceConstants
@@ -20,7 +19,6 @@ Namespace VBLibrary
         vb6AppearanceFlat = 0
         VB6Flat = 0
         vbFlat = 0
-        VB63D = 1
     End Enum
 
     Public Enum VB6BorderStyleConstants
@@ -633,12 +631,6 @@ Namespace VBLibrary
             destino.Add(n)
             Return n
         End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return mArvore.GetNodeCount(True)
-            End Get
-        End Property
     End Class
 
     ''' <summary>NodeClick follows each click on a node and each selection by keyboard or code.</summary>
@@ -840,36 +832,30 @@ Namespace VBLibrary
         End Enum
 
         Public Enum ComboBoxConstants
-            vbComboDropdown = 0
             vbComboDropdownList = 2
         End Enum
 
         Public Enum AlignConstants
-            vbAlignNone = 0
             vbAlignTop = 1
         End Enum
 
         Public Enum FormBorderStyleConstants
-            vbBSNone = 0
             FixedSingle = 1
             vbFixedSingle = 1
             vbSizable = 2
         End Enum
 
         Public Enum ScaleModeConstants
-            vbTwips = 1
             vbPixels = 3
         End Enum
 
         Public Enum ScrollBarConstants
-            vbSBNone = 0
             VbVertical = 2
         End Enum
     End Namespace
 
     Namespace MSMask
         Public Enum ClipModeConstants
-            mskIncludeLiterals = 0
             mskExcludeLiterals = 1
             mskExcludePrompt = 1
         End Enum
@@ -877,7 +863,6 @@ Namespace VBLibrary
 
     Namespace MSComctlLib
         Public Enum LabelEditConstants
-            TvwAutomatic = 0
             TvwManual = 1
         End Enum
     End Namespace

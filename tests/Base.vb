@@ -31,6 +31,16 @@ Public MustInherit Class TesteBase
         Return CInt(Sql("SELECT count(*) AS n FROM " & tabela & " WHERE " & filtro)("n").Value)
     End Function
 
+    ''' <summary>Shows a screen in a new main window, as the screen's opener does.</summary>
+    Protected Function Mostra(ByVal f As Form) As Form
+        PrivSoc30.CriaJanelaPrincipal()
+        CR77LibView.FMDI.Show()
+        f.MdiParent = CR77LibView.FMDI
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
     ''' <summary>Opens a screen from the main window's menu, as a user would.</summary>
     Protected Function Abre(ByVal titulo As String) As Form
         PrivSoc30.CriaJanelaPrincipal()

@@ -15,12 +15,7 @@ Public Class ProcessoTests
 
     ''' <summary>The existing process, opened as the menu's "Abrir" does after asking branch and number.</summary>
     Private Function Existente() As f77ProcessoCadastroEdita
-        PrivSoc30.CriaJanelaPrincipal()
-        CR77LibView.FMDI.Show()
-        Dim f As Form = PrivSoc30.AbreProcesso(1, 2, "00012345620245030001")
-        f.MdiParent = CR77LibView.FMDI
-        f.Show()
-        Return CType(f, f77ProcessoCadastroEdita)
+        Return CType(Mostra(PrivSoc30.AbreProcesso(1, 2, "00012345620245030001")), f77ProcessoCadastroEdita)
     End Function
 
     Private Function Linha() As ADODB.Recordset

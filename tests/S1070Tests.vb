@@ -217,12 +217,9 @@ Public Class S1070Tests
     Public Sub ACallerOpensTheBatchOfAnEvent_AndADoubleClickOpensItsPanel()
         Apura().Close()
         Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_S1070_TAB_PROCESSO")("idEvento").Value)
-        PrivSoc30.CriaJanelaPrincipal()
-        CR77LibView.FMDI.Show()
-        Dim f As New f77ESOS1070TabProcessos With {.MdiParent = CR77LibView.FMDI}
+        Dim f As New f77ESOS1070TabProcessos
         f.CR_IdEvento = idEvento
-        f.Show()
-        Application.DoEvents()
+        Mostra(f)
         Assert.Equal(1, f.lstLista.ListCount)
         Assert.Equal("00012345620245030001", f.GridHeader.TextMatrix(1, 20))
 
