@@ -20,7 +20,17 @@ Partial Module PrivSoc30
         New Tela With {.Titulo = "Cadastro de Benefícios Previdenciários", .Nome = "f77CadBenefPrevid", .Abre = Function() New f77CadBenefPrevid},
         New Tela With {.Titulo = "S-1070 - Tabela de Processos", .Nome = "f77ESOS1070TabProcessos", .Abre = Function() New f77ESOS1070TabProcessos},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
-        New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, CShort(Val(InputBox("Filial", "Processo eSocial"))), InputBox("Número do processo", "Processo eSocial"))}}
+        New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))}}
+
+    ''' <summary>Asks the user for a value (InputBox); the tests answer it themselves.</summary>
+    Friend Pergunta As Func(Of String, String, String) = Function(texto, titulo) InputBox(texto, titulo)
+
+    ''' <summary>The branch number typed; 0, a branch that does not exist, when it is not one.</summary>
+    Private Function NumeroFilial(ByVal pTexto As String) As Short
+        Dim n As Short
+        Short.TryParse(pTexto, n)
+        Return n
+    End Function
 
     ''' <summary>Opens the process screen as its opener does: mode 0 a new process, other the process of the branch and number.</summary>
     Friend Function AbreProcesso(ByVal pModo As Short, ByVal pNroFilial As Short, ByVal pNrProcesso As String) As Form
@@ -55,6 +65,10 @@ Partial Module PrivSoc30
         HSIS.BDClasse = 2
         HSIS.CodEmpresa = pCodEmpresa
         HSIS.Usuario = pUsuario
+        Dim cmd As New ADODB.Command With {.ActiveConnection = HSIS.BDConexao, .CommandText = "SELECT empNome FROM EMPRESA WHERE empCodEmpresa = ?"}
+        cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 10, pCodEmpresa))
+        Dim rs As ADODB.Recordset = cmd.Execute()
+        HSIS.NomeEmpresa = If(rs.EOF, "", rs("empNome").Value & "")
         oErr = New CRErro80.CRErros
         oLib = New CRLib80.CRBiblioteca
         oModObj = New CR77Lib.ModObj
@@ -69,8 +83,8 @@ Partial Module PrivSoc30
     Public Sub CriaJanelaPrincipal()
         FMDI = New JanelaMDI
         For Each t As Tela In Telas
-            Dim nome As String = t.Nome
-            FMDI.AdicionaTela(t.Titulo, Sub() AbreTela(nome))
+            Dim tela As Tela = t
+            FMDI.AdicionaTela(t.Titulo, Sub() Mostra(tela))
         Next
     End Sub
 
@@ -78,6 +92,10 @@ Partial Module PrivSoc30
     Public Function AbreTela(ByVal pNome As String) As Form
         Dim t As Tela = Telas.Find(Function(x) String.Equals(x.Nome, pNome, StringComparison.OrdinalIgnoreCase) OrElse x.Titulo = pNome)
         If t Is Nothing Then Return Nothing
+        Return Mostra(t)
+    End Function
+
+    Private Function Mostra(ByVal t As Tela) As Form
         Dim f As Form = t.Abre()
         f.MdiParent = FMDI
         f.Show()

@@ -31,7 +31,10 @@ Namespace CRSql80
                     sb.Append(pSql, i, fim - i + 1)
                     i = fim + 1
                 ElseIf resto.StartsWith("$[") Then
-                    Dim fim As Integer = pSql.IndexOf("]"c, i + 2)
+                    ' The text is everything up to the last "]" before the next marker, so a "]" typed in it stays text.
+                    Dim proximo As Integer = pSql.IndexOf("$[", i + 2)
+                    If proximo < 0 Then proximo = pSql.Length
+                    Dim fim As Integer = If(proximo > i + 2, pSql.LastIndexOf("]"c, proximo - 1, proximo - i - 2), -1)
                     If fim < 0 Then Return Falha(pSql, "Texto sem ]")
                     Dim texto As String = pSql.Substring(i + 2, fim - i - 2)
                     If texto = "@@" Then texto = ""

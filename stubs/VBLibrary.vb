@@ -61,6 +61,25 @@ Namespace VBLibrary
             RaiseEvent Activate()
         End Sub
 
+        Private lCarregando As Boolean
+        Private lFechaAposCarregar As Boolean
+
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            lCarregando = True
+            MyBase.OnLoad(e)
+            lCarregando = False
+            If lFechaAposCarregar Then BeginInvoke(New MethodInvoker(AddressOf Close))
+        End Sub
+
+        ''' <summary>VB6 Unload: a screen that closes itself while loading closes once it is shown.</summary>
+        Public Shadows Sub Close()
+            If lCarregando Then
+                lFechaAposCarregar = True
+            Else
+                MyBase.Close()
+            End If
+        End Sub
+
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             Dim codigo As Short = CShort(e.KeyCode)
             Dim shift As Short = CShort(CInt(e.Modifiers) >> 16)
@@ -264,6 +283,11 @@ Namespace VBLibrary
 
         Public Event Change()
         Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
+
+        ''' <summary>Typing replaces the characters at the cursor, as in VB6's masked edit box.</summary>
+        Public Sub New()
+            InsertKeyMode = InsertKeyMode.Overwrite
+        End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)

@@ -19,6 +19,7 @@ Public MustInherit Class TesteBase
                                              Return Resposta
                                          End Function
         CRPLst80.PL.Escolha = Nothing
+        PrivSoc30.Pergunta = Function(texto, titulo) ""
         PrivSoc30.Inicia(Banco, "1", "ADMIN")
     End Sub
 
@@ -55,6 +56,14 @@ Public MustInherit Class TesteBase
     ''' <summary>Presses a key on a control, as the keyboard does.</summary>
     Protected Shared Sub Tecla(ByVal controle As Control, ByVal k As Keys)
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(controle, {New KeyEventArgs(k)})
+    End Sub
+
+    ''' <summary>Types text into a control at its cursor, as the keyboard does.</summary>
+    Protected Shared Sub Digita(ByVal controle As Control, ByVal texto As String)
+        Dim trata As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        For Each c As Char In texto
+            trata.Invoke(controle, {Message.Create(controle.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -120,6 +120,16 @@ Public Class CadBenefTests
     End Sub
 
     <Fact>
+    Public Sub Edita_KeepsBracketsAndQuotesTypedInAField_AsText()
+        Dim f As f77CadBenefPrevid = Tela()
+        f.LWMatr.SelectedNode = No(f, "P20@1")
+        f.txNroBenef.Text = "5550002] --'x"
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbOK)
+        Assert.Equal("5550002] --'x", Sql("SELECT cbpNroBenef FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 20")("cbpNroBenef").Value)
+        Assert.Equal("B-100", Sql("SELECT cbpNroBenef FROM CAD_BENEF_PREVIDENCIA WHERE cbpCodPessoa = 10")("cbpNroBenef").Value)
+    End Sub
+
+    <Fact>
     Public Sub Exclui_AfterConfirmation_DeletesAndAudits()
         Dim f As f77CadBenefPrevid = Tela()
         f.LWMatr.SelectedNode = No(f, "P20@1")

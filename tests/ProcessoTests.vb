@@ -88,6 +88,9 @@ Public Class ProcessoTests
         Assert.True(f.opIndDeposito(1).Value)
         Assert.Equal("Primeira parte", f.txObservacao.Text)
         Assert.Equal("01/02/2024", f.txeDtInicio.FormattedText)
+        f.txeDtInicio.SelStart = 0
+        Digita(f.txeDtInicio, "03")
+        Assert.Equal("03/02/2024", f.txeDtInicio.FormattedText)
 
         f.txIdVaraProcJud.Text = "99"
         f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crTbCancelar)
