@@ -6,6 +6,7 @@ Imports System.Net.Security
 Imports System.ComponentModel
 Imports CR_IntegraSoc_S.LIB_LerXML
 Imports VBLibrary
+Imports Microsoft.VisualBasic.DateAndTime
 
 Partial Class f77ESORegPrelimS2190
     Inherits VB6Form
@@ -59,7 +60,7 @@ Partial Class f77ESORegPrelimS2190
         cbUnidPagto.ItemData(cbUnidPagto.NewIndex) = 4
         cbUnidPagto.AddItem("5-Por Mês", -1)
         cbUnidPagto.ItemData(cbUnidPagto.NewIndex) = 5
-        cbUnidPagto.AddItem("6-Por Hora", -1)
+        cbUnidPagto.AddItem("6-Por Tarefa", -1)
         cbUnidPagto.ItemData(cbUnidPagto.NewIndex) = 6
         cbUnidPagto.AddItem("7-Não aplicável, salário exclusivamente variável", -1)
         cbUnidPagto.ItemData(cbUnidPagto.NewIndex) = 7
@@ -336,6 +337,7 @@ Imp_Err:
                     Case 3 : cbTpContrato.ListIndex = 2
                     Case Else : cbTpContrato.ListIndex = -1
                 End Select
+                CType(txDtTermino, System.Windows.Forms.Control).Enabled = (oRegPrelim.tpContrato = 2 Or oRegPrelim.tpContrato = 3)
 
 
                 txCodCargo.Text = oRegPrelim.codCargo
@@ -364,12 +366,11 @@ Imp_Err:
 
                 txCodigo.Enabled = False
 
-                lfLoading = False
-
             End If
         End With
 
 Busca_Fim:
+        lfLoading = False
         Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
@@ -458,6 +459,96 @@ Busca_Err:
 
             CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.TBAltera)
         End With
+    End Sub
+
+    ''' <summary>
+    ''' The toolbar: INCLUI opens the edit frame on a cleared record with the next code, EDITA on
+    ''' the record shown; SALVA copies the edit fields into oRegPrelim and includes or alters it;
+    ''' CANCELA drops the edits; EXCLUI deletes after confirmation; IMPRIME prints the month.
+    ''' </summary>
+    Private Sub CRTBAR1_Clicado(ByVal Button As VBLibrary.VB6Button) Handles CRTBAR1.Clicado
+
+        On Error GoTo TBar_Err
+
+        Select Case Button.Key
+
+            Case "SAI"
+                Me.Close()
+
+            Case "INCLUI"
+                sLimpaTela()
+                txCodigo.Text = CStr(oRegPrelim.ProximoRegistro())
+                lfModoEdicao = 1
+                frEdicao.Enabled = True
+                CRTBAR1.CR_SetBarra("2221101")
+
+            Case "EDITA"
+                sMostraRegPrelim()
+                lfModoEdicao = 2
+                frEdicao.Enabled = True
+                CRTBAR1.CR_SetBarra("2221101")
+
+            Case "SALVA"
+                If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, If(lfModoEdicao = 1, CRSegMgr80.crEnumPrivilegios.PRIV_INSERE, CRSegMgr80.crEnumPrivilegios.CR_Alterar), 0) Then Exit Sub
+                With oRegPrelim
+                    .Codigo = Val(txCodigo.Text)
+                    .CodEmpresa = HSIS.CodEmpresa
+                    .NroFilial = If(cbFilial.ListIndex < 0, 0, Val(cbFilial.List(cbFilial.ListIndex)))
+                    .NomeExtenso = txNome.Text
+                    .NroCPF = CRLib80.CRBiblioteca.GetTextBoxValue(txCPF)
+                    .DtNascimento = txDtNascimento.FormattedText
+                    .DtAdmissao = txDtAdmissao.FormattedText
+                    .Desabilitado = chkDesabilitado.Value
+                    .Gerado = chkEvtGerado.Value
+                    .Admitido = chkAdmitido.Value
+                    .matriculaESocial = txMatrESocial.Text
+                    .codCateg = txCatTrab.Text
+                    .natAtividade = If(opESNatAtividade(0).Value, 1, If(opESNatAtividade(1).Value, 2, 0))
+                    .codCargo = txCodCargo.Text
+                    .CBOCargo = txCBO.Text
+                    .VlrSalFixo = If(VB6Methods.IsNumeric6(txSalario.Text), CDbl(txSalario.Text), 0)
+                    .unidSalFixo = If(cbUnidPagto.ListIndex < 0, 0, cbUnidPagto.ItemData(cbUnidPagto.ListIndex))
+                    .tpContrato = If(cbTpContrato.ListIndex < 0, 0, cbTpContrato.ItemData(cbTpContrato.ListIndex))
+                    .dtTermino = txDtTermino.FormattedText
+                    .BuscaChave()
+                    .Salva(If(lfModoEdicao = 1, 1, 2))
+                    If .Retorno <> 0 Then Exit Sub
+                End With
+                lfModoEdicao = 0
+                frEdicao.Enabled = False
+                Call sBuscaRegPrelim()
+                CRTBAR1.CR_SetBarra("1112101")
+
+            Case "CANCELA"
+                If lfModoEdicao = 1 Then
+                    sLimpaTela()
+                    txCodigo.Text = ""
+                    CRTBAR1.CR_SetBarra("1222201")
+                Else
+                    sMostraRegPrelim()
+                    CRTBAR1.CR_SetBarra("1112101")
+                End If
+                lfModoEdicao = 0
+                frEdicao.Enabled = False
+
+            Case "EXCLUI"
+                If Not CR_f76ChecaUsrPriv(lsUsrPrivInd, CRSegMgr80.crEnumPrivilegios.PRIV_REMOVE, 0) Then Exit Sub
+                If VB6Methods.MsgBox6("Confirma a exclusão?", vbQuestion + vbYesNo + vbDefaultButton2, "Exclusão") <> vbYes Then Exit Sub
+                oRegPrelim.Codigo = Val(txCodigo.Text)
+                oRegPrelim.Exclui()
+                sLimpaTela()
+                txCodigo.Text = ""
+                Call sBuscaRegPrelim()
+                CRTBAR1.CR_SetBarra("1222201")
+
+            Case "IMPRIME"
+                Call sImprime()
+
+        End Select
+        Exit Sub
+
+TBar_Err:
+        Call oErr.CR_ExibeErros(Err.Number, Err.Description, vbCritical, "Barra de Ferramentas", 0)
     End Sub
 
     ''' <summary>

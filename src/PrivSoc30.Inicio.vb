@@ -19,6 +19,7 @@ Partial Module PrivSoc30
     Friend ReadOnly Telas As New List(Of Tela) From {
         New Tela With {.Titulo = "Cadastro de Benefícios Previdenciários", .Nome = "f77CadBenefPrevid", .Abre = Function() New f77CadBenefPrevid},
         New Tela With {.Titulo = "S-1070 - Tabela de Processos", .Nome = "f77ESOS1070TabProcessos", .Abre = Function() New f77ESOS1070TabProcessos},
+        New Tela With {.Titulo = "S-2190 - Registro Preliminar de Admissão", .Nome = "f77ESORegPrelimS2190", .Abre = Function() New f77ESORegPrelimS2190},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
         New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))}}
 

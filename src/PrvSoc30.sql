@@ -171,3 +171,87 @@ CREATE TABLE ESO_S1070_TAB_PROCESSO (
   codSusp20 VARCHAR(14), indSusp20 SMALLINT, dtDecisao20 DATETIME, indDeposito20 SMALLINT,
   ChaveAlteracao VARCHAR(40),
   PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, IdentProcesso, idChvProcesso, Operacao));
+
+-- Preliminary admission registrations (S-2190).
+CREATE TABLE ESO_REG_PRELIMINAR (
+  Codigo INTEGER PRIMARY KEY, CodEmpresa VARCHAR(10), NroFilial SMALLINT, NomeExtenso VARCHAR(70), NroCPF VARCHAR(11),
+  DtNascimento DATE, DtAdmissao DATE, Gerado SMALLINT, Desabilitado SMALLINT, Admitido SMALLINT, matriculaESocial VARCHAR(30),
+  codCateg VARCHAR(3), natAtividade SMALLINT, codCargo VARCHAR(10), CBOCargo VARCHAR(12), vlrSalFixo DOUBLE, unidSalFixo SMALLINT,
+  tpContrato SMALLINT, dtTermino DATE);
+
+-- Global eSocial parameters by number (1 how registration numbers are made: 1 generated, other typed).
+CREATE TABLE ESO_PARAMETRO_GLOBAL (GloNroSequencial SMALLINT PRIMARY KEY, GloConteudoParam VARCHAR(255));
+
+-- Jobs of a company, with their CBO code.
+CREATE TABLE CES_CARGO (
+  CodEmpresa VARCHAR(10) NOT NULL, CodCargo VARCHAR(10) NOT NULL, Denominacao VARCHAR(100), CodCBO VARCHAR(12), Habilitado SMALLINT,
+  PRIMARY KEY (CodEmpresa, CodCargo));
+
+-- eSocial worker events (S-2190, S-2200, S-2205, S-2206, S-2300, S-2306), one row per worker and event of a generation.
+CREATE TABLE ESO_CAD_TRABALHADOR (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(8) NOT NULL, CodEmpresa VARCHAR(10) NOT NULL,
+  NroFilial SMALLINT NOT NULL, chvIdentificacao VARCHAR(30) NOT NULL, cpfTrab VARCHAR(255),
+  nisTrab VARCHAR(255), matricula VARCHAR(255), IndExportacao VARCHAR(255), Exportado VARCHAR(255),
+  Evento VARCHAR(255), versao VARCHAR(255), idEvento VARCHAR(255), nrRecibo VARCHAR(255), verProc VARCHAR(255),
+  nrInscricao VARCHAR(255), nomeTrab VARCHAR(255), Sexo VARCHAR(255), codMunicipioNascto VARCHAR(255),
+  ufNascto VARCHAR(255), paisNascto VARCHAR(255), paisNacionalidade VARCHAR(255), NomeMae VARCHAR(255),
+  nomePai VARCHAR(255), nrCtps VARCHAR(255), serieCtps VARCHAR(255), ufCtps VARCHAR(255), nrRIC VARCHAR(255),
+  orgaoEmissorRIC VARCHAR(255), nrRG VARCHAR(255), orgaoEmissorRG VARCHAR(255), nrRNE VARCHAR(255),
+  orgaoEmissorRNE VARCHAR(255), nrOC VARCHAR(255), orgaoEmissorOC VARCHAR(255), nrCNH VARCHAR(255),
+  ufCNH VARCHAR(255), categoriaCNH VARCHAR(255), tpLogradouroEndBR VARCHAR(255),
+  descLogradouroEndBR VARCHAR(255), nrLogradouroEndBR VARCHAR(255), complementoEndBR VARCHAR(255),
+  bairroEndBR VARCHAR(255), cepEndBR VARCHAR(255), codMunicipioEndBR VARCHAR(255), ufEndBR VARCHAR(255),
+  paisResidenciaEndExt VARCHAR(255), descLogradouroEndExt VARCHAR(255), nrLogradouroEndExt VARCHAR(255),
+  complementoEndExt VARCHAR(255), bairroEndExt VARCHAR(255), nomeCidadeEndExt VARCHAR(255),
+  codPostalEndExt VARCHAR(255), casadoBrEstrang VARCHAR(255), filhosBrEstrang VARCHAR(255),
+  defMotoraInfoDefic VARCHAR(255), defVisualInfoDefic VARCHAR(255), defAuditivaInfoDefic VARCHAR(255),
+  defMentalInfoDefic VARCHAR(255), defIntelectualInfoDefic VARCHAR(255), reabilitacaoInfoDefic VARCHAR(255),
+  ObservacaoInfoDefic VARCHAR(255), trabAposentado VARCHAR(255), fonePrincipalContato VARCHAR(255),
+  foneAlternativoContato VARCHAR(255), emaiPrincipalContato VARCHAR(255), emaiAlternativoContato VARCHAR(255),
+  nrRecINfPrelim VARCHAR(255), cadIni VARCHAR(255), indPrimeiroEmprego VARCHAR(255),
+  cnpjSindCategProf VARCHAR(255), nrInscrAlocTemp VARCHAR(255), cpfTrabSubstituidoTemp VARCHAR(255),
+  matricTrabSubstituidoTemp VARCHAR(255), CodCargo VARCHAR(255), CodFuncao VARCHAR(255), codCateg VARCHAR(255),
+  CBOCargo VARCHAR(255), descSalVariavel VARCHAR(255), nrInscricaoLocTrab VARCHAR(255),
+  tpLogradLocTrabDom VARCHAR(255), dscLogradLocTrabDom VARCHAR(255), nrLogradLocTrabDom VARCHAR(255),
+  complementoLocTrabDom VARCHAR(255), bairroLocTrabDom VARCHAR(255), cepLocTrabDom VARCHAR(255),
+  codMunicLocTrabDom VARCHAR(255), ufLocTrabDom VARCHAR(255), cpfSubstituidoDom VARCHAR(255),
+  matricAntDom VARCHAR(255), dscTpJornadaTF VARCHAR(255), codJornadaSegTFix VARCHAR(255),
+  codJornadaTerTFix VARCHAR(255), codJornadaQuaTFix VARCHAR(255), codJornadaQuiTFix VARCHAR(255),
+  codJornadaSexTFix VARCHAR(255), codJornadaSabTFix VARCHAR(255), codJornadaDomTFix VARCHAR(255),
+  codJornadaDiaVarTFix VARCHAR(255), cnpjSindTrabalhador VARCHAR(255), nrProcJudAlvJud VARCHAR(255),
+  cnpjEmpregadorAnterior VARCHAR(255), matriculaEmpregadorAnterior VARCHAR(255),
+  observacaoEmprAnterior VARCHAR(255), codCategOrigemTSVDS VARCHAR(255), cnpjOrigemTSVDS VARCHAR(255),
+  matricOrigemTSVDS VARCHAR(255), categOrigemCedente VARCHAR(255), cnpjCedente VARCHAR(255),
+  matriculaCedente VARCHAR(255), natEstagioTSVES VARCHAR(255), nivEstagioTSVES VARCHAR(255),
+  areaAtuacaoTSVES VARCHAR(255), nrApoliceTSVES VARCHAR(255), cnpjInstEnsinoTSVES VARCHAR(255),
+  nomeRazaoInstEnsTSVES VARCHAR(255), descLogradouroInstEnsTSVES VARCHAR(255),
+  nrLogradouroInstEnsTSVES VARCHAR(255), bairroInstEnsTSVES VARCHAR(255), cepInstEnsTSVES VARCHAR(255),
+  codMunicipioInstEnsTSVES VARCHAR(255), ufInstEnsTSVES VARCHAR(255), cnpjAgIntTSVES VARCHAR(255),
+  nomeRazaoAgIntTSVES VARCHAR(255), descLogradouroAgIntTSVES VARCHAR(255), nrLogradouroAgIntTSVES VARCHAR(255),
+  bairroAgIntTSVES VARCHAR(255), cepAgIntTSVES VARCHAR(255), codMunicipioAgIntTSVES VARCHAR(255),
+  ufAgIntTSVES VARCHAR(255), cpfCoordenadorTSVES VARCHAR(255), nomeCoordenadorTSVES VARCHAR(255),
+  nrReciboRetorno VARCHAR(255), nomeSoc VARCHAR(70), infoCota VARCHAR(255), justContr1 VARCHAR(255),
+  justContr2 VARCHAR(255), justContr3 VARCHAR(255), justContr4 VARCHAR(255), nrInscrTomaServ VARCHAR(255),
+  nrProcJud VARCHAR(255), codCarreira VARCHAR(255), DtGeracao DATE, DtInicioIntervGeracao DATE,
+  DtFinalIntervGeracao DATE, DtAdmissao DATE, dtAlteracao DATE, dtNascto DATE, dtExpedicaoRIC DATE,
+  dtExpedicaoRG DATE, dtExpedicaoRNE DATE, dtExpedicaoOC DATE, dtValidadeOC DATE, dtExpedicaoCNH DATE,
+  dtValidadeCNH DATE, dtPriHab DATE, dtChegadaEstrang DATE, dtOpcaoFGTS DATE, dtNomeacaoEstat DATE,
+  dtPosseEstat DATE, dtExercicioEstat DATE, dtTermino DATE, dtTransfDom DATE, dtInicioVinculoEmprAnterior DATE,
+  dtAdmissaoOrigemTSVDS DATE, dtAdmissaoCedente DATE, dtPrevistoTerminoTSVES DATE, dtIniAfast DATE,
+  dtDeslig DATE, dtIngrCarr DATE, ESTipoCategoria SMALLINT, ESTipoVinculo SMALLINT, indRetificacao SMALLINT,
+  tpAmb SMALLINT, procEmi SMALLINT, tpInscricao SMALLINT, RacaCor SMALLINT, EstadoCivil SMALLINT,
+  grauInstrucao SMALLINT, classTrabEstrang SMALLINT, tpRegimeTrab SMALLINT, tpRegimePrev SMALLINT,
+  tpAdmissao SMALLINT, indAdmissao SMALLINT, tpRegimeJor SMALLINT, natAtividade SMALLINT, mesdataBase SMALLINT,
+  optanteFGTS SMALLINT, hipLeg SMALLINT, tpInscrAlocTemp SMALLINT, indProvimEstat SMALLINT,
+  tpProvEstat SMALLINT, unidSalFixo SMALLINT, TpContrato SMALLINT, tpInscricaoLocTrab SMALLINT,
+  tpJornadaTF SMALLINT, infoOnusCedente SMALLINT, tpInscrTomaServ SMALLINT, tpPlanRP SMALLINT,
+  CodPessoa INTEGER, vlrSalFixo DOUBLE, qtdHorasTF DOUBLE, vlrBolsaTSVES DOUBLE,
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao));
+
+-- The dependants sent with a worker's event.
+CREATE TABLE ESO_CAD_TRABALHADOR_DEP (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(8) NOT NULL, CodEmpresa VARCHAR(10) NOT NULL, NroFilial SMALLINT NOT NULL,
+  chvIdentificacao VARCHAR(30) NOT NULL, NroDependente SMALLINT NOT NULL, cpfTrab VARCHAR(11), nisTrab VARCHAR(11), CodPessoa INTEGER,
+  matricula VARCHAR(30), tpDep VARCHAR(2), nomeDep VARCHAR(60), dtNascto DATE, cpfDep VARCHAR(11), sexoDep VARCHAR(1), depIRRF VARCHAR(1),
+  depSF VARCHAR(1), depRPPS VARCHAR(1), depFinsPrev VARCHAR(1), depPlan VARCHAR(1), incTrab VARCHAR(1), ChaveAlteracao VARCHAR(1),
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, NroDependente));

@@ -94,6 +94,17 @@ Partial Friend Class f77ESORegPrelimS2190
             Exit Sub
         End If
 
+        ' The output folder is checked before any row is marked exported.
+        If gCaminhoGeraXMLeSocial = "" Then 'TRecebe o caminho do parâmetro de empresa Nº4
+            MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation)
+            Exit Sub
+        Else
+            vCaminhoOri = Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory)
+            If vCaminhoOri = "" Then
+                MkDir(gCaminhoGeraXMLeSocial)
+            End If
+        End If
+
         If Not rsGera.EOF Then
 
             ' bFlagErro = True means no record has failed so far. It stays False (its default)
@@ -103,26 +114,6 @@ Partial Friend Class f77ESORegPrelimS2190
             iNroRegProc = 0
 
             Do While Not rsGera.EOF
-
-                'Inclusão de pergunta: O usuário deseja exportar apenas registros ainda não exportados pelo sistema (recupera pelo IdEvento em uma tabela / sql)? 1 = sim, 0 = Não.
-                lsAtualiza = ""
-                ' The record is marked as exported before its XML is generated or signed, so a
-                ' record whose file or signature fails still counts as exported and, with
-                ' parameter 630 = "1", is skipped on the next run.
-                lsAtualiza = lsAtualiza & " UPDATE ESO_CAD_TRABALHADOR SET "
-                lsAtualiza = lsAtualiza & " Exportado = $[S] "
-                lsAtualiza = lsAtualiza & " WHERE DataGeracao = @" & DataChave
-                lsAtualiza = lsAtualiza & " AND HoraGeracao = $[" & HoraChave & "]"
-                lsAtualiza = lsAtualiza & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                lsAtualiza = lsAtualiza & " AND Evento = $[S-2190]"
-                lsAtualiza = lsAtualiza & " AND idEvento = $[" & rsGera.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(lsAtualiza, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
 
                 ' A fresh event per record keeps optional fields such as dtTerm, which the else
                 ' branches do not clear, from carrying over from the previous record.
@@ -181,18 +172,6 @@ Partial Friend Class f77ESORegPrelimS2190
                     Evento.evtAdmPrelim.infoRegPrelim.infoRegCTPS.dtTermSpecified = False
                 End If
 
-                ' An empty path ends the run after the current record has already been marked as
-                ' exported.
-                If gCaminhoGeraXMLeSocial = "" Then 'TRecebe o caminho do parâmetro de empresa Nº4
-                    MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation)
-                    Exit Sub
-                Else
-                    vCaminhoOri = Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory)
-                    If vCaminhoOri = "" Then
-                        MkDir(gCaminhoGeraXMLeSocial)
-                    End If
-                End If
-
                 eGeraXML.CaminhoArquivo = gCaminhoGeraXMLeSocial
                 iRetorno = eGeraXML.GerarArquivo(HGeraXML_S.ClsGeraXML.hTipoArquivoXSD.xsdNone, Evento)
                 If iRetorno = 0 Then
@@ -201,6 +180,25 @@ Partial Friend Class f77ESORegPrelimS2190
                     ' so the folder parameter must end with a separator. Signing runs only when
                     ' generation returned 0.
                     iRetornoAss = eAssinaXML.AssinarArquivo(gCaminhoGeraXMLeSocial & "S2190_" & If(IsDBNull(rsGera.Fields("idEvento").Value), "", rsGera.Fields("idEvento").Value) & ".xml", vSerialCertificado, vCaminhoCertificado)
+                    If iRetornoAss = 0 Then
+                        'Inclusão de pergunta: O usuário deseja exportar apenas registros ainda não exportados pelo sistema (recupera pelo IdEvento em uma tabela / sql)? 1 = sim, 0 = Não.
+                        lsAtualiza = ""
+                        ' The record is marked as exported once its file is written and signed.
+                        lsAtualiza = lsAtualiza & " UPDATE ESO_CAD_TRABALHADOR SET "
+                        lsAtualiza = lsAtualiza & " Exportado = $[S] "
+                        lsAtualiza = lsAtualiza & " WHERE DataGeracao = @" & DataChave
+                        lsAtualiza = lsAtualiza & " AND HoraGeracao = $[" & HoraChave & "]"
+                        lsAtualiza = lsAtualiza & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                        lsAtualiza = lsAtualiza & " AND Evento = $[S-2190]"
+                        lsAtualiza = lsAtualiza & " AND idEvento = $[" & rsGera.Fields("idEvento").Value & "]"
+
+                        If oSQL.CR_Traduz(lsAtualiza, False) Then
+                            HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                        Else
+                            iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                            Exit Sub
+                        End If
+                    End If
 
                 End If
 

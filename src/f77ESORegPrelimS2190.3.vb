@@ -375,7 +375,7 @@ Partial Class f77ESORegPrelimS2190
                 .Text = oRegPrelim.CBOCargo
                 .Col = 14
                 .set_ColAlignment(14, VBLibrary.MSFlexGridLib.AlignmentSettings.flexAlignLeftCenter)
-                If oRegPrelim.CBOCargo <> "" Then
+                If oRegPrelim.codCargo <> "" Then
                     .Text = oRegPrelim.codCargo & "-" & CR77Lib.oModObj.CR_f76GetNomeCargo(CR77Lib.P_EmpCargo, oRegPrelim.codCargo)
                 Else
                     .Text = ""

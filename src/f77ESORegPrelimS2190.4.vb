@@ -165,7 +165,7 @@ Partial Class f77ESORegPrelimS2190
         ' the branch parameters.
         If iFilialResp = 0 Then
             vMsg = MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", vbCritical, "Crítica")
-            Exit Sub
+            GoTo L4
         End If
 
         ' The button stays disabled while DoEvents6 runs, so the click cannot start again. Every
@@ -238,6 +238,8 @@ Partial Class f77ESORegPrelimS2190
                 iMes = Strings.Right(vDt, 2)
                 iFimMes = "01"
                 vDt = Format6(Format6(iFimMes, "0#", 0, 0) & "/" & Format6(iMes, "0#", 0, 0) & "/" & iAno, "dd/mm/yyyy", 0, 0)
+            Else
+                vDt = ""
             End If
         End With
 

@@ -6,6 +6,18 @@ Imports VBLibrary
 
 Namespace CR77Lib
 
+    ''' <summary>The database log-on the reports use; the stand-in's database needs none.</summary>
+    Public Class RegConexao
+        Public FonteDados As String = ""
+        Public UserID As String = ""
+        Public UserPWD As String = ""
+    End Class
+
+    ''' <summary>The company eSocial parameters by name.</summary>
+    Public Enum Parametro
+        PESOFilialMatriz = 1
+    End Enum
+
     ''' <summary>The person selector's settings, read by CRLibMatric.CR_fStartMATRIC.</summary>
     Public Class ConfigMatric
         Public Cadastro As Short
@@ -24,6 +36,37 @@ Namespace CR77Lib
         Public oEmp As Empresa
         Public oProgresso As Progresso
         Public MATRIC As New ConfigMatric
+        Public CR_oRegConexao As New RegConexao
+        Public Const CR_Priv_Inclusao As CRSegMgr80.crEnumPrivilegios = CRSegMgr80.crEnumPrivilegios.PRIV_INSERE
+
+        ''' <summary>The company whose jobs (CES_CARGO) the screens use: the session's.</summary>
+        Public ReadOnly Property P_EmpCargo As String
+            Get
+                Return HSIS.CodEmpresa
+            End Get
+        End Property
+
+        ''' <summary>How eSocial registration numbers are made: global eSocial parameter 1 (1 generated, other typed).</summary>
+        Public ReadOnly Property I_TpMatrESocial As Short
+            Get
+                Dim rs As ADODB.Recordset = Consulta("SELECT GloConteudoParam FROM ESO_PARAMETRO_GLOBAL WHERE GloNroSequencial = 1")
+                Return If(rs.EOF, 0S, CShort(Val(rs("GloConteudoParam").Value & "")))
+            End Get
+        End Property
+
+        ''' <summary>The report preview's size for a screen; the report stand-in has no preview.</summary>
+        Public Sub CR_s77SetRPreviewDim(ByVal pRelatorio As CRRelMgr80.CRGerenciadorRelatorios, ByVal pTela As String)
+        End Sub
+
+        ''' <summary>The file name of a report of this program.</summary>
+        Public Function CR_f76MontaNomeExterno(ByVal pNome As String, ByVal pCompleto As Boolean, ByVal pTipo As Integer) As String
+            Return pNome & ".rpt"
+        End Function
+
+        ''' <summary>A value for an XML field, rounded to pDecimais places.</summary>
+        Public Function ESO_Valida_Valor(ByVal pValor As Object, ByVal pDecimais As Integer) As Decimal
+            Return Math.Round(CDec(pValor), pDecimais)
+        End Function
 
         ''' <summary>The signed-in user holds every privilege.</summary>
         Public Function CR_f76ChecaUsrPriv(ByVal pChave As String, ByVal pPrivilegio As CRSegMgr80.crEnumPrivilegios, ByVal pExibe As Integer) As Boolean
@@ -234,16 +277,45 @@ Namespace CR77Lib
         End Sub
 
         ''' <summary>Fills a combo with the company's branches (ItemData = branch); mode 3 starts with "TODAS".</summary>
+        ''' <summary>The branches: mode 0 the numbers alone, 2 "0001 - name", 3 the same after "TODAS".</summary>
         Public Sub CR_sCarregaFiliais(ByVal pCombo As VB6ComboBox, ByVal pModo As Integer)
             pCombo.Clear()
             If pModo = 3 Then pCombo.AddItem("TODAS")
             Dim rs As ADODB.Recordset = Consulta("SELECT filNroFilial, filNomeFilial FROM FILIAL WHERE filCodEmpresa = ? AND (filHabilitado = 0 OR filHabilitado IS NULL) ORDER BY filNroFilial", HSIS.CodEmpresa)
             Do While Not rs.EOF
-                pCombo.AddItem(Format(CInt(rs("filNroFilial").Value), "0000") & " - " & CStr(rs("filNomeFilial").Value))
+                pCombo.AddItem(If(pModo = 0, CStr(rs("filNroFilial").Value), Format(CInt(rs("filNroFilial").Value), "0000") & " - " & CStr(rs("filNomeFilial").Value)))
                 pCombo.ItemData(pCombo.NewIndex) = CInt(rs("filNroFilial").Value)
                 rs.MoveNext()
             Loop
         End Sub
+
+        ''' <summary>The job's title in CES_CARGO; "" when absent.</summary>
+        Public Function CR_f76GetNomeCargo(ByVal pCodEmpresa As String, ByVal pCodCargo As String) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT Denominacao FROM CES_CARGO WHERE CodEmpresa = ? AND CodCargo = ?", pCodEmpresa, pCodCargo)
+            Return If(rs.EOF, "", rs("Denominacao").Value & "")
+        End Function
+
+        ''' <summary>The job's CBO code in CES_CARGO; "" when absent.</summary>
+        Public Function CR_f76GetCodCBO(ByVal pCodEmpresa As String, ByVal pCodCargo As String, ByVal pTipo As Integer) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT CodCBO FROM CES_CARGO WHERE CodEmpresa = ? AND CodCargo = ?", pCodEmpresa, pCodCargo)
+            Return If(rs.EOF, "", rs("CodCBO").Value & "")
+        End Function
+
+        ''' <summary>Whether every job code of the company is a number.</summary>
+        Public Function CR_f76CodCargoNumerico() As Boolean
+            Return CInt(Consulta("SELECT count(*) AS n FROM CES_CARGO WHERE CodEmpresa = ? AND CodCargo GLOB '*[^0-9]*'", P_EmpCargo)("n").Value) = 0
+        End Function
+
+        ''' <summary>The company's next eSocial registration number: one above the highest in use.</summary>
+        Public Function CR_fGetProxMatrESocial(ByVal pCodEmpresa As String) As Long
+            Return CLng(Consulta("SELECT coalesce(max(CAST(matriculaESocial AS INTEGER)), 0) + 1 AS n FROM ESO_REG_PRELIMINAR WHERE CodEmpresa = ?", pCodEmpresa)("n").Value)
+        End Function
+
+        ''' <summary>The workers with an event in the environment (pNroVinculos); True when there is none.</summary>
+        Public Function CR_f77GetNroVinculos(ByVal pCodEmpresa As String, ByVal pAmbiente As Integer, ByRef pNroVinculos As Integer) As Boolean
+            pNroVinculos = CInt(Consulta("SELECT count(DISTINCT cpfTrab) AS n FROM ESO_CAD_TRABALHADOR WHERE CodEmpresa = ? AND tpAmb = ?", pCodEmpresa, pAmbiente)("n").Value)
+            Return pNroVinculos = 0
+        End Function
 
         ''' <summary>The company's eSocial parameter n, from ESO_PARAMETRO_EMPRESA; "" when absent.</summary>
         Public Function CR_f77GetParamEmpESocial(ByVal pCodEmpresa As String, ByVal pNumero As Integer) As String

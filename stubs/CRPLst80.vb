@@ -36,6 +36,7 @@ Namespace CRPLst80
         Public Campo1 As String = ""
         Public Campo2 As String = ""
         Public Campo3 As String = ""
+        Public SqlOrdCod As String = ""
         Public SqlOrdAlfa As String = ""
         Public Retorno1 As String = ""
         Public Retorno2 As String = ""
@@ -43,14 +44,14 @@ Namespace CRPLst80
 
         ''' <summary>
         ''' Shows the list: the code table named by Sql, or for crTipoPLDesc the columns Campo1 to
-        ''' Campo3 of the query "Sql SqlOrdAlfa". The chosen row's columns go to Retorno1 to Retorno3.
+        ''' Campo3 of the query "Sql SqlOrdCod" (by code, else SqlOrdAlfa). The chosen row's columns go to Retorno1 to Retorno3.
         ''' </summary>
         Public Sub Ativa()
             Dim linhas As New List(Of String())
             Try
                 Dim rs As ADODB.Recordset
                 If Tipo = crEnumTipoPickList.crTipoPLDesc Then
-                    rs = DBConexao.Execute("SELECT " & Campo1 & ", " & Campo2 & If(Campo3 = "", "", ", " & Campo3) & " FROM " & Sql & " " & SqlOrdAlfa)
+                    rs = DBConexao.Execute("SELECT " & Campo1 & ", " & Campo2 & If(Campo3 = "", "", ", " & Campo3) & " FROM " & Sql & " " & If(SqlOrdCod <> "", SqlOrdCod, SqlOrdAlfa))
                 Else
                     Dim cmd As New ADODB.Command With {.ActiveConnection = DBConexao, .CommandText = "SELECT carCodigo, carDescricao FROM CAD_CARACTERISTICA WHERE carTabela = ? ORDER BY carCodigo"}
                     cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, Sql))

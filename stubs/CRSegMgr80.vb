@@ -10,6 +10,7 @@ Namespace CRSegMgr80
         PRIV_REMOVE = 4
         CR_Excluir = 4
         PRIV_MONTA = 5
+        CR_PRIV_EXECUTAR = 5
     End Enum
 
 End Namespace

@@ -1,5 +1,5 @@
 ' Stand-in for CRSql80, the maker's SQL dialect translator: CR_Traduz turns the code's markers into
-' SQLite SQL. %n a number, $[text] a quoted text ($[@@] the empty text), @date a date, #n a
+' SQLite SQL. %n a number, $[text] a quoted text ($[@@] the empty text, $text one word), @date a date, #n a
 ' decimal number; quoted literals and ? placeholders pass unchanged.
 Imports System.Text
 Imports System.Text.RegularExpressions
@@ -40,6 +40,12 @@ Namespace CRSql80
                     If texto = "@@" Then texto = ""
                     sb.Append("'").Append(texto.Replace("'", "''")).Append("'")
                     i = fim + 1
+                ElseIf c = "$"c Then
+                    ' $text without brackets: a text up to the next space.
+                    Dim fim As Integer = pSql.IndexOf(" "c, i)
+                    If fim < 0 Then fim = pSql.Length
+                    sb.Append("'").Append(pSql.Substring(i + 1, fim - i - 1).Replace("'", "''")).Append("'")
+                    i = fim
                 ElseIf c = "@"c Then
                     Dim m As Match = DataMarcada.Match(resto)
                     If Not m.Success Then Return Falha(pSql, "Data inválida")

@@ -1,5 +1,5 @@
 ' Stand-in for CRToolBar80, the maker's toolbar control: the buttons INCLUI, EDITA, EXCLUI, SALVA,
-' CANCELA, IMPRIME and BUSCA (positions 1 to 7 of CR_SetBarra's mask) and SAI, raising Clicado with
+' CANCELA, BUSCA and IMPRIME (positions 1 to 7 of CR_SetBarra's mask) and SAI, raising Clicado with
 ' the button's key when one is clicked.
 Imports VBLibrary
 
@@ -50,8 +50,8 @@ Namespace CRToolBar80
         Public Event Clicado(ByVal Button As VB6Button)
 
         ''' <summary>The keys in the toolbar's order, which is the order of CR_SetBarra's mask.</summary>
-        Private Shared ReadOnly Chaves As String() = {"INCLUI", "EDITA", "EXCLUI", "SALVA", "CANCELA", "IMPRIME", "BUSCA", "SAI"}
-        Private Shared ReadOnly Titulos As String() = {"Incluir", "Editar", "Excluir", "Salvar", "Cancelar", "Imprimir", "Buscar", "Sair"}
+        Private Shared ReadOnly Chaves As String() = {"INCLUI", "EDITA", "EXCLUI", "SALVA", "CANCELA", "BUSCA", "IMPRIME", "SAI"}
+        Private Shared ReadOnly Titulos As String() = {"Incluir", "Editar", "Excluir", "Salvar", "Cancelar", "Buscar", "Imprimir", "Sair"}
         ''' <summary>The key of each crEnumTBBotoes value (1 to 8).</summary>
         Private Shared ReadOnly ChavePorBotao As String() = {"", "INCLUI", "SALVA", "CANCELA", "EDITA", "EXCLUI", "IMPRIME", "BUSCA", "SAI"}
         Private ReadOnly mBarra As New ToolStrip With {.Dock = DockStyle.Fill, .GripStyle = ToolStripGripStyle.Hidden}

@@ -7,6 +7,7 @@ Namespace CR_IntegraSoc_S
         Public PagDiver As String = "PagDiver"
         Public CadBenPrev As String = "CadBenPrev"
         Public Processo As String = "Processo"
+        Public RegPrelim As String = "RegPrelim"
     End Class
 
     Public Module L_LIB

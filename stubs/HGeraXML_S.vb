@@ -1,6 +1,6 @@
 ' Stand-in for HGeraXML_S, the maker's eSocial XML writer: the xsd-style event classes, one
-' namespace per event (here only ns_evtTabProcesso, the S-1070 screen's), and ClsGeraXML, whose
-' GerarArquivo serialises an event with XmlSerializer into <CaminhoArquivo>S1070_<Id>.xml.
+' namespace per event (ns_evtTabProcesso S-1070, ns_evtAdmPrelim S-2190), and ClsGeraXML, whose
+' GerarArquivo serialises an event with XmlSerializer into <CaminhoArquivo>Sxxxx_<Id>.xml.
 Imports System.IO
 Imports System.Text
 Imports System.Xml.Serialization
@@ -12,12 +12,17 @@ Namespace HGeraXML_S
         ''' <summary>The folder of the files, ending with a separator: the file name is appended as it is.</summary>
         Public CaminhoArquivo As String = ""
 
+        ''' <summary>The layout the callers name; the file follows the event object whatever it is.</summary>
+        Public Enum hTipoArquivoXSD
+            xsdNone = 0
+        End Enum
+
         ''' <summary>The file name prefix of each event, by the event's element under eSocial.</summary>
         Private Shared ReadOnly Eventos As New Dictionary(Of String, String) From {
-            {"evtTabProcesso", "S1070"}}
+            {"evtTabProcesso", "S1070"}, {"evtAdmPrelim", "S2190"}}
 
         ''' <summary>
-        ''' Serialises pEvento (an eSocial root object) into CaminhoArquivo &amp; "S1070_" &amp; Id &amp; ".xml",
+        ''' Serialises pEvento (an eSocial root object) into CaminhoArquivo &amp; "Sxxxx_" &amp; Id &amp; ".xml",
         ''' UTF-8 without BOM and without indentation, so that the signer finds it by the same name.
         ''' pTipoArquivo is the layout code the caller names (38 for S-1070); the file follows the object.
         ''' Returns 0 when written; 1 no object; 2 not a known eSocial event; 3 the XML could not be
@@ -174,6 +179,73 @@ Namespace HGeraXML_S.ns_evtTabProcesso
     Public Class T_periodoValidade
         Public iniValid As String
         Public fimValid As String
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtAdmPrelim
+
+    ''' <summary>The schema of S-2190, eSocial layout S-1.2.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtAdmPrelim/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtAdmPrelim As New EvtAdmPrelim
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmPrelim
+        Public ideEvento As New T_ideEvento_trab
+        Public ideEmpregador As New T_ideEmpregador
+        Public infoRegPrelim As New EvtAdmPrelimInfoRegPrelim
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    ''' <summary>ideEvento; nrRecibo Nothing (Empty) leaves it out.</summary>
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento_trab
+        Public indRetif As Integer
+        Public nrRecibo As String
+        Public tpAmb As Integer
+        Public procEmi As Integer
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmPrelimInfoRegPrelim
+        Public cpfTrab As String
+        <XmlElement(DataType:="date")>
+        Public dtNascto As Date
+        <XmlElement(DataType:="date")>
+        Public dtAdm As Date
+        Public matricula As String
+        Public codCateg As Integer
+        Public natAtividade As Integer
+        <XmlIgnore()>
+        Public natAtividadeSpecified As Boolean
+        Public infoRegCTPS As New EvtAdmPrelimInfoRegPrelimInfoRegCTPS
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmPrelimInfoRegPrelimInfoRegCTPS
+        Public CBOCargo As String
+        Public vrSalFx As Decimal
+        Public undSalFixo As Integer
+        Public tpContr As Integer
+        <XmlElement(DataType:="date")>
+        Public dtTerm As Date
+        <XmlIgnore()>
+        Public dtTermSpecified As Boolean
     End Class
 
 End Namespace

@@ -282,11 +282,19 @@ Namespace VBLibrary
         Public Format As String
 
         Public Event Change()
+        Public Shadows Event KeyPress(ByRef KeyAscii As Short)
         Public Shadows Event KeyDown(ByRef KeyCode As Short, ByRef Shift As Short)
 
         ''' <summary>Typing replaces the characters at the cursor, as in VB6's masked edit box.</summary>
         Public Sub New()
             InsertKeyMode = InsertKeyMode.Overwrite
+        End Sub
+
+        Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
+            Dim tecla As Short = CShort(AscW(e.KeyChar))
+            RaiseEvent KeyPress(tecla)
+            If tecla = 0 Then e.Handled = True Else e.KeyChar = ChrW(tecla)
+            MyBase.OnKeyPress(e)
         End Sub
 
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
@@ -719,6 +727,8 @@ Namespace VBLibrary
                 f = f.Replace("mm", "MM").Replace("nn", "mm").Replace("hh", "HH").Replace("/", "\/")
                 Return d.ToString(f, CultureInfo.CurrentCulture)
             End If
+            ' A number held as text takes a number's format, as in VB6.
+            If TypeOf Expression Is String AndAlso IsNumeric(Expression) AndAlso (Style.Contains("0") OrElse Style.Contains("#")) Then Expression = CDec(Expression)
             Return Format(Expression, Style)
         End Function
 
@@ -744,6 +754,22 @@ Namespace VBLibrary
             If IO.File.Exists(c) OrElse (Atributos = FileAttribute.Directory AndAlso IO.Directory.Exists(c)) Then Return IO.Path.GetFileName(c)
             Return ""
         End Function
+
+        ''' <summary>The seconds since midnight.</summary>
+        Public Function Timer6() As Double
+            Return DateAndTime.Timer
+        End Function
+
+        ''' <summary>LoadPicture with no file: the empty picture.</summary>
+        Public Function LoadPicture6(ByVal FileName As Object, ByVal Size As Object, ByVal ColorDepth As Object, ByVal X As Object, ByVal Y As Object) As Image
+            Return Nothing
+        End Function
+    End Module
+
+    Public Module VB6FileMethods
+        Public Sub FileClose6(ByVal ParamArray FileNumbers() As Integer)
+            FileSystem.FileClose(FileNumbers)
+        End Sub
     End Module
 
     ''' <summary>VB6 functions reached as VB6.Format, VB6.Len and VB6.StrDup (a class, so that Len and Format stay the Visual Basic ones elsewhere).</summary>

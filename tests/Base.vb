@@ -66,6 +66,30 @@ Public MustInherit Class TesteBase
         Next
     End Sub
 
+    ''' <summary>Clicks (or double-clicks) a grid cell with the mouse.</summary>
+    Protected Shared Sub Clica(ByVal grade As VBLibrary.VB6MSFlexGrid, ByVal linha As Integer, Optional ByVal duplo As Boolean = False)
+        Dim r As Rectangle = CType(GetType(VBLibrary.VB6MSFlexGrid).GetMethod("CellRect", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grade, {linha, 0}), Rectangle)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.X + 2, r.Y + r.Height \ 2, 0)
+        For Each evento As String In If(duplo, {"OnMouseDown", "OnMouseUp", "OnMouseDoubleClick"}, {"OnMouseDown", "OnMouseUp"})
+            GetType(VBLibrary.VB6MSFlexGrid).GetMethod(evento, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grade, {e})
+        Next
+    End Sub
+
+    ''' <summary>A self-signed certificate of the test's own, as a .pfx without password.</summary>
+    Protected Shared Function Certificado() As String
+        Dim pasta As String = Path.Combine(Path.GetTempPath(), "prvsoc30-cert-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(pasta)
+        Roda("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout k.pem -out c.pem -days 2 -subj /CN=Teste", pasta)
+        Roda("openssl", "pkcs12 -export -out c.pfx -inkey k.pem -in c.pem -passout pass: -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1", pasta)
+        Return Path.Combine(pasta, "c.pfx")
+    End Function
+
+    Protected Shared Sub Roda(ByVal programa As String, ByVal argumentos As String, ByVal pasta As String)
+        Using p As Process = Process.Start(New ProcessStartInfo(programa, argumentos) With {.WorkingDirectory = pasta, .UseShellExecute = False, .RedirectStandardError = True})
+            p.StandardError.ReadToEnd()
+            p.WaitForExit()
+        End Using
+    End Sub
     Public Sub Dispose() Implements IDisposable.Dispose
         If CR77LibView.FMDI IsNot Nothing Then CR77LibView.FMDI.Dispose()
         CR77LibView.FMDI = Nothing

@@ -31,15 +31,6 @@ Public Class S1070Tests
         Return f
     End Function
 
-    ''' <summary>Clicks (or double-clicks) a grid cell with the mouse.</summary>
-    Private Shared Sub Clica(ByVal grade As VBLibrary.VB6MSFlexGrid, ByVal linha As Integer, Optional ByVal duplo As Boolean = False)
-        Dim r As Rectangle = CType(GetType(VBLibrary.VB6MSFlexGrid).GetMethod("CellRect", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grade, {linha, 0}), Rectangle)
-        Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.X + 2, r.Y + r.Height \ 2, 0)
-        For Each evento As String In If(duplo, {"OnMouseDown", "OnMouseUp", "OnMouseDoubleClick"}, {"OnMouseDown", "OnMouseUp"})
-            GetType(VBLibrary.VB6MSFlexGrid).GetMethod(evento, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grade, {e})
-        Next
-    End Sub
-
     Private Function Linhas(Optional ByVal filtro As String = "1 = 1") As List(Of String)
         Dim r As New List(Of String)
         Dim rs As ADODB.Recordset = Sql("SELECT Operacao, IdentProcesso, ChaveAlteracao, Exportado FROM ESO_S1070_TAB_PROCESSO WHERE " & filtro & " ORDER BY Operacao, Exportado")
@@ -230,21 +221,5 @@ Public Class S1070Tests
         Assert.Contains(idEvento, CType(painel, f77ESOPainelComunicacaoResumo).txResumo.Text)
         Assert.Contains("ESO_S1070_TAB_PROCESSO", CType(painel, f77ESOPainelComunicacaoResumo).txResumo.Text)
         painel.Close()
-    End Sub
-
-    ''' <summary>A self-signed certificate of the test's own, as a .pfx without password.</summary>
-    Private Function Certificado() As String
-        Dim pasta As String = Path.Combine(Path.GetTempPath(), "prvsoc30-cert-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(pasta)
-        Roda("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout k.pem -out c.pem -days 2 -subj /CN=Teste", pasta)
-        Roda("openssl", "pkcs12 -export -out c.pfx -inkey k.pem -in c.pem -passout pass: -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1", pasta)
-        Return Path.Combine(pasta, "c.pfx")
-    End Function
-
-    Private Shared Sub Roda(ByVal programa As String, ByVal argumentos As String, ByVal pasta As String)
-        Using p As Process = Process.Start(New ProcessStartInfo(programa, argumentos) With {.WorkingDirectory = pasta, .UseShellExecute = False, .RedirectStandardError = True})
-            p.StandardError.ReadToEnd()
-            p.WaitForExit()
-        End Using
     End Sub
 End Class

@@ -1,0 +1,117 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' The workers' eSocial events (ESO_CAD_TRABALHADOR): S-2190, S-2200, S-2205, S-2206, S-2300 and
+''' S-2306, one row per worker and event of a generation, keyed by DataGeracao, HoraGeracao,
+''' CodEmpresa, NroFilial and chvIdentificacao ("<code>_1"). Each public field is a column.
+''' </summary>
+Friend Class o77ESOCadTrabalhador
+
+    Inherits o77EsoTabelaEvento
+
+    Public Sub New()
+        MyBase.New("ESO_CAD_TRABALHADOR", "DataGeracao", "HoraGeracao", "CodEmpresa", "NroFilial", "chvIdentificacao")
+    End Sub
+
+    Public DataGeracao As Object
+    Public HoraGeracao As String = ""
+    Public CodEmpresa As String = ""
+    Public NroFilial As Short
+    Public chvIdentificacao As String = ""
+    ' Columns of the event (same names in ESO_CAD_TRABALHADOR; nmSoc is nomeSoc, justContr is justContr1..4).
+    Public cpfTrab, nisTrab, matricula, IndExportacao, Exportado, Evento, versao, idEvento, nrRecibo As String
+    Public verProc, nrInscricao, nomeTrab, Sexo, codMunicipioNascto, ufNascto, paisNascto, paisNacionalidade As String
+    Public NomeMae, nomePai, nrCtps, serieCtps, ufCtps, nrRIC, orgaoEmissorRIC, nrRG, orgaoEmissorRG As String
+    Public nrRNE, orgaoEmissorRNE, nrOC, orgaoEmissorOC, nrCNH, ufCNH, categoriaCNH, tpLogradouroEndBR As String
+    Public descLogradouroEndBR, nrLogradouroEndBR, complementoEndBR, bairroEndBR, cepEndBR, codMunicipioEndBR As String
+    Public ufEndBR, paisResidenciaEndExt, descLogradouroEndExt, nrLogradouroEndExt, complementoEndExt As String
+    Public bairroEndExt, nomeCidadeEndExt, codPostalEndExt, casadoBrEstrang, filhosBrEstrang As String
+    Public defMotoraInfoDefic, defVisualInfoDefic, defAuditivaInfoDefic, defMentalInfoDefic, defIntelectualInfoDefic As String
+    Public reabilitacaoInfoDefic, ObservacaoInfoDefic, trabAposentado, fonePrincipalContato, foneAlternativoContato As String
+    Public emaiPrincipalContato, emaiAlternativoContato, nrRecINfPrelim, cadIni, indPrimeiroEmprego As String
+    Public cnpjSindCategProf, nrInscrAlocTemp, cpfTrabSubstituidoTemp, matricTrabSubstituidoTemp As String
+    Public CodCargo, CodFuncao, codCateg, CBOCargo, descSalVariavel, nrInscricaoLocTrab, tpLogradLocTrabDom As String
+    Public dscLogradLocTrabDom, nrLogradLocTrabDom, complementoLocTrabDom, bairroLocTrabDom, cepLocTrabDom As String
+    Public codMunicLocTrabDom, ufLocTrabDom, cpfSubstituidoDom, matricAntDom, dscTpJornadaTF As String
+    Public codJornadaSegTFix, codJornadaTerTFix, codJornadaQuaTFix, codJornadaQuiTFix, codJornadaSexTFix As String
+    Public codJornadaSabTFix, codJornadaDomTFix, codJornadaDiaVarTFix, cnpjSindTrabalhador, nrProcJudAlvJud As String
+    Public cnpjEmpregadorAnterior, matriculaEmpregadorAnterior, observacaoEmprAnterior, codCategOrigemTSVDS As String
+    Public cnpjOrigemTSVDS, matricOrigemTSVDS, categOrigemCedente, cnpjCedente, matriculaCedente As String
+    Public natEstagioTSVES, nivEstagioTSVES, areaAtuacaoTSVES, nrApoliceTSVES, cnpjInstEnsinoTSVES As String
+    Public nomeRazaoInstEnsTSVES, descLogradouroInstEnsTSVES, nrLogradouroInstEnsTSVES, bairroInstEnsTSVES As String
+    Public cepInstEnsTSVES, codMunicipioInstEnsTSVES, ufInstEnsTSVES, cnpjAgIntTSVES, nomeRazaoAgIntTSVES As String
+    Public descLogradouroAgIntTSVES, nrLogradouroAgIntTSVES, bairroAgIntTSVES, cepAgIntTSVES As String
+    Public codMunicipioAgIntTSVES, ufAgIntTSVES, cpfCoordenadorTSVES, nomeCoordenadorTSVES, nrReciboRetorno As String
+    Public nmSoc, infoCota, justContr, nrInscrTomaServ, nrProcJud, codCarreira As String
+    ' Dates: a Date, a dd/mm/yyyy text, or "" for none.
+    Public DtGeracao, DtInicioIntervGeracao, DtFinalIntervGeracao, DtAdmissao, dtAlteracao, dtNascto As Object
+    Public dtExpedicaoRIC, dtExpedicaoRG, dtExpedicaoRNE, dtExpedicaoOC, dtValidadeOC, dtExpedicaoCNH As Object
+    Public dtValidadeCNH, dtPriHab, dtChegadaEstrang, dtOpcaoFGTS, dtNomeacaoEstat, dtPosseEstat As Object
+    Public dtExercicioEstat, dtTermino, dtTransfDom, dtInicioVinculoEmprAnterior, dtAdmissaoOrigemTSVDS As Object
+    Public dtAdmissaoCedente, dtPrevistoTerminoTSVES, dtIniAfast, dtDeslig, dtIngrCarr As Object
+    Public ESTipoCategoria, ESTipoVinculo, indRetificacao, tpAmb, procEmi, tpInscricao, RacaCor As Short
+    Public EstadoCivil, grauInstrucao, classTrabEstrang, tpRegimeTrab, tpRegimePrev, tpAdmissao As Short
+    Public indAdmissao, tpRegimeJor, natAtividade, mesdataBase, optanteFGTS, hipLeg, tpInscrAlocTemp As Short
+    Public indProvimEstat, tpProvEstat, unidSalFixo, TpContrato, tpInscricaoLocTrab, tpJornadaTF As Short
+    Public infoOnusCedente, tpInscrTomaServ, tpPlanRP As Short
+    Public CodPessoa As Integer
+    Public vlrSalFixo, qtdHorasTF, vlrBolsaTSVES As Double
+
+    ''' <summary>nmSoc is the column nomeSoc, and justContr is cut into justContr1..4 of 255 characters.</summary>
+    Protected Overrides Sub sColuna(ByVal pLista As List(Of KeyValuePair(Of String, Object)), ByVal pCampo As String, ByVal pValor As Object)
+        Select Case pCampo
+            Case "nmSoc"
+                MyBase.sColuna(pLista, "nomeSoc", pValor)
+            Case "justContr"
+                For i As Integer = 1 To 4
+                    MyBase.sColuna(pLista, "justContr" & i, Mid(pValor & "", (i - 1) * 255 + 1, 255))
+                Next
+            Case Else
+                MyBase.sColuna(pLista, pCampo, pValor)
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the worker's rows of this event and environment that are not exported (Exportado
+    ''' neither S nor E), of any generation, so that a new run replaces them. The worker is the
+    ''' part of chvIdentificacao up to its "_".
+    ''' </summary>
+    Public Sub ExcluiVinc()
+
+        On Error GoTo Erro_ExcluiVinc
+
+        Dim lsPessoa As String = Strings.Left(chvIdentificacao, InStr(chvIdentificacao & "_", "_"))
+        fComando("DELETE FROM ESO_CAD_TRABALHADOR WHERE CodEmpresa = ? AND Evento = ? AND tpAmb = ? AND substr(chvIdentificacao, 1, ?) = ? AND (Exportado IS NULL OR Exportado NOT IN ('S', 'E'))", _
+            CodEmpresa, Evento, tpAmb, Len(lsPessoa), lsPessoa).Execute()
+        mRetorno = 0
+        Exit Sub
+
+Erro_ExcluiVinc:
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: ExcluiVinc", 0)
+        mRetorno = 2
+
+    End Sub
+
+    ''' <summary>
+    ''' True when an earlier S-2190 of the same CPF in the company was sent and got its receipt in
+    ''' the current environment; pNrRecibo gets the latest such receipt.
+    ''' </summary>
+    Public Function BuscaRetificacaoRegPreliminar(ByRef pNrRecibo As String, ByVal pSufixo As String) As Boolean
+
+        On Error GoTo Erro_BuscaRetificacao
+
+        Dim Rst As ADODB.Recordset = fComando("SELECT nrReciboRetorno FROM ESO_CAD_TRABALHADOR WHERE CodEmpresa = ? AND cpfTrab = ? AND Evento = 'S-2190' AND ESTipoCategoria = 0 AND ESTipoVinculo = 0" & _
+            " AND Exportado IN ('S', 'E') AND nrReciboRetorno IS NOT NULL AND nrReciboRetorno <> '' AND tpAmb = ? ORDER BY DataGeracao DESC, HoraGeracao DESC", _
+            CodEmpresa, cpfTrab, CR77LibWS_eSocial.gTipoAmbAtualeSocial).Execute()
+        If Rst.EOF Then Return False
+        pNrRecibo = Rst.Fields("nrReciboRetorno").Value
+        Return True
+
+Erro_BuscaRetificacao:
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaRetificacaoRegPreliminar", 0)
+        mRetorno = 2
+
+    End Function
+
+End Class
