@@ -4,6 +4,7 @@ Option Explicit On
 Imports ADODB
 Imports VBLibrary.VB6Methods
 Imports VBLibrary.VB6ArrayMethods
+Imports Microsoft.VisualBasic.Strings
 
 ''' <summary>
 ''' Builds the detailed eSocial risk map. Each generator reads the risk records of a period and
@@ -202,8 +203,8 @@ Module F_LEGAIS
                         '--- Totalizador
                         If .CodCargo <> "0" Then
                             vNroCargoDim = vNroCargoDim + 1
-                            ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                            vNroCar(vNroFilDim, vNroCargoDim) = .CodCargo
+                            If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                            vNroCar(vNroFilAtu, vNroCargoDim) = .CodCargo
                         Else
                             vSQL = "SELECT Distinct pffCodCargo FROM MATRICULA_EXTERNA, PESSOA_FIS_FUNC"
                             vSQL = vSQL & " WHERE mteCodEmpresa='" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
@@ -224,8 +225,8 @@ Module F_LEGAIS
                                     If IsDBNull(rsTabela.Fields("pffCodCargo").Value) = False Then
                                         If Trim(rsTabela.Fields("pffCodCargo").Value) <> "" Then
                                             vNroCargoDim = vNroCargoDim + 1
-                                            ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                                            vNroCar(vNroFilDim, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
+                                            If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                                            vNroCar(vNroFilAtu, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
                                         End If
                                     End If
                                     rsTabela.MoveNext()
@@ -236,8 +237,8 @@ Module F_LEGAIS
                         ' A single empty cargo makes the cargo loop run once per lotação and
                         ' leaves the cargo out of the ambiente code.
                         vNroCargoDim = vNroCargoDim + 1
-                        ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                        vNroCar(vNroFilDim, vNroCargoDim) = ""
+                        If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                        vNroCar(vNroFilAtu, vNroCargoDim) = ""
                     End If
                 Next
 
@@ -288,6 +289,8 @@ Module F_LEGAIS
 
                     For vNroLotLi = 1 To UBound6(vCodLotLis, 1)
                         For vNroCargoLi = 1 To UBound6(vNroCar, 2)
+                            ' A branch with fewer cargos than another leaves the rest of its row empty.
+                            If vNroCar(vNroFilAtu, vNroCargoLi) Is Nothing Then Continue For
                             '--- GPS do Risco
                             With oGRPS
                                 .CodEmpresa = HSIS.CodEmpresa
@@ -362,9 +365,8 @@ Module F_LEGAIS
                                         ' Recolhimento 1, 2, 8, 9 or 10 gives type "1" with the
                                         ' filial CGCCompleto. Recolhimento 3 gives type "4" with
                                         ' the GPS CEI, and 11 or 21 to 23 give type "3" with the
-                                        ' GPS CAEPF. Any other code assigns nothing, so TpInscr,
-                                        ' NrInscr and codLotacaoAmbiente stay as they were for the
-                                        ' previous combination.
+                                        ' GPS CAEPF. Any other code clears TpInscr, NrInscr and
+                                        ' codLotacaoAmbiente.
                                         Select Case oGRPS.ESTipoRecolhimento
                                             Case 1, 2, 8, 9, 10
                                                 .TpInscr = "1"
@@ -377,6 +379,10 @@ Module F_LEGAIS
                                             Case 11, 21 To 23
                                                 .TpInscr = "3"
                                                 .NrInscr = oGRPS.CodCAEPF
+                                                .codLotacaoAmbiente = ""
+                                            Case Else
+                                                .TpInscr = 0
+                                                .NrInscr = ""
                                                 .codLotacaoAmbiente = ""
                                         End Select
                                     Else
@@ -815,8 +821,8 @@ TrataErr:
                         '--- Totalizador
                         If .CodCargo <> "0" Then
                             vNroCargoDim = vNroCargoDim + 1
-                            ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                            vNroCar(vNroFilDim, vNroCargoDim) = .CodCargo
+                            If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                            vNroCar(vNroFilAtu, vNroCargoDim) = .CodCargo
                         Else
                             vSQL = "SELECT Distinct pffCodCargo FROM MATRICULA_EXTERNA, PESSOA_FIS_FUNC"
                             vSQL = vSQL & " WHERE mteCodEmpresa='" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
@@ -834,8 +840,8 @@ TrataErr:
                                     If IsDBNull(rsTabela.Fields("pffCodCargo").Value) = False Then
                                         If Trim(rsTabela.Fields("pffCodCargo").Value) <> "" Then
                                             vNroCargoDim = vNroCargoDim + 1
-                                            ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                                            vNroCar(vNroFilDim, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
+                                            If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                                            vNroCar(vNroFilAtu, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
                                         End If
                                     End If
                                     rsTabela.MoveNext()
@@ -844,8 +850,8 @@ TrataErr:
                         End If
                     Else
                         vNroCargoDim = vNroCargoDim + 1
-                        ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                        vNroCar(vNroFilDim, vNroCargoDim) = ""
+                        If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                        vNroCar(vNroFilAtu, vNroCargoDim) = ""
                     End If
                 Next
 
@@ -888,6 +894,8 @@ TrataErr:
 
                     For vNroLotLi = 1 To UBound6(vCodLotLis, 1)
                         For vNroCargoLi = 1 To UBound6(vNroCar, 2)
+                            ' A branch with fewer cargos than another leaves the rest of its row empty.
+                            If vNroCar(vNroFilAtu, vNroCargoLi) Is Nothing Then Continue For
                             '--- GPS do Risco
                             With oGRPS
                                 .CodEmpresa = HSIS.CodEmpresa
@@ -960,8 +968,7 @@ TrataErr:
                                     If oGRPS.Retorno = 0 Then
                                         ' Recolhimento 1, 2, 8, 9 or 10 gives type "1" with the
                                         ' filial CGCCompleto, 3 gives "4" with the CEI, and 11 or
-                                        ' 21 to 23 give "3" with the CAEPF. Other codes assign
-                                        ' nothing and keep the previous values.
+                                        ' 21 to 23 give "3" with the CAEPF. Other codes clear them.
                                         Select Case oGRPS.ESTipoRecolhimento
                                             Case 1, 2, 8, 9, 10
                                                 .TpInscr = "1"
@@ -974,6 +981,10 @@ TrataErr:
                                             Case 11, 21 To 23
                                                 .TpInscr = "3"
                                                 .NrInscr = oGRPS.CodCAEPF
+                                                .codLotacaoAmbiente = ""
+                                            Case Else
+                                                .TpInscr = 0
+                                                .NrInscr = ""
                                                 .codLotacaoAmbiente = ""
                                         End Select
                                     Else
@@ -1384,8 +1395,8 @@ TrataErr:
                     ' cargos, skipping null and blank ones.
                     If .CodCargo <> "0" Then
                         vNroCargoDim = vNroCargoDim + 1
-                        ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                        vNroCar(vNroFilDim, vNroCargoDim) = .CodCargo
+                        If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                        vNroCar(vNroFilAtu, vNroCargoDim) = .CodCargo
                     Else
                         vSQL = "SELECT Distinct pffCodCargo FROM MATRICULA_EXTERNA, PESSOA_FIS_FUNC"
                         vSQL = vSQL & " WHERE mteCodEmpresa='" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
@@ -1404,8 +1415,8 @@ TrataErr:
                                 If IsDBNull(rsTabela.Fields("pffCodCargo").Value) = False Then
                                     If Trim(rsTabela.Fields("pffCodCargo").Value) <> "" Then
                                         vNroCargoDim = vNroCargoDim + 1
-                                        ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                                        vNroCar(vNroFilDim, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
+                                        If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                                        vNroCar(vNroFilAtu, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
                                     End If
                                 End If
                                 rsTabela.MoveNext()
@@ -1456,6 +1467,8 @@ TrataErr:
 
                     For vNroLotLi = 1 To UBound6(vCodLotLis, 1)
                         For vNroCargoLi = 1 To UBound6(vNroCar, 2)
+                            ' A branch with fewer cargos than another leaves the rest of its row empty.
+                            If vNroCar(vNroFilAtu, vNroCargoLi) Is Nothing Then Continue For
                             '--- GPS do Risco
                             With oGRPS
                                 .CodEmpresa = HSIS.CodEmpresa
@@ -1690,6 +1703,7 @@ TrataErr:
                                         Do While .Retorno = 0
                                             oSauMapaRiscoEpi.CodEquipamento = .codEquipamento
                                             oSauMapaRiscoEpi.EStpEpiEpc = .tpEpiEpc
+                                            oSauMapaRiscoEpi.ESdscEpi1 = "" : oSauMapaRiscoEpi.ESdscEpi2 = "" : oSauMapaRiscoEpi.ESdscEpi3 = "" : oSauMapaRiscoEpi.ESdscEpi4 = ""
                                             If .tpEpiEpc = 1 Then
                                                 If .ESEficaciaEpiEpc = 1 Then
                                                     oSauMapaRiscoEpi.ESeficaciaEpi = "S"
@@ -1929,8 +1943,8 @@ TrataErr:
                         '--- Totalizador
                         If .CodCargo <> "0" Then
                             vNroCargoDim = vNroCargoDim + 1
-                            ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                            vNroCar(vNroFilDim, vNroCargoDim) = .CodCargo
+                            If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                            vNroCar(vNroFilAtu, vNroCargoDim) = .CodCargo
                         Else
                             vSQL = "SELECT Distinct pffCodCargo FROM MATRICULA_EXTERNA, PESSOA_FIS_FUNC"
                             vSQL = vSQL & " WHERE mteCodEmpresa='" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
@@ -1949,8 +1963,8 @@ TrataErr:
                                     If IsDBNull(rsTabela.Fields("pffCodCargo").Value) = False Then
                                         If Trim(rsTabela.Fields("pffCodCargo").Value) <> "" Then
                                             vNroCargoDim = vNroCargoDim + 1
-                                            ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                                            vNroCar(vNroFilDim, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
+                                            If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                                            vNroCar(vNroFilAtu, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
                                         End If
                                     End If
                                     rsTabela.MoveNext()
@@ -1959,8 +1973,8 @@ TrataErr:
                         End If
                     Else
                         vNroCargoDim = vNroCargoDim + 1
-                        ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                        vNroCar(vNroFilDim, vNroCargoDim) = ""
+                        If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                        vNroCar(vNroFilAtu, vNroCargoDim) = ""
                     End If
                 Next
 
@@ -2004,6 +2018,8 @@ TrataErr:
 
                     For vNroLotLi = 1 To UBound6(vCodLotLis, 1)
                         For vNroCargoLi = 1 To UBound6(vNroCar, 2)
+                            ' A branch with fewer cargos than another leaves the rest of its row empty.
+                            If vNroCar(vNroFilAtu, vNroCargoLi) Is Nothing Then Continue For
                             '--- GPS do Risco
                             With oGRPS
                                 .CodEmpresa = HSIS.CodEmpresa
@@ -2063,14 +2079,15 @@ TrataErr:
                                             .NrInscr = oFil.CGCCompleto
                                         Else
                                             ' Recolhimento 1, 8 or 9 gives the filial CGCCompleto
-                                            ' and 2 or 3 gives the GPS CEI. Any other code leaves
-                                            ' NrInscr as it was for the previous combination.
+                                            ' and 2 or 3 gives the GPS CEI. Any other code clears
+                                            ' NrInscr.
                                             Select Case oGRPS.ESTipoRecolhimento
                                                 Case 1, 8, 9
                                                     .NrInscr = oFil.CGCCompleto
                                                 Case 2, 3
                                                     .NrInscr = oGRPS.CodCEIRecolhCEI
                                                 Case Else
+                                                    .NrInscr = ""
                                             End Select
                                         End If
                                     Else
@@ -2385,8 +2402,8 @@ TrataErr:
                         '--- Totalizador
                         If .CodCargo <> "0" Then
                             vNroCargoDim = vNroCargoDim + 1
-                            ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                            vNroCar(vNroFilDim, vNroCargoDim) = .CodCargo
+                            If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                            vNroCar(vNroFilAtu, vNroCargoDim) = .CodCargo
                         Else
                             vSQL = "SELECT Distinct pffCodCargo FROM MATRICULA_EXTERNA, PESSOA_FIS_FUNC"
                             vSQL = vSQL & " WHERE mteCodEmpresa='" & Replace(HSIS.CodEmpresa, "'", "''") & "'"
@@ -2404,8 +2421,8 @@ TrataErr:
                                     If IsDBNull(rsTabela.Fields("pffCodCargo").Value) = False Then
                                         If Trim(rsTabela.Fields("pffCodCargo").Value) <> "" Then
                                             vNroCargoDim = vNroCargoDim + 1
-                                            ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                                            vNroCar(vNroFilDim, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
+                                            If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                                            vNroCar(vNroFilAtu, vNroCargoDim) = rsTabela.Fields("pffCodCargo").Value
                                         End If
                                     End If
                                     rsTabela.MoveNext()
@@ -2414,8 +2431,8 @@ TrataErr:
                         End If
                     Else
                         vNroCargoDim = vNroCargoDim + 1
-                        ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
-                        vNroCar(vNroFilDim, vNroCargoDim) = ""
+                        If vNroCargoDim > UBound(vNroCar, 2) Then ReDim Preserve vNroCar(vNroFilDim, vNroCargoDim)
+                        vNroCar(vNroFilAtu, vNroCargoDim) = ""
                     End If
                 Next
 
@@ -2458,6 +2475,8 @@ TrataErr:
 
                     For vNroLotLi = 1 To UBound6(vCodLotLis, 1)
                         For vNroCargoLi = 1 To UBound6(vNroCar, 2)
+                            ' A branch with fewer cargos than another leaves the rest of its row empty.
+                            If vNroCar(vNroFilAtu, vNroCargoLi) Is Nothing Then Continue For
                             '--- GPS do Risco
                             With oGRPS
                                 .CodEmpresa = HSIS.CodEmpresa
@@ -2541,6 +2560,7 @@ TrataErr:
                                                 Case 2, 3
                                                     .NrInscr = oGRPS.CodCEIRecolhCEI
                                                 Case Else
+                                                    .NrInscr = ""
                                             End Select
                                         End If
                                     Else

@@ -8,7 +8,7 @@ Imports System.IO
 ' The program's start: settings, database, session, and the main window with its menu.
 Partial Module PrivSoc30
 
-    ''' <summary>A screen on the main window's menu: its title, its class name and how it opens.</summary>
+    ''' <summary>A screen on the main window's menu: its title, its class name and how it opens (a routine gives no screen).</summary>
     Friend Class Tela
         Public Titulo As String
         Public Nome As String
@@ -21,10 +21,27 @@ Partial Module PrivSoc30
         New Tela With {.Titulo = "S-1070 - Tabela de Processos", .Nome = "f77ESOS1070TabProcessos", .Abre = Function() New f77ESOS1070TabProcessos},
         New Tela With {.Titulo = "S-2190 - Registro Preliminar de Admissão", .Nome = "f77ESORegPrelimS2190", .Abre = Function() New f77ESORegPrelimS2190},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
-        New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))}}
+        New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))},
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018 V2", .Nome = "CR_sGeraMapaRiscosNDE012018V2Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscosNDE012018V2Detalhado(e, i, f, t, Pergunta(PerguntaEvento, MapaRiscos)))},
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - eSocial 2.5", .Nome = "CR_sGeraMapaRiscos_eSocial_25Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscos_eSocial_25Detalhado(e, i, f, t, Pergunta(PerguntaEvento, MapaRiscos)))},
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - eSocial 3.0", .Nome = "CR_sGeraMapaRiscos_eSocial_30Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscos_eSocial_30Detalhado(e, i, f, t, Pergunta("Pessoas (códigos separados por vírgula; vazio: todas)", MapaRiscos)))},
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - Detalhado", .Nome = "CR_sGeraMapaRiscosDetalhado", .Abre = Function() GeraMapa(AddressOf F_LEGAIS.CR_sGeraMapaRiscosDetalhado)},
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018", .Nome = "CR_sGeraMapaRiscosNDE012018Detalhado", .Abre = Function() GeraMapa(AddressOf F_LEGAIS.CR_sGeraMapaRiscosNDE012018Detalhado)}}
 
     ''' <summary>Asks the user for a value (InputBox); the tests answer it themselves.</summary>
     Friend Pergunta As Func(Of String, String, String) = Function(texto, titulo) InputBox(texto, titulo)
+
+    Private Const MapaRiscos As String = "Mapa de Riscos Detalhado"
+    Private Const PerguntaEvento As String = "Evento (S-1060: só os ambientes que faltam, sem equipamentos; vazio: todos)"
+
+    ''' <summary>Runs a risk-map generator with the company of the medical exams, the period and the company type typed.</summary>
+    Private Function GeraMapa(ByVal pGerador As Action(Of String, String, String, String)) As Form
+        Dim empresa As String = Pergunta("Empresa dos exames médicos", MapaRiscos)
+        Dim inicio As String = Pergunta("Data inicial (dd/mm/aaaa)", MapaRiscos)
+        Dim fim As String = Pergunta("Data final (dd/mm/aaaa)", MapaRiscos)
+        pGerador(empresa, inicio, fim, Pergunta("Tipo de empresa (1 CNPJ, outro CPF/CAEPF)", MapaRiscos))
+        Return Nothing
+    End Function
 
     ''' <summary>The branch number typed; 0, a branch that does not exist, when it is not one.</summary>
     Private Function NumeroFilial(ByVal pTexto As String) As Short
@@ -78,6 +95,8 @@ Partial Module PrivSoc30
         oFAD = New CR77Lib.OpcoesModulo
         oEmp = New CR77Lib.Empresa
         oProgresso = New CR77Lib.Progresso
+        F_LEGAIS.oCadPes = New CRCadPes80.CRCadastroDePessoal With {.CR_BDConexao = HSIS.BDConexao, .CR_BDClasse = HSIS.BDClasse}
+        F_LEGAIS.PS_sCarregaOpcoes()
     End Sub
 
     ''' <summary>Creates the main window with one menu entry for each screen of Telas.</summary>
@@ -98,6 +117,7 @@ Partial Module PrivSoc30
 
     Private Function Mostra(ByVal t As Tela) As Form
         Dim f As Form = t.Abre()
+        If f Is Nothing Then Return Nothing
         f.MdiParent = FMDI
         f.Show()
         Return f

@@ -19,7 +19,7 @@ CREATE TABLE CAD_BENEF_PREVIDENCIA (
 
 CREATE TABLE FILIAL (
   filCodEmpresa VARCHAR(10) NOT NULL, filNroFilial SMALLINT NOT NULL, filNomeFilial VARCHAR(100), filHabilitado SMALLINT DEFAULT 0,
-  filCGCCompleto VARCHAR(14), filCPFNumero VARCHAR(11),
+  filCGCCompleto VARCHAR(14), filCPFNumero VARCHAR(11), filCAEPFNumero VARCHAR(14),
   PRIMARY KEY (filCodEmpresa, filNroFilial));
 
 CREATE TABLE PESSOA_FIS_FUNC (
@@ -255,3 +255,69 @@ CREATE TABLE ESO_CAD_TRABALHADOR_DEP (
   matricula VARCHAR(30), tpDep VARCHAR(2), nomeDep VARCHAR(60), dtNascto DATE, cpfDep VARCHAR(11), sexoDep VARCHAR(1), depIRRF VARCHAR(1),
   depSF VARCHAR(1), depRPPS VARCHAR(1), depFinsPrev VARCHAR(1), depPlan VARCHAR(1), incTrab VARCHAR(1), ChaveAlteracao VARCHAR(1),
   PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, NroDependente));
+
+-- The people's lotação, and the company's lotações (hierarchical codes).
+CREATE TABLE PESSOA_FUNC (pfuCodPessoa INTEGER PRIMARY KEY, pfuCodLotacao VARCHAR(20));
+CREATE TABLE LOTACAO (
+  lotCodEmpresa VARCHAR(10) NOT NULL, lotCodLotacao VARCHAR(20) NOT NULL, lotDenominacao VARCHAR(100), lotHabilitado SMALLINT,
+  PRIMARY KEY (lotCodEmpresa, lotCodLotacao));
+
+-- The company's GPS: how contributions are collected and the collection's registration numbers.
+CREATE TABLE GRPS (
+  CodEmpresa VARCHAR(10) NOT NULL, CodGRPS SMALLINT NOT NULL, ESTipoRecolhimento SMALLINT, CodCEIRecolhCEI VARCHAR(14), CodCAEPF VARCHAR(14),
+  CodCgcTomador VARCHAR(14), ESTipoEmpresaTomador VARCHAR(1), PRIMARY KEY (CodEmpresa, CodGRPS));
+
+-- The risk map (occupational health): risk records of the company by branch (0 all), lotação prefix and cargo ("0" all).
+CREATE TABLE SAU_MAPA_RISCO (
+  CodEmpresa VARCHAR(10) NOT NULL, NroFilial SMALLINT NOT NULL, CodLotacao VARCHAR(20) NOT NULL, CodCargo VARCHAR(20) NOT NULL,
+  CodGrupoRisco VARCHAR(10) NOT NULL, CodRisco VARCHAR(10) NOT NULL, DataRegistro DATE NOT NULL, codAgente VARCHAR(20),
+  GerCodGpsVinculada VARCHAR(10), GerLocalAmbiente SMALLINT, PrestServTercTpInscr VARCHAR(1), PrestServTercNrInscr VARCHAR(14),
+  GerNomeAmbiente VARCHAR(100), GerDescrAmbiente1 VARCHAR(255), GerDescrAmbiente2 VARCHAR(255), GerDescrAmbiente3 VARCHAR(255),
+  GerDescrAmbiente4 VARCHAR(255), GerDescrAmbiente5 VARCHAR(255), GerDescrAmbiente6 VARCHAR(255), GerDescrAmbiente7 VARCHAR(255),
+  GerDescrAmbiente8 VARCHAR(255), GerDescrAmbiente9 VARCHAR(255), GerDescrAmbiente10 VARCHAR(255), GerDescrAmbiente11 VARCHAR(255),
+  GerDescrAmbiente12 VARCHAR(255), GerDescrAmbiente13 VARCHAR(255), GerDescrAmbiente14 VARCHAR(255), GerDescrAmbiente15 VARCHAR(255),
+  GerDescrAmbiente16 VARCHAR(255), GerDescrAmbiente17 VARCHAR(255), GerDescrAmbiente18 VARCHAR(255), GerDescrAmbiente19 VARCHAR(255),
+  GerDescrAmbiente20 VARCHAR(255), GerDescrAmbiente21 VARCHAR(255), GerDescrAmbiente22 VARCHAR(255), GerDescrAmbiente23 VARCHAR(255),
+  GerDescrAmbiente24 VARCHAR(255), GerDescricaoRisco VARCHAR(255), GerDescricaoRisco1 VARCHAR(255), GerDescricaoRisco2 VARCHAR(255),
+  GerDescricaoRisco3 VARCHAR(255), GerEpiNaoUsado SMALLINT, GerProtecaoEpiEpc SMALLINT, GerIntensConcentracao VARCHAR(20),
+  GerTecnicaUtilizada VARCHAR(255), GerLimiteTolerancia VARCHAR(20), HierarquiaMedProtColetiva SMALLINT, Insalubridade SMALLINT,
+  Periculosidade SMALLINT, AposEspecial SMALLINT, GerDataEliminacaoRisco DATE,
+  PRIMARY KEY (CodEmpresa, NroFilial, CodLotacao, CodCargo, CodGrupoRisco, CodRisco, DataRegistro));
+
+-- The EPI/EPC equipment of a risk map record.
+CREATE TABLE SAU_MP_RS_EQP (
+  CodEmpresa VARCHAR(10) NOT NULL, NroFilial SMALLINT NOT NULL, CodLotacao VARCHAR(20) NOT NULL, CodCargo VARCHAR(20) NOT NULL,
+  CodGrupoRisco VARCHAR(10) NOT NULL, CodRisco VARCHAR(10) NOT NULL, DataRegistro DATE NOT NULL, codEquipamento VARCHAR(20) NOT NULL,
+  tpEpiEpc SMALLINT, ESEficaciaEpiEpc SMALLINT, NroCaEpi VARCHAR(20), Denominacao VARCHAR(255), DescrEquipamento1 VARCHAR(255),
+  DescrEquipamento2 VARCHAR(255), DescrEquipamento3 VARCHAR(255), DescrEquipamento4 VARCHAR(255), ESReqEPIMedProtecao VARCHAR(1),
+  ESReqEPICodFuncionamento VARCHAR(1), ESReqEPIPrazoValidade VARCHAR(1), ESReqEPIPeriodoTroca VARCHAR(1), ESReqEPIHigienizacao VARCHAR(1),
+  ESReqEPIManutencao VARCHAR(1), ESReqEPIUsoIninterrupto VARCHAR(1),
+  PRIMARY KEY (CodEmpresa, NroFilial, CodLotacao, CodCargo, CodGrupoRisco, CodRisco, DataRegistro, codEquipamento));
+
+-- The eSocial work environments by risk that the risk-map generators write (code 000F + lotação [+ _cargo]).
+CREATE TABLE ESO_SAU_LOT_CRG_RISCO (
+  CodEmpresa VARCHAR(10) NOT NULL, NroFilial SMALLINT NOT NULL, CodLotacao VARCHAR(20) NOT NULL, CodCargo VARCHAR(20) NOT NULL,
+  CodAmbiente VARCHAR(50) NOT NULL, CodGrupoRisco VARCHAR(10) NOT NULL, CodRisco VARCHAR(10) NOT NULL, DataRegistro DATE NOT NULL,
+  NomeAmbiente VARCHAR(100), DescrAmbiente0 VARCHAR(255), DescrAmbiente1 VARCHAR(255), DescrAmbiente2 VARCHAR(255), DescrAmbiente3 VARCHAR(255),
+  DescrAmbiente4 VARCHAR(255), DescrAmbiente5 VARCHAR(255), DescrAmbiente6 VARCHAR(255), DescrAmbiente7 VARCHAR(255), DescrAmbiente8 VARCHAR(255),
+  DescrAmbiente9 VARCHAR(255), DescrAmbiente10 VARCHAR(255), DescrAmbiente11 VARCHAR(255), DescrAmbiente12 VARCHAR(255),
+  DescrAmbiente13 VARCHAR(255), DescrAmbiente14 VARCHAR(255), DescrAmbiente15 VARCHAR(255), DescrAmbiente16 VARCHAR(255),
+  DescrAmbiente17 VARCHAR(255), DescrAmbiente18 VARCHAR(255), DescrAmbiente19 VARCHAR(255), DescrAmbiente20 VARCHAR(255),
+  DescrAmbiente21 VARCHAR(255), DescrAmbiente22 VARCHAR(255), DescrAmbiente23 VARCHAR(255), dscFatRisc1 VARCHAR(255),
+  dscFatRisc2 VARCHAR(255), dscFatRisc3 VARCHAR(255), dscFatRisc4 VARCHAR(255), LocalAmbiente SMALLINT, TpInscr SMALLINT,
+  NrInscr VARCHAR(14), codLotacaoAmbiente VARCHAR(20), CodFtRiscoAmb VARCHAR(20), UtilizaEPC SMALLINT, eficaciaEpc VARCHAR(1),
+  IntConc VARCHAR(20), tecMedicao VARCHAR(255), IntConcVlrDbl DOUBLE, GerLimiteTolerancia VARCHAR(20), UtilizaEPI SMALLINT,
+  HierarquiaMedProtColetiva VARCHAR(1), Insalubridade VARCHAR(1), Periculosidade VARCHAR(1), AposentEsp VARCHAR(1),
+  CodFtRiscoInsPer VARCHAR(1), CodFtRiscoApEsp VARCHAR(1), DataEliminacaoRisco DATE, CodEmpresaOrig VARCHAR(10),
+  NroFilialOrig SMALLINT, codLotacaoOrig VARCHAR(20), CodCargoOrig VARCHAR(20), CodGrupoRiscoOrig VARCHAR(10), CodRiscoOrig VARCHAR(10),
+  DataRegistroOrig DATE,
+  PRIMARY KEY (CodEmpresa, NroFilial, CodLotacao, CodCargo, CodAmbiente, CodGrupoRisco, CodRisco, DataRegistro));
+
+-- The EPI/EPC equipment of an eSocial work environment's risk.
+CREATE TABLE ESO_SAU_LOT_CRG_RS_EPI (
+  CodEmpresa VARCHAR(10) NOT NULL, CodAmbiente VARCHAR(50) NOT NULL, CodGrupoRisco VARCHAR(10) NOT NULL, CodRisco VARCHAR(10) NOT NULL,
+  CodEquipamento VARCHAR(20) NOT NULL, CodAgente VARCHAR(20), EStpEpiEpc SMALLINT, ESeficaciaEpi VARCHAR(1), ESeficaciaEpc VARCHAR(1),
+  NroCA VARCHAR(20), ESdscEpc VARCHAR(255), ESdscEpi1 VARCHAR(255), ESdscEpi2 VARCHAR(255), ESdscEpi3 VARCHAR(255), ESdscEpi4 VARCHAR(255),
+  ESReqEPIMedProtecao VARCHAR(1), ESReqEPICodFuncionamento VARCHAR(1), ESReqEPIPrazoValidade VARCHAR(1), ESReqEPIPeriodoTroca VARCHAR(1),
+  ESReqEPIHigienizacao VARCHAR(1), ESReqEPIManutencao VARCHAR(1), ESReqEPIUsoIninterrupto VARCHAR(1),
+  PRIMARY KEY (CodEmpresa, CodAmbiente, CodGrupoRisco, CodRisco, CodEquipamento));

@@ -18,6 +18,7 @@ Friend Class o76Filial
     Public NroFilial As Short
     Public CGCCompleto As String = ""
     Public CPFNumero As String = ""
+    Public CAEPFNumero As String = ""
 
     Public WriteOnly Property BDConexao() As ADODB.Connection
         Set(ByVal Value As ADODB.Connection)
@@ -92,6 +93,7 @@ Erro_Renamed:
         NroFilial = mDset.Fields("filNroFilial").Value
         CGCCompleto = If(IsDBNull(mDset.Fields("filCGCCompleto").Value), "", mDset.Fields("filCGCCompleto").Value)
         CPFNumero = If(IsDBNull(mDset.Fields("filCPFNumero").Value), "", mDset.Fields("filCPFNumero").Value)
+        CAEPFNumero = If(IsDBNull(mDset.Fields("filCAEPFNumero").Value), "", mDset.Fields("filCAEPFNumero").Value)
         mRetorno = 0
     End Sub
 

@@ -7,7 +7,7 @@ Option Explicit On
 ''' properties hold the dependant's previous version (MontaSetAnt).
 ''' </summary>
 Friend Class o77ESOCadTrabDEP
-    Inherits o77EsoTabelaEvento
+    Inherits oTabelaBD
 
     Public DataGeracao, dtNascto As Object
     Public HoraGeracao, CodEmpresa, chvIdentificacao, cpfTrab, nisTrab, matricula, tpDep, nomeDep, cpfDep As String

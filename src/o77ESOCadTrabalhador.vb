@@ -8,7 +8,7 @@ Option Explicit On
 ''' </summary>
 Friend Class o77ESOCadTrabalhador
 
-    Inherits o77EsoTabelaEvento
+    Inherits oTabelaBD
 
     Public Sub New()
         MyBase.New("ESO_CAD_TRABALHADOR", "DataGeracao", "HoraGeracao", "CodEmpresa", "NroFilial", "chvIdentificacao")

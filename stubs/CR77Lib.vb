@@ -46,6 +46,13 @@ Namespace CR77Lib
             End Get
         End Property
 
+        ''' <summary>The company whose lotações (LOTACAO) the screens use: the session's.</summary>
+        Public ReadOnly Property P_EmpLotac As String
+            Get
+                Return HSIS.CodEmpresa
+            End Get
+        End Property
+
         ''' <summary>How eSocial registration numbers are made: global eSocial parameter 1 (1 generated, other typed).</summary>
         Public ReadOnly Property I_TpMatrESocial As Short
             Get
@@ -288,6 +295,36 @@ Namespace CR77Lib
                 rs.MoveNext()
             Loop
         End Sub
+
+        ''' <summary>The person's cargo (PESSOA_FIS_FUNC).</summary>
+        Public Function CR_f76GetCodCargoPessoa(ByVal pCodPessoa As Integer) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT pffCodCargo FROM PESSOA_FIS_FUNC WHERE pffCodPessoa = ?", pCodPessoa)
+            Return If(rs.EOF, "", rs("pffCodCargo").Value & "")
+        End Function
+
+        ''' <summary>The person's branch in the session's company (MATRICULA_EXTERNA).</summary>
+        Public Function CR_fGetFilialPessoa(ByVal pCodPessoa As Integer) As Short
+            Dim rs As ADODB.Recordset = Consulta("SELECT mteNroFilial FROM MATRICULA_EXTERNA WHERE mteCodPessoa = ? AND mteCodEmpresa = ?", pCodPessoa, HSIS.CodEmpresa)
+            Return If(rs.EOF, 0S, CShort(rs("mteNroFilial").Value))
+        End Function
+
+        ''' <summary>The person's lotação (PESSOA_FUNC).</summary>
+        Public Function CR_fGetCodLotPessoa(ByVal pCodPessoa As Integer) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT pfuCodLotacao FROM PESSOA_FUNC WHERE pfuCodPessoa = ?", pCodPessoa)
+            Return If(rs.EOF, "", rs("pfuCodLotacao").Value & "")
+        End Function
+
+        ''' <summary>1 when an active collaborator of the company works in the branch, lotação and cargo; 0 otherwise.</summary>
+        Public Function CR_f77SeExisteColabEmpFilLotCargo(ByVal pCodEmpresa As String, ByVal pNroFilial As Short, ByVal pCodLotacao As String, ByVal pCodCargo As String, ByVal pDataInicial As Object, ByVal pDataFinal As Object) As Integer
+            Return If(CInt(Consulta("SELECT count(*) AS n FROM MATRICULA_EXTERNA, PESSOA_FIS_FUNC, PESSOA_FUNC WHERE mteCodEmpresa = ? AND mteNroFilial = ? AND pfuCodLotacao = ? AND pffCodCargo = ?" &
+                " AND mteCodPessoa = pffCodPessoa AND mteCodPessoa = pfuCodPessoa AND mteCandidato = 0 AND mteUltSituacao <> '3'", pCodEmpresa, pNroFilial, pCodLotacao, pCodCargo)("n").Value) > 0, 1, 0)
+        End Function
+
+        ''' <summary>The lotação's name in LOTACAO; "" when absent.</summary>
+        Public Function CR_f77GetNomeLotacao(ByVal pCodEmpresa As String, ByVal pCodLotacao As String) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT lotDenominacao FROM LOTACAO WHERE lotCodEmpresa = ? AND lotCodLotacao = ?", pCodEmpresa, pCodLotacao)
+            Return If(rs.EOF, "", rs("lotDenominacao").Value & "")
+        End Function
 
         ''' <summary>The job's title in CES_CARGO; "" when absent.</summary>
         Public Function CR_f76GetNomeCargo(ByVal pCodEmpresa As String, ByVal pCodCargo As String) As String

@@ -755,6 +755,10 @@ Namespace VBLibrary
             Return ""
         End Function
 
+        Public Function Split6(ByVal Expression As String, Optional ByVal Delimiter As String = " ", Optional ByVal Limit As Integer = -1, Optional ByVal Compare As CompareMethod = CompareMethod.Binary) As String()
+            Return Strings.Split(Expression, Delimiter, Limit, Compare)
+        End Function
+
         ''' <summary>The seconds since midnight.</summary>
         Public Function Timer6() As Double
             Return DateAndTime.Timer

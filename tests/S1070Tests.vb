@@ -12,7 +12,7 @@ Public Class S1070Tests
     Private ReadOnly Hoje As String = Format(Today, "yyyyMM")
 
     Public Sub New()
-        Sql("INSERT INTO EMPRESA VALUES ('1', 'Empresa Teste', '1'); INSERT INTO FILIAL VALUES ('1', 1, 'Matriz', 0, '12345678000195', '')")
+        Sql("INSERT INTO EMPRESA VALUES ('1', 'Empresa Teste', '1'); INSERT INTO FILIAL VALUES ('1', 1, 'Matriz', 0, '12345678000195', '', '')")
         Sql("INSERT INTO ESO_PARAMETRO_EMPRESA VALUES ('1', 1, '1'), ('1', 4, '" & PastaXml & "')")
         Sql("INSERT INTO ESO_PARAMETRO_FILIAL VALUES ('1', 1, 1, '2024-01'), ('1', 1, 20, '2062'), ('1', 1, 630, '2')")
         Sql("INSERT INTO ESO_CTR_GER_EVENTO (CodEmpresa, Evento, Gerado, nrReciboRetorno) VALUES ('1', 'S-1000', 1, '1.1.0000000000000000001')")

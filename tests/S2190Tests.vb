@@ -10,7 +10,7 @@ Public Class S2190Tests
     Private ReadOnly Mes As String = Format(Today, "MM/yyyy")
 
     Public Sub New()
-        Sql("INSERT INTO EMPRESA VALUES ('1', 'Empresa Teste', '1'); INSERT INTO FILIAL VALUES ('1', 1, 'Matriz', 0, '12345678000195', '')")
+        Sql("INSERT INTO EMPRESA VALUES ('1', 'Empresa Teste', '1'); INSERT INTO FILIAL VALUES ('1', 1, 'Matriz', 0, '12345678000195', '', '')")
         Sql("INSERT INTO ESO_PARAMETRO_EMPRESA VALUES ('1', 1, '1'), ('1', 4, '" & PastaXml & "')")
         Sql("INSERT INTO ESO_PARAMETRO_FILIAL VALUES ('1', 1, 1, '2024-01'), ('1', 1, 20, '2062'), ('1', 1, 630, '2')")
         Sql("INSERT INTO ESO_PARAMETRO_GLOBAL VALUES (1, '1')")

@@ -4,16 +4,19 @@ Option Explicit On
 Imports System.Reflection
 
 ''' <summary>
-''' What the eSocial event tables' classes share: the connection, BuscaChave on the full key and
-''' Salva of every column. Each public field of the derived class is the column of the same
-''' name; date fields are Object (a Date, a dd/mm/yyyy text, or "" for none). Retorno: 0 done,
-''' 1 not found, 2 error.
+''' What the table classes share: the connection (BDConexao/BDClasse, or BD/TipoBanco), reading
+''' rows into the fields (LeProximo), BuscaChave on the full key and Salva of every column. Each
+''' public field of the derived class is the column of the same name; date fields are Object (a
+''' Date, a dd/mm/yyyy text, or "" for none). Retorno: 0 done or a row loaded, 1 not found or no
+''' more rows, 2 error.
 ''' </summary>
-Friend MustInherit Class o77EsoTabelaEvento
+Friend MustInherit Class oTabelaBD
 
     Protected mCnx As ADODB.Connection
     Protected mTipoBanco As Short = -1
     Protected mRetorno As Short
+    Protected mDset As ADODB.Recordset
+    Protected mTotalSet As Boolean
     Private mBuscaChave As Boolean
     Private mChaveExiste As Boolean
     Private ReadOnly mTabela As String
@@ -33,6 +36,25 @@ Friend MustInherit Class o77EsoTabelaEvento
     Public WriteOnly Property BDClasse() As Short
         Set(ByVal Value As Short)
             mTipoBanco = Value
+        End Set
+    End Property
+
+    Public WriteOnly Property BD() As ADODB.Connection
+        Set(ByVal Value As ADODB.Connection)
+            mCnx = Value
+        End Set
+    End Property
+
+    Public WriteOnly Property TipoBanco() As Short
+        Set(ByVal Value As Short)
+            mTipoBanco = Value
+        End Set
+    End Property
+
+    ''' <summary>True: every row of the partial key; False: the row of the full key.</summary>
+    Public WriteOnly Property TotalSet() As Boolean
+        Set(ByVal Value As Boolean)
+            mTotalSet = Value
         End Set
     End Property
 
@@ -59,6 +81,54 @@ Friend MustInherit Class o77EsoTabelaEvento
         If f.FieldType Is GetType(Object) Then Return If(IsDate(v), CDate(v), Nothing)
         Return v
     End Function
+
+    ''' <summary>Runs a query and loads its first row into the fields; Retorno 1 when it has none.</summary>
+    Protected Sub sMontaSet(ByVal pSql As String, ByVal ParamArray pValores() As Object)
+
+        On Error GoTo Erro_MontaSet
+
+        mDset = fComando(pSql, pValores).Execute()
+        sMoveDados()
+        Exit Sub
+
+Erro_MontaSet:
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: MontaSet", 0)
+        mRetorno = 2
+
+    End Sub
+
+    '------------------------------------------------------------------------------------
+    'LeProximo: Lê o próximo registro do conjunto
+    '------------------------------------------------------------------------------------
+    Public Sub LeProximo()
+        If mDset Is Nothing OrElse mDset.EOF Then
+            mRetorno = 1
+            Exit Sub
+        End If
+        mDset.MoveNext()
+        sMoveDados()
+    End Sub
+
+    ''' <summary>The current row into the fields of the same name: NULL gives "", 0 or "" (dates).</summary>
+    Private Sub sMoveDados()
+        If mDset.EOF Then
+            mRetorno = 1
+            Exit Sub
+        End If
+        For i As Integer = 0 To mDset.Fields.Count - 1
+            Dim f As FieldInfo = Me.GetType().GetField(mDset.Fields(i).Name, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+            If f Is Nothing Then Continue For
+            Dim v As Object = mDset.Fields(i).Value
+            If IsDBNull(v) Then
+                f.SetValue(Me, If(f.FieldType Is GetType(String) OrElse f.FieldType Is GetType(Object), CObj(""), Activator.CreateInstance(f.FieldType)))
+            ElseIf f.FieldType Is GetType(Object) Then
+                f.SetValue(Me, v)
+            Else
+                f.SetValue(Me, Convert.ChangeType(v, f.FieldType))
+            End If
+        Next
+        mRetorno = 0
+    End Sub
 
     ''' <summary>The full key's condition and its values.</summary>
     Protected Function fChave(ByVal pValores As List(Of Object)) As String
