@@ -246,6 +246,22 @@ CREATE TABLE ESO_CAD_TRABALHADOR (
   tpProvEstat SMALLINT, unidSalFixo SMALLINT, TpContrato SMALLINT, tpInscricaoLocTrab SMALLINT,
   tpJornadaTF SMALLINT, infoOnusCedente SMALLINT, tpInscrTomaServ SMALLINT, tpPlanRP SMALLINT,
   CodPessoa INTEGER, vlrSalFixo DOUBLE, qtdHorasTF DOUBLE, vlrBolsaTSVES DOUBLE,
+  CBOFuncao VARCHAR(255), ChaveAlteracao VARCHAR(255), CodMotAfast VARCHAR(255), acumCargo VARCHAR(255),
+  clauAsseg VARCHAR(255), codTreiCap1 VARCHAR(255), codTreiCap2 VARCHAR(255), cpfAntMD VARCHAR(255),
+  descCompLocTrab VARCHAR(255), descSalVariavel1 VARCHAR(255), descSalVariavel2 VARCHAR(255),
+  descSalVariavel3 VARCHAR(255), dscJorn1 VARCHAR(255), dscJorn2 VARCHAR(255), dscJorn3 VARCHAR(255),
+  dscJorn4 VARCHAR(255), horNoturno VARCHAR(255), indAbonoPerm VARCHAR(255), indParcRemun VARCHAR(255),
+  indRemunCargo VARCHAR(255), indTetoRGPS VARCHAR(255), matricAntMD VARCHAR(255), nmCargo VARCHAR(255),
+  nmFuncao VARCHAR(255), nrInscrAprend VARCHAR(255), objDet VARCHAR(255), observacaoMD VARCHAR(255),
+  tmpParc VARCHAR(255), obsContrTrab0 VARCHAR(255), obsContrTrab1 VARCHAR(255), obsContrTrab2 VARCHAR(255),
+  obsContrTrab3 VARCHAR(255), obsContrTrab4 VARCHAR(255), obsContrTrab5 VARCHAR(255),
+  obsContrTrab6 VARCHAR(255), obsContrTrab7 VARCHAR(255), obsContrTrab8 VARCHAR(255),
+  obsContrTrab9 VARCHAR(255), obsContrTrab10 VARCHAR(255), obsContrTrab11 VARCHAR(255),
+  obsContrTrab12 VARCHAR(255), obsContrTrab13 VARCHAR(255), obsContrTrab14 VARCHAR(255),
+  obsContrTrab15 VARCHAR(255), obsContrTrab16 VARCHAR(255), obsContrTrab17 VARCHAR(255),
+  obsContrTrab18 VARCHAR(255), obsContrTrab19 VARCHAR(255), obsContrTrab20 VARCHAR(255), dtAltCPFMD DATE,
+  dtIngSvPub DATE, dtIngrCargo DATE, dtIniAbono DATE, dtIniCessao DATE, dtIniParc DATE, tmpResid SMALLINT,
+  tpInscAnt SMALLINT, tpInscOrigemTSVDS SMALLINT, tpInscrAprend SMALLINT,
   PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao));
 
 -- The dependants sent with a worker's event.
@@ -321,3 +337,39 @@ CREATE TABLE ESO_SAU_LOT_CRG_RS_EPI (
   ESReqEPIMedProtecao VARCHAR(1), ESReqEPICodFuncionamento VARCHAR(1), ESReqEPIPrazoValidade VARCHAR(1), ESReqEPIPeriodoTroca VARCHAR(1),
   ESReqEPIHigienizacao VARCHAR(1), ESReqEPIManutencao VARCHAR(1), ESReqEPIUsoIninterrupto VARCHAR(1),
   PRIMARY KEY (CodEmpresa, CodAmbiente, CodGrupoRisco, CodRisco, CodEquipamento));
+
+-- Work schedules and their days (DiaVariavel 0 the week days, 1 the variable days; hours as HHMM).
+CREATE TABLE HORARIO (
+  CodEmpresa VARCHAR(10) NOT NULL, CodHorario VARCHAR(10) NOT NULL, CodGrupo VARCHAR(10), Descricao VARCHAR(100), TipoJornada VARCHAR(1),
+  ESTipoJornada SMALLINT, ESHorNoturno SMALLINT, ESHorDiaVariavel SMALLINT, ESperHorFlexivel SMALLINT, PRIMARY KEY (CodEmpresa, CodHorario));
+CREATE TABLE HORARIO_DIA (
+  CodEmpresa VARCHAR(10) NOT NULL, CodHorario VARCHAR(10) NOT NULL, DiaVariavel SMALLINT NOT NULL, DiaSemana SMALLINT NOT NULL,
+  HoraInicioTurno1 VARCHAR(4), HoraFimTurno1 VARCHAR(4), HoraInicioTurno2 VARCHAR(4), HoraFimTurno2 VARCHAR(4), ESdurJornada SMALLINT,
+  ESTipoIntervalo0 SMALLINT, ESTipoIntervalo1 SMALLINT, ESTipoIntervalo2 SMALLINT, ESTipoIntervalo3 SMALLINT, ESTipoIntervalo4 SMALLINT,
+  ESTipoIntervalo5 SMALLINT, ESTipoIntervalo6 SMALLINT, ESTipoIntervalo7 SMALLINT, ESTipoIntervalo8 SMALLINT,
+  ESTpIntervFx1Ini VARCHAR(4), ESTpIntervFx1Fim VARCHAR(4), ESTpIntervFx2Ini VARCHAR(4), ESTpIntervFx2Fim VARCHAR(4),
+  ESTpIntervFx3Ini VARCHAR(4), ESTpIntervFx3Fim VARCHAR(4), ESTpIntervFx4Ini VARCHAR(4), ESTpIntervFx4Fim VARCHAR(4),
+  ESTpIntervFx5Ini VARCHAR(4), ESTpIntervFx5Fim VARCHAR(4), ESTpIntervFx6Ini VARCHAR(4), ESTpIntervFx6Fim VARCHAR(4),
+  ESTpIntervFx7Ini VARCHAR(4), ESTpIntervFx7Fim VARCHAR(4), ESTpIntervFx8Ini VARCHAR(4), ESTpIntervFx8Fim VARCHAR(4),
+  ESdurInterv1 SMALLINT, ESdurInterv2 SMALLINT, ESdurInterv3 SMALLINT, ESdurInterv4 SMALLINT, ESdurInterv5 SMALLINT,
+  ESdurInterv6 SMALLINT, ESdurInterv7 SMALLINT, ESdurInterv8 SMALLINT, PRIMARY KEY (CodEmpresa, CodHorario, DiaVariavel, DiaSemana));
+
+-- A person's dependants.
+CREATE TABLE DEPENDENTE (
+  CodPessoa INTEGER NOT NULL, NroDepend SMALLINT NOT NULL, ESTpDepESocial VARCHAR(2), NomeDepend VARCHAR(60), DataNascDep DATE,
+  CPFNumeroDigito VARCHAR(11), SexoDepend VARCHAR(1), ValidoIRRF SMALLINT, IdadeLimiteIRRF SMALLINT, ValidoSalFam SMALLINT,
+  IdadeLimiteSF SMALLINT, ESIncapFisicaMental SMALLINT, PRIMARY KEY (CodPessoa, NroDepend));
+
+-- Internships: teaching institutions and integration agents.
+CREATE TABLE ESO_INST_ENSINO (
+  CodInstEnsino VARCHAR(10) PRIMARY KEY, CNPJInstEnsino VARCHAR(14), NomeInstEnsino VARCHAR(100), DescLogradouroInst VARCHAR(100),
+  NrLogradouroInst VARCHAR(10), BairroInst VARCHAR(60), CEPInst VARCHAR(8), CodMunicipioInst VARCHAR(7), UFInst VARCHAR(2));
+CREATE TABLE ESO_AG_INTEGRACAO (CodAgenteIntegr VARCHAR(10) PRIMARY KEY, CNPJAgenteIntegr VARCHAR(14));
+
+-- S-3000 exclusions of sent events.
+CREATE TABLE ESO_EXCL_EVENTOS (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(8) NOT NULL, CodEmpresa VARCHAR(10) NOT NULL, NroFilial SMALLINT NOT NULL,
+  Evento VARCHAR(10) NOT NULL, nrReciboEvento VARCHAR(40) NOT NULL, IndExportacao VARCHAR(1), Exportado VARCHAR(1), versao VARCHAR(10),
+  tpAmb SMALLINT, procEmi SMALLINT, verProc VARCHAR(20), tpInscricao SMALLINT, nrInscricao VARCHAR(14), cpfTrab VARCHAR(11),
+  nisTrab VARCHAR(11), indApuracao SMALLINT, perApuracao VARCHAR(7), idEvento VARCHAR(40), nrReciboRetorno VARCHAR(40),
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, Evento, nrReciboEvento));

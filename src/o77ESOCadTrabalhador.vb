@@ -10,6 +10,101 @@ Friend Class o77ESOCadTrabalhador
 
     Inherits oTabelaBD
 
+    Public CBOFuncao, ChaveAlteracao, CodMotAfast, acumCargo, clauAsseg, codTreiCap1, codTreiCap2, cpfAntMD, descCompLocTrab As String
+    Public descSalVariavel1, descSalVariavel2, descSalVariavel3, dscJorn1, dscJorn2, dscJorn3, dscJorn4, horNoturno, indAbonoPerm As String
+    Public indParcRemun, indRemunCargo, indTetoRGPS, matricAntMD, nmCargo, nmFuncao, nrInscrAprend, objDet, observacaoMD, tmpParc As String
+    Public obsContrTrab0, obsContrTrab1, obsContrTrab2, obsContrTrab3, obsContrTrab4, obsContrTrab5, obsContrTrab6, obsContrTrab7 As String
+    Public obsContrTrab8, obsContrTrab9, obsContrTrab10, obsContrTrab11, obsContrTrab12, obsContrTrab13, obsContrTrab14 As String
+    Public obsContrTrab15, obsContrTrab16, obsContrTrab17, obsContrTrab18, obsContrTrab19, obsContrTrab20 As String
+    Public dtAltCPFMD, dtIngSvPub, dtIngrCargo, dtIniAbono, dtIniCessao, dtIniParc As Object
+    Public tmpResid, tpInscAnt, tpInscOrigemTSVDS, tpInscrAprend As Short
+
+
+    Private mEvento As String = ""
+    Private mCadIni As String = ""
+
+    ''' <summary>The event MontaSet reads: 1 and 2 S-2200 (initial load, admissions), 3 and 8 S-2300 (starts, initial load), 4 S-2190, 5 S-2205, 6 S-2206, 7 S-2306.</summary>
+    Public WriteOnly Property TipoEvento() As Short
+        Set(ByVal Value As Short)
+            mEvento = Choose(Value, "S-2200", "S-2200", "S-2300", "S-2190", "S-2205", "S-2206", "S-2306", "S-2300")
+            mCadIni = Choose(Value, "S", "N", "N", "", "", "", "", "S")
+        End Set
+    End Property
+
+    '------------------------------------------------------------------------------------
+    'MontaSet: os eventos da geração (TotalSet, por nome) ou o do trabalhador (chvIdentificacao)
+    '------------------------------------------------------------------------------------
+    Public Sub MontaSet()
+        Dim lsSql As String = "SELECT * FROM ESO_CAD_TRABALHADOR WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND NroFilial = ? AND Evento = ?"
+        Dim valores As New List(Of Object) From {CDate(DataGeracao), HoraGeracao, CodEmpresa, NroFilial, mEvento}
+        If mCadIni <> "" Then
+            lsSql = lsSql & " AND cadIni = ?"
+            valores.Add(mCadIni)
+        End If
+        If Not mTotalSet Then
+            lsSql = lsSql & " AND chvIdentificacao = ?"
+            valores.Add(chvIdentificacao)
+        End If
+        If idEvento & "" <> "" Then
+            lsSql = lsSql & " AND idEvento = ?"
+            valores.Add(idEvento)
+        End If
+        sMontaSet(lsSql & " ORDER BY nomeTrab", valores.ToArray())
+    End Sub
+
+    ''' <summary>Whether the full key exists, before an alteration; the loaded values stay.</summary>
+    Public Function BuscaChaveInteira() As Boolean
+        Return BuscaChave()
+    End Function
+
+    ''' <summary>
+    ''' True when an earlier event of the worker (chvIdentificacao up to "_" and pSufixo) was sent
+    ''' and got its receipt in the current environment; pNrRecibo gets that receipt and DtGeracao
+    ''' that event's reference date.
+    ''' </summary>
+    Public Function BuscaRetificacao(ByRef pNrRecibo As String, ByVal pSufixo As String) As Boolean
+
+        On Error GoTo Erro_BuscaRetificacao
+
+        Dim lsChave As String = If(pSufixo <> "", Strings.Left(chvIdentificacao, InStr(chvIdentificacao & "_", "_") - 1) & pSufixo, chvIdentificacao)
+        Dim Rst As ADODB.Recordset = fComando("SELECT nrReciboRetorno, DtGeracao FROM ESO_CAD_TRABALHADOR WHERE CodEmpresa = ? AND chvIdentificacao = ? AND Evento = ?" & _
+            " AND Exportado IN ('S', 'E') AND nrReciboRetorno IS NOT NULL AND nrReciboRetorno <> '' AND tpAmb = ? ORDER BY DataGeracao DESC, HoraGeracao DESC", _
+            CodEmpresa, lsChave, Evento, CR77LibWS_eSocial.gTipoAmbAtualeSocial).Execute()
+        If Rst.EOF Then Return False
+        pNrRecibo = Rst.Fields("nrReciboRetorno").Value
+        DtGeracao = If(IsDBNull(Rst.Fields("DtGeracao").Value), "", Rst.Fields("DtGeracao").Value)
+        Return True
+
+Erro_BuscaRetificacao:
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: BuscaRetificacao", 0)
+        mRetorno = 2
+
+    End Function
+
+    '------------------------------------------------------------------------------------
+    'Exclui: sem filial e chave, toda a geração (com os dependentes); senão o trabalhador
+    '------------------------------------------------------------------------------------
+    Public Sub Exclui()
+
+        On Error GoTo Erro_Exclui
+
+        Dim lsFiltro As String = " WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ?"
+        Dim valores As New List(Of Object) From {CDate(DataGeracao), HoraGeracao, CodEmpresa}
+        If NroFilial <> 0 Or chvIdentificacao <> "" Then
+            lsFiltro = lsFiltro & " AND NroFilial = ? AND chvIdentificacao = ?"
+            valores.AddRange({NroFilial, chvIdentificacao})
+        End If
+        fComando("DELETE FROM ESO_CAD_TRABALHADOR_DEP" & lsFiltro, valores.ToArray()).Execute()
+        fComando("DELETE FROM ESO_CAD_TRABALHADOR" & lsFiltro, valores.ToArray()).Execute()
+        mRetorno = 0
+        Exit Sub
+
+Erro_Exclui:
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: Exclui", 0)
+        mRetorno = 2
+
+    End Sub
+
     Public Sub New()
         MyBase.New("ESO_CAD_TRABALHADOR", "DataGeracao", "HoraGeracao", "CodEmpresa", "NroFilial", "chvIdentificacao")
     End Sub

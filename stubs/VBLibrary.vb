@@ -514,6 +514,73 @@ Namespace VBLibrary
     End Class
 
     ''' <summary>A list; Click follows every change of the selected item, by the user or by code.</summary>
+    ''' <summary>A VB6 list box with check boxes: Selected is checked, and each item keeps its ItemData.</summary>
+    Public Class VB6CheckedListBox
+        Inherits CheckedListBox
+
+        Private ReadOnly mDados As New List(Of Integer)
+        Public NewIndex As Integer = -1
+
+        ''' <summary>Adds an item; a Boolean second argument is its checked state, a number its position.</summary>
+        Public Sub AddItem(ByVal Item As String, Optional ByVal Index As Object = -1)
+            NewIndex = If(TypeOf Index Is Boolean OrElse CInt(Index) < 0, Items.Count, CInt(Index))
+            Items.Insert(NewIndex, Item)
+            mDados.Insert(NewIndex, 0)
+            If TypeOf Index Is Boolean Then SetItemChecked(NewIndex, CBool(Index))
+        End Sub
+
+        Public Sub Clear()
+            Items.Clear()
+            mDados.Clear()
+        End Sub
+
+        Public ReadOnly Property ListCount As Integer
+            Get
+                Return Items.Count
+            End Get
+        End Property
+
+        Public Property ListIndex As Integer
+            Get
+                Return SelectedIndex
+            End Get
+            Set(ByVal value As Integer)
+                SelectedIndex = value
+            End Set
+        End Property
+
+        Public ReadOnly Property List(ByVal Index As Integer) As String
+            Get
+                Return CStr(Items(Index))
+            End Get
+        End Property
+
+        Public Property ItemData(ByVal Index As Integer) As Integer
+            Get
+                Return mDados(Index)
+            End Get
+            Set(ByVal value As Integer)
+                mDados(Index) = value
+            End Set
+        End Property
+
+        Public Property Selected(ByVal Index As Integer) As Boolean
+            Get
+                Return GetItemChecked(Index)
+            End Get
+            Set(ByVal value As Boolean)
+                SetItemChecked(Index, value)
+            End Set
+        End Property
+
+        ''' <summary>The number of items checked.</summary>
+        Public ReadOnly Property SelCount As Integer
+            Get
+                Return CheckedItems.Count
+            End Get
+        End Property
+    End Class
+
     Public Class VB6ListBox
         Inherits ListBox
 
