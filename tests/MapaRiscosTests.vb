@@ -7,9 +7,9 @@ Public Class MapaRiscosTests
         Sql("INSERT INTO FILIAL VALUES ('1', 1, 'Matriz', 0, '12345678000195', '', ''), ('1', 2, 'Obra', 0, '12345678000276', '', '98765432100011')")
         Sql("INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNomeExtenso, mteCandidato, mteUltSituacao) VALUES (15, '1', 1, 'Ana', 0, '1'), (27, '1', 2, 'Bruno', 0, '1'), (30, '1', 1, 'Caio', 0, '1')")
         Sql("INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo) VALUES (15, '10'), (27, '20'), (30, '11')")
-        Sql("INSERT INTO PESSOA_FUNC VALUES (15, '0101'), (27, '0102'), (30, '0101')")
+        Sql("INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao) VALUES (15, '0101'), (27, '0102'), (30, '0101')")
         Sql("INSERT INTO LOTACAO VALUES ('1', '01', 'Fábrica', 0), ('1', '0101', 'Montagem', 0), ('1', '0102', 'Pintura', NULL), ('1', '02', 'Escritório', 0)")
-        Sql("INSERT INTO GRPS VALUES ('1', 1, 1, '', '', '', ''), ('1', 2, 5, '123456789012', '', '11222333000181', '1')")
+        Sql("INSERT INTO GRPS (CodEmpresa, CodGRPS, ESTipoRecolhimento, CodCEIRecolhCEI, CodCAEPF, CodCgcTomador, ESTipoEmpresaTomador) VALUES ('1', 1, 1, '', '', '', ''), ('1', 2, 5, '123456789012', '', '11222333000181', '1')")
         Sql("INSERT INTO OPCAO_MODULO VALUES (7, 14, '2'), (7, 15, '2')")
         Sql("INSERT INTO SAU_MAPA_RISCO (CodEmpresa, NroFilial, CodLotacao, CodCargo, CodGrupoRisco, CodRisco, DataRegistro, codAgente, GerCodGpsVinculada, GerLocalAmbiente, GerNomeAmbiente, GerDescrAmbiente1, GerEpiNaoUsado, GerProtecaoEpiEpc, GerIntensConcentracao, Insalubridade, AposEspecial) VALUES " &
             "('1', 0, '01', '0', 'G1', 'R1', '2024-01-10', '01.01.001', '1', 1, 'Linha', 'Ruído contínuo', 0, 2, '85,5', 1, 0), " &
