@@ -45,7 +45,7 @@ CREATE TABLE PESSOA_FIS_FUNC (
 
 -- Code tables by name (TPBNPRPP benefit types, TPCEBNPR cessation reasons ...), read by pick lists and descriptions.
 CREATE TABLE CAD_CARACTERISTICA (
-  carTabela VARCHAR(10) NOT NULL, carCodigo VARCHAR(10) NOT NULL, carDescricao VARCHAR(255),
+  carTabela VARCHAR(10) NOT NULL, carCodigo VARCHAR(10) NOT NULL, carDescricao VARCHAR(255), carCodPonte VARCHAR(10),
   PRIMARY KEY (carTabela, carCodigo));
 
 -- The audit log written by oAudit.CR_Registra.
@@ -58,7 +58,7 @@ CREATE TABLE ESO_CTR_GER_EVENTO (
   PRIMARY KEY (CodEmpresa, Evento));
 
 -- The states (code table ESTADO).
-INSERT INTO CAD_CARACTERISTICA VALUES ('ESTADO', 'AC', 'Acre'), ('ESTADO', 'AL', 'Alagoas'), ('ESTADO', 'AP', 'Amapá'), ('ESTADO', 'AM', 'Amazonas'), ('ESTADO', 'BA', 'Bahia'), ('ESTADO', 'CE', 'Ceará'), ('ESTADO', 'DF', 'Distrito Federal'), ('ESTADO', 'ES', 'Espírito Santo'), ('ESTADO', 'GO', 'Goiás'), ('ESTADO', 'MA', 'Maranhão'), ('ESTADO', 'MT', 'Mato Grosso'), ('ESTADO', 'MS', 'Mato Grosso do Sul'), ('ESTADO', 'MG', 'Minas Gerais'), ('ESTADO', 'PA', 'Pará'), ('ESTADO', 'PB', 'Paraíba'), ('ESTADO', 'PR', 'Paraná'), ('ESTADO', 'PE', 'Pernambuco'), ('ESTADO', 'PI', 'Piauí'), ('ESTADO', 'RJ', 'Rio de Janeiro'), ('ESTADO', 'RN', 'Rio Grande do Norte'), ('ESTADO', 'RS', 'Rio Grande do Sul'), ('ESTADO', 'RO', 'Rondônia'), ('ESTADO', 'RR', 'Roraima'), ('ESTADO', 'SC', 'Santa Catarina'), ('ESTADO', 'SP', 'São Paulo'), ('ESTADO', 'SE', 'Sergipe'), ('ESTADO', 'TO', 'Tocantins');
+INSERT INTO CAD_CARACTERISTICA (carTabela, carCodigo, carDescricao) VALUES ('ESTADO', 'AC', 'Acre'), ('ESTADO', 'AL', 'Alagoas'), ('ESTADO', 'AP', 'Amapá'), ('ESTADO', 'AM', 'Amazonas'), ('ESTADO', 'BA', 'Bahia'), ('ESTADO', 'CE', 'Ceará'), ('ESTADO', 'DF', 'Distrito Federal'), ('ESTADO', 'ES', 'Espírito Santo'), ('ESTADO', 'GO', 'Goiás'), ('ESTADO', 'MA', 'Maranhão'), ('ESTADO', 'MT', 'Mato Grosso'), ('ESTADO', 'MS', 'Mato Grosso do Sul'), ('ESTADO', 'MG', 'Minas Gerais'), ('ESTADO', 'PA', 'Pará'), ('ESTADO', 'PB', 'Paraíba'), ('ESTADO', 'PR', 'Paraná'), ('ESTADO', 'PE', 'Pernambuco'), ('ESTADO', 'PI', 'Piauí'), ('ESTADO', 'RJ', 'Rio de Janeiro'), ('ESTADO', 'RN', 'Rio Grande do Norte'), ('ESTADO', 'RS', 'Rio Grande do Sul'), ('ESTADO', 'RO', 'Rondônia'), ('ESTADO', 'RR', 'Roraima'), ('ESTADO', 'SC', 'Santa Catarina'), ('ESTADO', 'SP', 'São Paulo'), ('ESTADO', 'SE', 'Sergipe'), ('ESTADO', 'TO', 'Tocantins');
 
 -- Municipalities by state and IBGE code, for the process register's pick list; the postal
 -- localities (LOC_IN_TIPO_LOC 'M' the municipalities) serve it instead when module 1 option 5 says so.
@@ -202,7 +202,7 @@ CREATE TABLE ESO_PARAMETRO_GLOBAL (GloNroSequencial SMALLINT PRIMARY KEY, GloCon
 
 -- Jobs of a company, with their CBO code.
 CREATE TABLE CES_CARGO (
-  CodEmpresa VARCHAR(10) NOT NULL, CodCargo VARCHAR(10) NOT NULL, Denominacao VARCHAR(100), CodCBO VARCHAR(12), Habilitado SMALLINT,
+  CodEmpresa VARCHAR(10) NOT NULL, CodCargo VARCHAR(10) NOT NULL, Denominacao VARCHAR(100), CodCBO VARCHAR(12), Habilitado SMALLINT, AcumCargo VARCHAR(1),
   PRIMARY KEY (CodEmpresa, CodCargo));
 
 -- eSocial worker events (S-2190, S-2200, S-2205, S-2206, S-2300, S-2306), one row per worker and event of a generation.
@@ -303,7 +303,9 @@ CREATE TABLE LOTACAO (
 -- The company's GPS: how contributions are collected and the collection's registration numbers.
 CREATE TABLE GRPS (
   CodEmpresa VARCHAR(10) NOT NULL, CodGRPS SMALLINT NOT NULL, ESTipoRecolhimento SMALLINT, CodCEIRecolhCEI VARCHAR(14), CodCAEPF VARCHAR(14),
-  CodCgcTomador VARCHAR(14), ESTipoEmpresaTomador VARCHAR(1), PRIMARY KEY (CodEmpresa, CodGRPS));
+  CodCgcTomador VARCHAR(14), ESTipoEmpresaTomador VARCHAR(1), ESCPFTomador VARCHAR(11), CodTipoLogradouro VARCHAR(4), EndRuaCEI VARCHAR(100),
+  EndNumeroCEI VARCHAR(10), EndComplemCEI VARCHAR(30), EndBairroCEI VARCHAR(60), EndCEPCEI VARCHAR(8), CodMunIBGE VARCHAR(7), EndEstadoCEI VARCHAR(2),
+  PRIMARY KEY (CodEmpresa, CodGRPS));
 
 -- The risk map (occupational health): risk records of the company by branch (0 all), lotação prefix and cargo ("0" all).
 CREATE TABLE SAU_MAPA_RISCO (
@@ -406,10 +408,17 @@ CREATE TABLE PESSOA_PESS (
   pesEndComplem VARCHAR(255), pesEndEstado VARCHAR(255), pesEndNumero VARCHAR(255), pesEndRua VARCHAR(255),
   pesTelefone VARCHAR(255), pesTipoPessoa VARCHAR(255));
 CREATE TABLE PESSOA_FISICA (
-  pfiCodPessoa INTEGER PRIMARY KEY,
+  pfiCodPessoa INTEGER PRIMARY KEY, pfiPISNumeroDigito VARCHAR(11), pfiESCotaPNE VARCHAR(1),
   pfiDataNascimento DATE, pfiCPFNumeroDigito VARCHAR(255), pfiESDeficDeAuditiva VARCHAR(255),
   pfiESDeficDeIntelectual VARCHAR(255), pfiESDeficDeMental VARCHAR(255), pfiESDeficDeMotora VARCHAR(255),
   pfiESDeficDeVisual VARCHAR(255), pfiESDeficObservacao VARCHAR(255), pfiESDeficReabilitado VARCHAR(255),
   pfiESEstrClassifCond VARCHAR(255), pfiESEstrTmpResid VARCHAR(255), pfiESNascCodPaisNascto VARCHAR(255),
   pfiEstadoCivil VARCHAR(255), pfiGrauInstrucao VARCHAR(255), pfiNacionalidade VARCHAR(255),
   pfiSexo VARCHAR(255), pfiNomeSocial VARCHAR(255));
+
+-- Contract and salary types with their eSocial codes, unions, schedule groups and toxicological exams.
+CREATE TABLE TIPO_CONTRATO (tcoTipoContrato VARCHAR(10) PRIMARY KEY, tcoDenominacao VARCHAR(100), tcoESTipoContrato VARCHAR(1), tcoESClauAsseg VARCHAR(1));
+CREATE TABLE TIPO_SALARIO (tsaTipoSalario VARCHAR(10) PRIMARY KEY, tsaDenominacao VARCHAR(100), tsaESUnidSalFixo SMALLINT);
+CREATE TABLE SINDICATO (sinCodSindicato VARCHAR(10) PRIMARY KEY, sinNome VARCHAR(100), sinCNPJ VARCHAR(14), sinMesDataBase SMALLINT);
+CREATE TABLE GRUPO_HORARIO (CodEmpresa VARCHAR(10) NOT NULL, CodGrupo VARCHAR(10) NOT NULL, QtdHorasSemanais DOUBLE, PRIMARY KEY (CodEmpresa, CodGrupo));
+CREATE TABLE SAU_EXAME_TOXICOLOGICO (CodPessoa INTEGER NOT NULL, DataExame DATE NOT NULL, Resultado VARCHAR(100), PRIMARY KEY (CodPessoa, DataExame));

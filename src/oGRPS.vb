@@ -8,7 +8,8 @@ Option Explicit On
 Friend Class oGRPS
     Inherits oTabelaBD
 
-    Public CodEmpresa, CodCEIRecolhCEI, CodCAEPF, CodCgcTomador, ESTipoEmpresaTomador As String
+    Public CodEmpresa, CodCEIRecolhCEI, CodCAEPF, CodCgcTomador, ESTipoEmpresaTomador, ESCPFTomador As String
+    Public CodTipoLogradouro, EndRuaCEI, EndNumeroCEI, EndComplemCEI, EndBairroCEI, EndCEPCEI, CodMunIBGE, EndEstadoCEI As String
     Public CodGRPS, ESTipoRecolhimento As Short
 
     ''' <summary>1: the GPS of CodGRPS.</summary>

@@ -24,6 +24,7 @@ Namespace CR77Lib
         Public Pessoa As Short
         Public Situacao As Short
         Public PermiteSelecao As Boolean
+        Public TituloQuadro As String = ""
     End Class
 
     Public Module modCR77
@@ -38,6 +39,25 @@ Namespace CR77Lib
         Public MATRIC As New ConfigMatric
         Public CR_oRegConexao As New RegConexao
         Public Const CR_Priv_Inclusao As CRSegMgr80.crEnumPrivilegios = CRSegMgr80.crEnumPrivilegios.PRIV_INSERE
+        Public Const crPrivAlterar As CRSegMgr80.crEnumPrivilegios = CRSegMgr80.crEnumPrivilegios.CR_Alterar
+
+        ''' <summary>The company whose schedules (HORARIO) and courses the screens use: the session's.</summary>
+        Public ReadOnly Property P_EmpHorar As String
+            Get
+                Return HSIS.CodEmpresa
+            End Get
+        End Property
+
+        Public ReadOnly Property P_EmpCurso As String
+            Get
+                Return HSIS.CodEmpresa
+            End Get
+        End Property
+
+        ''' <summary>A telephone for an XML field: its digits only.</summary>
+        Public Function ESO_Valida_Fone(ByVal pFone As String) As String
+            Return Text.RegularExpressions.Regex.Replace(pFone, "[^0-9]", "")
+        End Function
 
         ''' <summary>The company whose jobs (CES_CARGO) the screens use: the session's.</summary>
         Public ReadOnly Property P_EmpCargo As String
@@ -324,6 +344,98 @@ Namespace CR77Lib
         Public Function CR_f77GetNomeLotacao(ByVal pCodEmpresa As String, ByVal pCodLotacao As String) As String
             Dim rs As ADODB.Recordset = Consulta("SELECT lotDenominacao FROM LOTACAO WHERE lotCodEmpresa = ? AND lotCodLotacao = ?", pCodEmpresa, pCodLotacao)
             Return If(rs.EOF, "", rs("lotDenominacao").Value & "")
+        End Function
+
+        ''' <summary>A characteristic's eSocial code (carCodPonte of CAD_CARACTERISTICA); "" when absent.</summary>
+        Public Function CR_fGetCodPteCarac(ByVal pTabela As String, ByVal pCodigo As Object, ByVal pTipo As Integer) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT carCodPonte FROM CAD_CARACTERISTICA WHERE carTabela = ? AND carCodigo = ?", pTabela, CStr(pCodigo))
+            Return If(rs.EOF, "", rs("carCodPonte").Value & "")
+        End Function
+
+        ''' <summary>The eSocial contract type of a contract type (TIPO_CONTRATO).</summary>
+        Public Function CR_fGetTipoContrESocial(ByVal pTipoContrato As String) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT tcoESTipoContrato FROM TIPO_CONTRATO WHERE tcoTipoContrato = ?", pTipoContrato)
+            Return If(rs.EOF, "", rs("tcoESTipoContrato").Value & "")
+        End Function
+
+        ''' <summary>Whether a contract type has the early-termination clause, S or N (TIPO_CONTRATO).</summary>
+        Public Function CR_fGetTipoContrClauAsseg(ByVal pTipoContrato As String) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT tcoESClauAsseg FROM TIPO_CONTRATO WHERE tcoTipoContrato = ?", pTipoContrato)
+            Return If(rs.EOF, "", rs("tcoESClauAsseg").Value & "")
+        End Function
+
+        ''' <summary>The eSocial pay unit of a salary type (TIPO_SALARIO); 0 when absent.</summary>
+        Public Function CR_fGetTipoSalESocial(ByVal pTipoSalario As String) As Short
+            Dim rs As ADODB.Recordset = Consulta("SELECT tsaESUnidSalFixo FROM TIPO_SALARIO WHERE tsaTipoSalario = ?", pTipoSalario)
+            Return If(rs.EOF, 0S, CShort(Val(rs("tsaESUnidSalFixo").Value & "")))
+        End Function
+
+        Public Function CR_f77GetNomeCargo(ByVal pCodEmpresa As String, ByVal pCodCargo As String) As String
+            Return CR_f76GetNomeCargo(pCodEmpresa, pCodCargo)
+        End Function
+
+        ''' <summary>Whether the cargo may be held with another (CES_CARGO.AcumCargo).</summary>
+        Public Function CR_f76GetAcumCargo(ByVal pCodEmpresa As String, ByVal pCodCargo As String) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT AcumCargo FROM CES_CARGO WHERE CodEmpresa = ? AND CodCargo = ?", pCodEmpresa, pCodCargo)
+            Return If(rs.EOF, "", rs("AcumCargo").Value & "")
+        End Function
+
+        ''' <summary>When the person (by external number) began in the cargo: the contract's start (PESSOA_FUNC); "" when unknown.</summary>
+        Public Function CR_f77GetDataIngressoCargo(ByVal pNroMatrExterno As Object, ByVal pCodCargo As String) As Object
+            Dim rs As ADODB.Recordset = Consulta("SELECT pfuDtInicioContrato FROM MATRICULA_EXTERNA, PESSOA_FUNC, PESSOA_FIS_FUNC WHERE mteNroMatrExterno = ? AND pfuCodPessoa = mteCodPessoa AND pffCodPessoa = mteCodPessoa AND pffCodCargo = ?", pNroMatrExterno, pCodCargo)
+            Return If(rs.EOF OrElse IsDBNull(rs("pfuDtInicioContrato").Value), "", rs("pfuDtInicioContrato").Value)
+        End Function
+
+        ''' <summary>Whether the person's disability quota is known (PESSOA_FISICA.pfiESCotaPNE); pCota gets it, "1" filling the quota.</summary>
+        Public Function CR_f77CotaPNEBusca(ByVal pCodPessoa As Integer, ByRef pCota As String) As Boolean
+            Dim rs As ADODB.Recordset = Consulta("SELECT pfiESCotaPNE FROM PESSOA_FISICA WHERE pfiCodPessoa = ?", pCodPessoa)
+            pCota = If(rs.EOF, "", rs("pfiESCotaPNE").Value & "")
+            Return pCota <> ""
+        End Function
+
+        ''' <summary>The union's base month (SINDICATO); 0 when absent.</summary>
+        Public Function CR_f77GetMesDataBase(ByVal pCodSindicato As String) As Short
+            Dim rs As ADODB.Recordset = Consulta("SELECT sinMesDataBase FROM SINDICATO WHERE sinCodSindicato = ?", pCodSindicato)
+            Return If(rs.EOF, 0S, CShort(Val(rs("sinMesDataBase").Value & "")))
+        End Function
+
+        ''' <summary>The union's CNPJ (SINDICATO); "" when absent.</summary>
+        Public Function CR_fGetCNPJSind(ByVal pCodSindicato As String) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT sinCNPJ FROM SINDICATO WHERE sinCodSindicato = ?", pCodSindicato)
+            Return If(rs.EOF, "", rs("sinCNPJ").Value & "")
+        End Function
+
+        ''' <summary>The group of a schedule (HORARIO.CodGrupo).</summary>
+        Public Function CR_f76GetCodGrupoHorario(ByVal pCodEmpresa As String, ByVal pCodHorario As String) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT CodGrupo FROM HORARIO WHERE CodEmpresa = ? AND CodHorario = ?", pCodEmpresa, pCodHorario)
+            Return If(rs.EOF, "", rs("CodGrupo").Value & "")
+        End Function
+
+        ''' <summary>An item of a schedule group (GRUPO_HORARIO): 1 the weekly hours.</summary>
+        Public Function CR_f76GetInfGrupoHorario(ByVal pCodEmpresa As String, ByVal pCodGrupo As String, ByVal pInformacao As Integer) As Double
+            Dim rs As ADODB.Recordset = Consulta("SELECT QtdHorasSemanais FROM GRUPO_HORARIO WHERE CodEmpresa = ? AND CodGrupo = ?", pCodEmpresa, pCodGrupo)
+            Return If(rs.EOF OrElse IsDBNull(rs("QtdHorasSemanais").Value), 0, CDbl(rs("QtdHorasSemanais").Value))
+        End Function
+
+        ''' <summary>The person's toxicological exams (SAU_EXAME_TOXICOLOGICO), as a line of text.</summary>
+        Public Function CR_f77GetHistExamToxic(ByVal pCodPessoa As Integer) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT DataExame, Resultado FROM SAU_EXAME_TOXICOLOGICO WHERE CodPessoa = ? ORDER BY DataExame", pCodPessoa)
+            Dim linhas As New List(Of String)
+            Do While Not rs.EOF
+                linhas.Add("Exame toxicológico " & Format(rs("DataExame").Value, "dd/MM/yyyy") & " " & rs("Resultado").Value)
+                rs.MoveNext()
+            Loop
+            Return String.Join("; ", linhas)
+        End Function
+
+        ''' <summary>
+        ''' A person admitted by transfer (eSocial admission types 2 to 4) began the bond at
+        ''' pInicioVinculo: pDataInicio gets it and 1 returns; 0 otherwise, pDataInicio unchanged.
+        ''' </summary>
+        Public Function CR_f77BuscaTransfEntradaEmpresa(ByVal pCodEmpresa As String, ByVal pNroFilial As Short, ByVal pCodPessoa As Integer, ByVal pDataReferencia As Object, ByRef pDataInicio As Object, ByVal pTpAdmissao As Object, ByVal pInicioVinculo As Object) As Short
+            If Val(pTpAdmissao & "") < 2 OrElse Val(pTpAdmissao & "") > 4 OrElse Not IsDate(pInicioVinculo) Then Return 0
+            pDataInicio = pInicioVinculo
+            Return 1
         End Function
 
         ''' <summary>The job's title in CES_CARGO; "" when absent.</summary>

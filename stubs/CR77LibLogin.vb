@@ -4,8 +4,8 @@ Namespace CR77LibLogin
 
     ''' <summary>The session: open database, its dialect class, company, user and work folder.</summary>
     Public Class Sessao
-        Public BDConexao As ADODB.Connection
-        Public BDClasse As Short
+        Public Property BDConexao As ADODB.Connection
+        Public Property BDClasse As Short
         Public CodEmpresa As String = ""
         Public NomeEmpresa As String = ""
         Public Usuario As String = ""

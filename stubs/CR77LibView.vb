@@ -8,6 +8,17 @@ Namespace CR77LibView
         Public ReadOnly mnuTelas As New ToolStripMenuItem("Telas")
         Public ReadOnly BarraMenu As New MenuStrip
         Public ReadOnly ImageList1 As New ImageList
+        ''' <summary>
+        ''' The eSocial event menus of the maker's main window, which the batch screens disable while
+        ''' they are open; this window's menu is "Telas", so these entries are kept but not shown.
+        ''' </summary>
+        Public ReadOnly mnueSocEventos As ToolStripMenuItem() = Itens(3)
+        Public ReadOnly mnueSocialTipoEventos As ToolStripMenuItem() = Itens(8)
+        Public ReadOnly mnueSocialTipoEventosCadINI As ToolStripMenuItem() = Itens(3)
+
+        Private Shared Function Itens(ByVal pQuantos As Integer) As ToolStripMenuItem()
+            Return Enumerable.Range(0, pQuantos).Select(Function(i) New ToolStripMenuItem()).ToArray()
+        End Function
 
         Public Sub New()
             Text = "PrvSoc30 - eSocial"

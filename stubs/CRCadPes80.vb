@@ -39,7 +39,7 @@ Namespace CRCadPes80
         Public CR_pffESNrInscrEstabVinc, CR_pffESNrProcJudEstat, CR_pffESTAprdNrInscr, CR_pffESTAprdTpInscr As String
         Public CR_pffESTTpPlanRP, CR_pffESTpInscrEstabVinc, CR_pffESJustifProrrogContr As String
         Public CR_PFIDataNascimento As Object
-        Public CR_PFICPFNumeroDigito, CR_PFIESDeficDeAuditiva, CR_PFIESDeficDeIntelectual, CR_PFIESDeficDeMental As String
+        Public CR_PFIPISNumeroDigito, CR_PFICPFNumeroDigito, CR_PFIESDeficDeAuditiva, CR_PFIESDeficDeIntelectual, CR_PFIESDeficDeMental As String
         Public CR_PFIESDeficDeMotora, CR_PFIESDeficDeVisual, CR_PFIESDeficObservacao, CR_PFIESDeficReabilitado As String
         Public CR_PFIESEstrClassifCond, CR_PFIESEstrTmpResid, CR_PFIESNascCodPaisNascto, CR_PFIEstadoCivil As String
         Public CR_PFIGrauInstrucao, CR_PFINacionalidade, CR_PFISexo, CR_pfiNomeSocial As String

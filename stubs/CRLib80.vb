@@ -49,6 +49,16 @@ Namespace CRLib80
         End Function
 
         ''' <summary>True when the 11 digits of a CPF carry valid check digits.</summary>
+        ''' <summary>The value on the right of a field pTamanho long, filled on the left with pPreenche (a space when "").</summary>
+        Public Function CR_fAjustaDireita(ByVal pValor As Object, ByVal pTamanho As Integer, ByVal pPreenche As String) As String
+            Return CStr(pValor).PadLeft(pTamanho, If(pPreenche = "", " "c, pPreenche(0)))
+        End Function
+
+        ''' <summary>A typed amount ("1.234,50") as SQL writes a number ("1234.50").</summary>
+        Public Function CR_DesformatVlr(ByVal pValor As String) As String
+            Return CDec(pValor).ToString(Globalization.CultureInfo.InvariantCulture)
+        End Function
+
         Public Function CR_fCalcDgCPF(ByVal pCPF As String) As Boolean
             Dim d As String = New String(pCPF.Where(AddressOf Char.IsDigit).ToArray())
             If d.Length <> 11 Then Return False

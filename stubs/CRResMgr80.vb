@@ -6,6 +6,7 @@ Namespace CRResMgr80
 
     Public Enum crEnumRESNomeArquivo
         RES_SEM_DATA = 0
+        resIncluiEmpresa = 1
     End Enum
 
     Public Class CRGerenciadorResumos

@@ -11,6 +11,11 @@ Namespace CRSegMgr80
         CR_Excluir = 4
         PRIV_MONTA = 5
         CR_PRIV_EXECUTAR = 5
+        crPriv_INCLUIR = 2
+        crEdita = 3
+        privAlterar = 3
+        crExclui = 4
+        crPrivExclusao = 4
     End Enum
 
 End Namespace

@@ -59,11 +59,54 @@ Namespace CRSelMat80
             mPorCodigo = False
         End Sub
 
+        ''' <summary>A column of the chosen person (MATRICULA_EXTERNA with PESSOA_PESS); Nothing when none is chosen.</summary>
+        Private Function Dado(ByVal pColuna As String) As Object
+            Dim rs As ADODB.Recordset = CR77Lib.Consulta("SELECT mteNroMatrExterno, mteNomeExtenso, mteNroFilial, pesTipoPessoa FROM MATRICULA_EXTERNA LEFT JOIN PESSOA_PESS ON pesCodPessoa = mteCodPessoa WHERE mteCodPessoa = ?", CR_oCodPessoa)
+            Return If(rs.EOF, Nothing, rs(pColuna).Value)
+        End Function
+
+        Public ReadOnly Property CR_oMatricula As String
+            Get
+                Return Dado("mteNroMatrExterno") & ""
+            End Get
+        End Property
+
+        Public ReadOnly Property CR_oNomePessoa As String
+            Get
+                Return Dado("mteNomeExtenso") & ""
+            End Get
+        End Property
+
+        Public ReadOnly Property CR_oNroFilial As Short
+            Get
+                Return CShort(Val(Dado("mteNroFilial") & ""))
+            End Get
+        End Property
+
+        Public ReadOnly Property CR_oTpPessoaCodigo As String
+            Get
+                Return Dado("pesTipoPessoa") & ""
+            End Get
+        End Property
+
         Public Sub CR_SetPessoa(ByVal pCodPessoa As Integer)
             mPorCodigo = True
             cbPessoa.SelectedIndex = mCodigos.IndexOf(pCodPessoa)
             mPorCodigo = False
         End Sub
     End Class
+
+    Public Enum crEnumTipoCadastro
+        crSomenteAtivos = 1
+    End Enum
+
+    Public Enum crEnumTipoPessoa
+        crSomenteFisica = 1
+    End Enum
+
+    ''' <summary>0 lists everyone; 1 leaves out the people dismissed.</summary>
+    Public Enum crEnumUltimaSituacao
+        crListaTodos = 0
+    End Enum
 
 End Namespace

@@ -29,6 +29,7 @@ Namespace CRToolBar80
         crBotImprimir = 6
         CR_Buscar = 7
         ctlbPesquisar = 7
+        crTBAR80_DESMARCATODOS = 9
     End Enum
 
     Public Enum crEnumTBBotaoStatus
@@ -87,8 +88,9 @@ Namespace CRToolBar80
             Return Botao(pBotao).Enabled
         End Function
 
-        ''' <summary>Clicks the button, as the user would: a disabled button does nothing.</summary>
+        ''' <summary>Clicks the button, as the user would: a disabled button, or one this bar has not, does nothing.</summary>
         Public Sub CR_ClicaBotao(ByVal pBotao As crEnumTBBotoes)
+            If CInt(pBotao) >= ChavePorBotao.Length Then Exit Sub
             If Botao(pBotao).Enabled Then RaiseEvent Clicado(New VB6Button(ChavePorBotao(CInt(pBotao))))
         End Sub
 

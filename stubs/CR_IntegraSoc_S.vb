@@ -8,6 +8,10 @@ Namespace CR_IntegraSoc_S
         Public CadBenPrev As String = "CadBenPrev"
         Public Processo As String = "Processo"
         Public RegPrelim As String = "RegPrelim"
+        Public CadIniVinc As String = "CadIniVinc"
+        Public Admissao As String = "Admissao"
+        Public TrabSVinc As String = "TrabSVinc"
+        Public AdmPrelim As String = "AdmPrelim"
     End Class
 
     Public Module L_LIB

@@ -15,6 +15,9 @@ Namespace HGeraXML_S
         ''' <summary>The layout the callers name; the file follows the event object whatever it is.</summary>
         Public Enum hTipoArquivoXSD
             xsdNone = 0
+            eXSD_eSocial = 0
+            hS2300 = 0
+            taXML = 0
         End Enum
 
         ''' <summary>The file name prefix of each event, by the event's element under eSocial.</summary>

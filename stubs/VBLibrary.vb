@@ -658,6 +658,24 @@ Namespace VBLibrary
 
         Public TabCaptionAlignment As StringAlignment
         Public TabMaxWidth As Single
+        Private mPaginas As List(Of TabPage)
+
+        ''' <summary>Whether tab Index shows; a hidden tab leaves the control and comes back at its place.</summary>
+        Public Property TabVisible(ByVal Index As Integer) As Boolean
+            Get
+                If mPaginas Is Nothing Then Return Index < TabPages.Count
+                Return TabPages.Contains(mPaginas(Index))
+            End Get
+            Set(ByVal value As Boolean)
+                If mPaginas Is Nothing Then mPaginas = TabPages.Cast(Of TabPage)().ToList()
+                Dim pagina As TabPage = mPaginas(Index)
+                If Not value Then
+                    TabPages.Remove(pagina)
+                ElseIf Not TabPages.Contains(pagina) Then
+                    TabPages.Insert(mPaginas.Take(Index).Count(Function(p) TabPages.Contains(p)), pagina)
+                End If
+            End Set
+        End Property
 
         Public Property Tab As Integer
             Get
@@ -826,13 +844,18 @@ Namespace VBLibrary
             Return Strings.Split(Expression, Delimiter, Limit, Compare)
         End Function
 
+        ''' <summary>VB6 DateAdd: "yyyy", "m", "d", "h", "n", "s" ... added to a date.</summary>
+        Public Function DateAdd6(ByVal Interval As String, ByVal Number As Double, ByVal DateValue As Object) As Date
+            Return DateAndTime.DateAdd(Interval, Number, DateValue)
+        End Function
+
         ''' <summary>The seconds since midnight.</summary>
         Public Function Timer6() As Double
             Return DateAndTime.Timer
         End Function
 
         ''' <summary>LoadPicture with no file: the empty picture.</summary>
-        Public Function LoadPicture6(ByVal FileName As Object, ByVal Size As Object, ByVal ColorDepth As Object, ByVal X As Object, ByVal Y As Object) As Image
+        Public Function LoadPicture6(Optional ByVal FileName As Object = Nothing, Optional ByVal Size As Object = Nothing, Optional ByVal ColorDepth As Object = Nothing, Optional ByVal X As Object = Nothing, Optional ByVal Y As Object = Nothing) As Image
             Return Nothing
         End Function
     End Module
@@ -1715,5 +1738,18 @@ Namespace VBLibrary
             flexSelectionByColumn = 2
         End Enum
     End Namespace
+
+End Namespace
+
+Namespace VisualBasic6_Support
+
+    ''' <summary>VB6's App object: the program's folder, without the last separator.</summary>
+    Public NotInheritable Class App6
+        Public Shared ReadOnly Property Path As String
+            Get
+                Return AppDomain.CurrentDomain.BaseDirectory.TrimEnd(IO.Path.DirectorySeparatorChar)
+            End Get
+        End Property
+    End Class
 
 End Namespace

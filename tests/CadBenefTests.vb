@@ -10,7 +10,7 @@ Public Class CadBenefTests
         Sql("INSERT INTO FILIAL (filCodEmpresa, filNroFilial, filNomeFilial, filHabilitado) VALUES ('1', 1, 'Matriz', 0), ('1', 2, 'Filial Sul', 0)")
         Sql("INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNomeExtenso, mteNroMatrExterno) VALUES (10, '1', 1, 'Ana Souza', 501), (20, '1', 2, 'Bruno Lima', 502)")
         Sql("INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffESMatrESocialTx) VALUES (10, 'ES-501'), (20, 'ES-502')")
-        Sql("INSERT INTO CAD_CARACTERISTICA VALUES ('TPBNPRPP', '0101', 'Aposentadoria por idade'), ('TPBNPRPP', '0601', 'Pensão por morte'), ('TPCEBNPR', '01', 'Óbito'), ('TPCEBNPR', '07', 'Outros')")
+        Sql("INSERT INTO CAD_CARACTERISTICA (carTabela, carCodigo, carDescricao) VALUES ('TPBNPRPP', '0101', 'Aposentadoria por idade'), ('TPBNPRPP', '0601', 'Pensão por morte'), ('TPCEBNPR', '01', 'Óbito'), ('TPCEBNPR', '07', 'Outros')")
         Sql("INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpNroBenef, cbpTipoBenef, cbpDataInicio, cbpDataFim, cbpTpPlanRP, cbpIndSitBenef, cbpTpPenMorte, cbpMotivoFim, cbpSAObservacao, cbpMDCpfAnt) VALUES " &
             "(10, 1, 'B-100', '0101', '2024-01-10', NULL, 2, 1, 0, '', 'transferido', '52998224725'), (20, 1, 'B-200', '0601', '2023-06-01', '2024-03-15', 0, 0, 2, '01', '', '')")
     End Sub

@@ -15,8 +15,8 @@ Public Class S2190Tests
         Sql("INSERT INTO ESO_PARAMETRO_FILIAL VALUES ('1', 1, 1, '2024-01'), ('1', 1, 20, '2062'), ('1', 1, 630, '2')")
         Sql("INSERT INTO ESO_PARAMETRO_GLOBAL VALUES (1, '1')")
         Sql("INSERT INTO ESO_CTR_GER_EVENTO (CodEmpresa, Evento, Gerado, nrReciboRetorno) VALUES ('1', 'S-1000', 1, '1.1.0000000000000000001')")
-        Sql("INSERT INTO CES_CARGO VALUES ('1', '10', 'Analista', '252105', 0), ('1', '2', 'Auxiliar', '411005', 0)")
-        Sql("INSERT INTO CAD_CARACTERISTICA VALUES ('CATTRAES', '101', 'Empregado - Geral'), ('CATTRAES', '103', 'Aprendiz')")
+        Sql("INSERT INTO CES_CARGO (CodEmpresa, CodCargo, Denominacao, CodCBO, Habilitado) VALUES ('1', '10', 'Analista', '252105', 0), ('1', '2', 'Auxiliar', '411005', 0)")
+        Sql("INSERT INTO CAD_CARACTERISTICA (carTabela, carCodigo, carDescricao) VALUES ('CATTRAES', '101', 'Empregado - Geral'), ('CATTRAES', '103', 'Aprendiz')")
         Sql("INSERT INTO ESO_REG_PRELIMINAR VALUES (1, '1', 1, 'Ana Souza', '52998224725', '1990-05-10', '" & Format(Today, "yyyy-MM") & "-05', 0, 0, 0, '7', '101', 1, '10', '', 2500.5, 6, 2, '" & Format(Today, "yyyy-MM") & "-28'), " &
             "(2, '1', 1, 'Bruno Lima', '11144477735', '1985-01-02', '" & Format(Today, "yyyy-MM") & "-06', 1, 0, 0, '', '101', 2, '', '', 1200, 5, 1, NULL), " &
             "(3, '1', 1, 'Caio Reis', '39053344705', '1980-01-01', '2024-02-01', 0, 0, 0, '', '103', 1, '', '', 900, 5, 1, NULL)")
