@@ -111,10 +111,10 @@ Namespace CR77Lib
             Return CInt(Consulta("SELECT count(*) AS n FROM " & pTabela & " WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ?" & If(pSomentePendentes = "1", " AND (Exportado IS NULL OR Exportado <> 'S')", ""), CDate(pData), pHora, pCodEmpresa)("n").Value)
         End Function
 
-        ''' <summary>A date for an XML field, or Empty when the value is not a date.</summary>
-        Public Function ESO_Valida_Data(ByVal pValor As Object) As Object
+        ''' <summary>A date for an XML field, as xs:date writes it (yyyy-MM-dd), or Empty when the value is not a date.</summary>
+        Public Function ESO_Valida_Data(ByVal pValor As Object) As String
             If Not IsDate(pValor) Then Return Nothing
-            Return CDate(pValor)
+            Return CDate(pValor).ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture)
         End Function
 
         ''' <summary>A text for an XML field: trimmed and cut to pTamanho characters.</summary>

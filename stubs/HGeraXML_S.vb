@@ -1,5 +1,6 @@
 ' Stand-in for HGeraXML_S, the maker's eSocial XML writer: the xsd-style event classes, one
-' namespace per event (ns_evtTabProcesso S-1070, ns_evtAdmPrelim S-2190), and ClsGeraXML, whose
+' namespace per event (ns_evtTabProcesso S-1070, ns_evtAdmPrelim S-2190, ns_evtAdmissao S-2200,
+' ns_evtTSVInicio S-2300), and ClsGeraXML, whose
 ' GerarArquivo serialises an event with XmlSerializer into <CaminhoArquivo>Sxxxx_<Id>.xml.
 Imports System.IO
 Imports System.Text
@@ -22,7 +23,7 @@ Namespace HGeraXML_S
 
         ''' <summary>The file name prefix of each event, by the event's element under eSocial.</summary>
         Private Shared ReadOnly Eventos As New Dictionary(Of String, String) From {
-            {"evtTabProcesso", "S1070"}, {"evtAdmPrelim", "S2190"}}
+            {"evtTabProcesso", "S1070"}, {"evtAdmPrelim", "S2190"}, {"evtAdmissao", "S2200"}, {"evtTSVInicio", "S2300"}}
 
         ''' <summary>
         ''' Serialises pEvento (an eSocial root object) into CaminhoArquivo &amp; "Sxxxx_" &amp; Id &amp; ".xml",
@@ -172,8 +173,7 @@ Namespace HGeraXML_S.ns_evtTabProcesso
     Public Structure T_dadosProcInfoSusp
         Public codSusp As String
         Public indSusp As String
-        <XmlElement(DataType:="date")>
-        Public dtDecisao As Date
+        Public dtDecisao As String
         Public indDeposito As String
     End Structure
 
@@ -227,10 +227,8 @@ Namespace HGeraXML_S.ns_evtAdmPrelim
     <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
     Public Class EvtAdmPrelimInfoRegPrelim
         Public cpfTrab As String
-        <XmlElement(DataType:="date")>
-        Public dtNascto As Date
-        <XmlElement(DataType:="date")>
-        Public dtAdm As Date
+        Public dtNascto As String
+        Public dtAdm As String
         Public matricula As String
         Public codCateg As Integer
         Public natAtividade As Integer
@@ -245,10 +243,504 @@ Namespace HGeraXML_S.ns_evtAdmPrelim
         Public vrSalFx As Decimal
         Public undSalFixo As Integer
         Public tpContr As Integer
-        <XmlElement(DataType:="date")>
-        Public dtTerm As Date
+        Public dtTerm As String
         <XmlIgnore()>
         Public dtTermSpecified As Boolean
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtAdmissao
+
+    ''' <summary>The schema of S-2200, eSocial layout S-1.2. Dates are xs:date texts; a group or leaf left Nothing is not written.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtAdmissao/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtAdmissao As New EvtAdmissao
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissao
+        Public ideEvento As New T_ideEvento_trab
+        Public ideEmpregador As New T_ideEmpregador
+        Public trabalhador As New EvtAdmissaoTrabalhador
+        Public vinculo As New EvtAdmissaoVinculo
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento_trab
+        Public indRetif As Integer
+        Public nrRecibo As String
+        Public tpAmb, procEmi As Integer
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoTrabalhador
+        Public cpfTrab, nmTrab, sexo As String
+        Public racaCor As Integer
+        Public estCiv As Integer
+        <XmlIgnore()>
+        Public estCivSpecified As Boolean
+        Public grauInstr, nmSoc As String
+        Public nascimento As New EvtAdmissaoTrabalhadorNascimento
+        Public endereco As New EvtAdmissaoTrabalhadorEndereco
+        Public trabImig As New EvtAdmissaoTrabalhadorTrabImig
+        Public infoDeficiencia As New EvtAdmissaoTrabalhadorInfoDeficiencia
+        <XmlElement("dependente")>
+        Public dependente As EvtAdmissaoTrabalhadorDependente()
+        Public contato As New EvtAdmissaoTrabalhadorContato
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoTrabalhadorNascimento
+        Public dtNascto, paisNascto, paisNac As String
+    End Class
+
+    ''' <summary>endereco: brasil or exterior, by the type of Item.</summary>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoTrabalhadorEndereco
+        <XmlElement("brasil", GetType(T_endereco_brasil))>
+        <XmlElement("exterior", GetType(T_endereco_exterior))>
+        Public Item As Object
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_endereco_brasil
+        Public tpLograd, dscLograd, nrLograd, complemento, bairro, cep As String
+        Public codMunic As Integer
+        Public uf As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_endereco_exterior
+        Public paisResid, dscLograd, nrLograd, complemento, bairro, nmCid, codPostal As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoTrabalhadorTrabImig
+        Public tmpResid As Integer
+        <XmlIgnore()>
+        Public tmpResidSpecified As Boolean
+        Public condIng As Integer
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoTrabalhadorInfoDeficiencia
+        Public defFisica, defVisual, defAuditiva, defMental, defIntelectual, reabReadap, infoCota As String
+        <XmlIgnore()>
+        Public infoCotaSpecified As Boolean
+        Public observacao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoTrabalhadorDependente
+        Public tpDep, nmDep, dtNascto, cpfDep, sexoDep, depIRRF, depSF, incTrab As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoTrabalhadorContato
+        Public fonePrinc, emailPrinc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculo
+        Public matricula As String
+        Public tpRegTrab, tpRegPrev As Integer
+        Public cadIni As String
+        Public infoRegimeTrab As New EvtAdmissaoVinculoInfoRegimeTrab
+        Public infoContrato As New EvtAdmissaoVinculoInfoContrato
+        Public sucessaoVinc As New EvtAdmissaoVinculoSucessaoVinc
+        Public transfDom As New EvtAdmissaoVinculoTransfDom
+        Public mudancaCPF As New EvtAdmissaoVinculoMudancaCPF
+        Public afastamento As New EvtAdmissaoVinculoAfastamento
+        Public desligamento As New EvtAdmissaoVinculoDesligamento
+        Public cessao As New EvtAdmissaoVinculoCessao
+    End Class
+
+    ''' <summary>infoRegimeTrab: infoCeletista or infoEstatutario, by the type of Item.</summary>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoRegimeTrab
+        <XmlElement("infoCeletista", GetType(EvtAdmissaoVinculoInfoRegimeTrabInfoCeletista))>
+        <XmlElement("infoEstatutario", GetType(EvtAdmissaoVinculoInfoRegimeTrabInfoEstatutario))>
+        Public Item As Object
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoRegimeTrabInfoCeletista
+        Public dtAdm As String
+        Public tpAdmissao, indAdmissao As Integer
+        Public nrProcTrab As String
+        Public tpRegJor, natAtividade As Integer
+        Public dtBase As Integer
+        <XmlIgnore()>
+        Public dtBaseSpecified As Boolean
+        Public cnpjSindCategProf As String
+        Public FGTS As New EvtAdmissaoVinculoInfoRegimeTrabInfoCeletistaFGTS
+        Public trabTemporario As New EvtAdmissaoVinculoInfoRegimeTrabInfoCeletistaTrabTemporario
+        Public aprend As New T_aprend
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoRegimeTrabInfoCeletistaFGTS
+        Public dtOpcFGTS As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoRegimeTrabInfoCeletistaTrabTemporario
+        Public hipLeg As Integer
+        Public justContr As String
+        Public ideEstabVinc As New T_ideEmpregador
+        <XmlElement("ideTrabSubstituido")>
+        Public ideTrabSubstituido As EvtAdmissaoVinculoInfoRegimeTrabInfoCeletistaTrabTemporarioIdeTrabSubstituido()
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoRegimeTrabInfoCeletistaTrabTemporarioIdeTrabSubstituido
+        Public cpfTrabSubst As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_aprend
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoRegimeTrabInfoEstatutario
+        Public tpProv As Integer
+        Public dtExercicio As String
+        Public tpPlanRP As Integer
+        <XmlIgnore()>
+        Public tpPlanRPSpecified As Boolean
+        Public indTetoRGPS, indAbonoPerm As String
+        <XmlIgnore()>
+        Public indAbonoPermSpecified As Boolean
+        Public dtIniAbono As String
+        <XmlIgnore()>
+        Public dtIniAbonoSpecified As Boolean
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoContrato
+        Public nmCargo, CBOCargo, dtIngrCargo, nmFuncao, CBOFuncao, acumCargo As String
+        <XmlIgnore()>
+        Public acumCargoSpecified As Boolean
+        Public codCateg As Integer
+        Public remuneracao As New EvtAdmissaoVinculoInfoContratoRemuneracao
+        Public duracao As New EvtAdmissaoVinculoInfoContratoDuracao
+        Public localTrabalho As New EvtAdmissaoVinculoInfoContratoLocalTrabalho
+        Public horContratual As New EvtAdmissaoVinculoInfoContratoHorContratual
+        Public alvaraJudicial As New EvtAdmissaoVinculoInfoContratoAlvaraJudicial
+        <XmlElement("observacoes")>
+        Public observacoes As EvtAdmissaoVinculoInfoContratoObservacoes()
+        <XmlElement("treiCap")>
+        Public treiCap As T_treiCap()
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoContratoRemuneracao
+        Public vrSalFx As Decimal
+        Public undSalFixo As Integer
+        Public dscSalVar As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoContratoDuracao
+        Public tpContr As Integer
+        Public dtTerm As String
+        <XmlIgnore()>
+        Public dtTermSpecified As Boolean
+        Public clauAssec As String
+        <XmlIgnore()>
+        Public clauAssecSpecified As Boolean
+        Public objDet As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoContratoLocalTrabalho
+        Public localTrabGeral As New T_localTrabGeral
+        Public localTempDom As New T_endereco_brasil
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_localTrabGeral
+        Public tpInsc As Integer
+        Public nrInsc, descComp As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoContratoHorContratual
+        Public qtdHrsSem As Decimal
+        <XmlIgnore()>
+        Public qtdHrsSemSpecified As Boolean
+        Public tpJornada, tmpParc As Integer
+        Public horNoturno As String
+        <XmlIgnore()>
+        Public horNoturnoSpecified As Boolean
+        Public dscJorn As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoContratoAlvaraJudicial
+        Public nrProcJud As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoInfoContratoObservacoes
+        Public observacao As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_treiCap
+        Public codTreiCap As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoSucessaoVinc
+        Public tpInsc As Integer
+        Public nrInsc, matricAnt, dtTransf, observacao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoTransfDom
+        Public cpfSubstituido, matricAnt, dtTransf As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoMudancaCPF
+        Public cpfAnt, matricAnt, dtAltCPF, observacao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoAfastamento
+        Public dtIniAfast, codMotAfast As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoDesligamento
+        Public dtDeslig As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAdmissaoVinculoCessao
+        Public dtIniCessao As String
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtTSVInicio
+
+    ''' <summary>The schema of S-2300, eSocial layout S-1.2. Dates are xs:date texts; a group or leaf left Nothing is not written.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtTSVInicio/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtTSVInicio As New EvtTSVInicio
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicio
+        Public ideEvento As New T_ideEvento_trab
+        Public ideEmpregador As New T_ideEmpregador
+        Public trabalhador As New EvtTSVInicioTrabalhador
+        Public infoTSVInicio As New EvtTSVInicioInfoTSVInicio
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento_trab
+        Public indRetif As Integer
+        Public nrRecibo As String
+        Public tpAmb, procEmi As Integer
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioTrabalhador
+        Public cpfTrab, nmTrab, sexo As String
+        Public racaCor As Integer
+        Public estCiv As Integer
+        <XmlIgnore()>
+        Public estCivSpecified As Boolean
+        Public grauInstr, nmSoc As String
+        Public nascimento As New EvtTSVInicioTrabalhadorNascimento
+        Public endereco As New EvtTSVInicioTrabalhadorEndereco
+        Public trabImig As New EvtTSVInicioTrabalhadorTrabImig
+        Public infoDeficiencia As New EvtTSVInicioTrabalhadorInfoDeficiencia
+        <XmlElement("dependente")>
+        Public dependente As EvtTSVInicioTrabalhadorDependente()
+        Public contato As New EvtTSVInicioTrabalhadorContato
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioTrabalhadorNascimento
+        Public dtNascto, paisNascto, paisNac As String
+    End Class
+
+    ''' <summary>endereco: brasil or exterior, by the type of Item.</summary>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioTrabalhadorEndereco
+        <XmlElement("brasil", GetType(T_endereco_brasil))>
+        <XmlElement("exterior", GetType(T_endereco_exterior))>
+        Public Item As Object
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_endereco_brasil
+        Public tpLograd, dscLograd, nrLograd, complemento, bairro, cep, codMunic, uf As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_endereco_exterior
+        Public paisResid, dscLograd, nrLograd, complemento, bairro, nmCid, codPostal As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioTrabalhadorTrabImig
+        Public tmpResid As Integer
+        <XmlIgnore()>
+        Public tmpResidSpecified As Boolean
+        Public condIng As Integer
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioTrabalhadorInfoDeficiencia
+        Public defFisica, defVisual, defAuditiva, defMental, defIntelectual, reabReadap, observacao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioTrabalhadorDependente
+        Public tpDep, nmDep, dtNascto, cpfDep, depIRRF, depSF, incTrab As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioTrabalhadorContato
+        Public fonePrinc, emailPrinc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicio
+        Public cadIni, matricula As String
+        Public codCateg As Integer
+        Public dtInicio As String
+        Public natAtividade As Integer
+        <XmlIgnore()>
+        Public natAtividadeSpecified As Boolean
+        Public infoComplementares As New EvtTSVInicioInfoTSVInicioInfoComplementares
+        Public mudancaCPF As New EvtTSVInicioInfoTSVInicioMudancaCPF
+        Public afastamento As New EvtTSVInicioInfoTSVInicioAfastamento
+        Public termino As New EvtTSVInicioInfoTSVInicioTermino
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementares
+        Public cargoFuncao As New EvtTSVInicioInfoTSVInicioInfoComplementaresCargoFuncao
+        Public remuneracao As New EvtTSVInicioInfoTSVInicioInfoComplementaresRemuneracao
+        Public FGTS As New EvtTSVInicioInfoTSVInicioInfoComplementaresFGTS
+        Public infoDirigenteSindical As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoDirigenteSindical
+        Public infoTrabCedido As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoTrabCedido
+        Public infoMandElet As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoMandElet
+        Public infoEstagiario As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiario
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresCargoFuncao
+        Public nmCargo, CBOCargo, nmFuncao, CBOFuncao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresRemuneracao
+        Public vrSalFx As Decimal
+        Public undSalFixo As Integer
+        Public dscSalVar As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresFGTS
+        Public dtOpcFGTS As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresInfoDirigenteSindical
+        Public categOrig As Integer
+        Public tpInsc, nrInsc, dtAdmOrig, matricOrig As String
+        Public tpRegTrab, tpRegPrev As Integer
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresInfoTrabCedido
+        Public categOrig As Integer
+        Public cnpjCednt, matricCed, dtAdmCed As String
+        Public tpRegTrab, tpRegPrev As Integer
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresInfoMandElet
+        Public indRemunCargo As String
+        <XmlIgnore()>
+        Public indRemunCargoSpecified As Boolean
+        Public tpRegTrab, tpRegPrev As Integer
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiario
+        Public natEstagio, nivEstagio, areaAtuacao, nrApol, dtPrevTerm As String
+        Public instEnsino As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioInstEnsino
+        Public ageIntegracao As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioAgeIntegracao
+        Public supervisorEstagio As New EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioSupervisorEstagio
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioInstEnsino
+        Public cnpjInstEnsino, nmRazao, dscLograd, nrLograd, bairro, cep, codMunic, uf As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioAgeIntegracao
+        Public cnpjAgntInteg As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioInfoComplementaresInfoEstagiarioSupervisorEstagio
+        Public cpfSupervisor As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioMudancaCPF
+        Public cpfAnt, matricAnt, dtAltCPF, observacao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioAfastamento
+        Public dtIniAfast, codMotAfast As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVInicioInfoTSVInicioTermino
+        Public dtTerm As String
     End Class
 
 End Namespace
