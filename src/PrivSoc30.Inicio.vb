@@ -20,6 +20,11 @@ Partial Module PrivSoc30
         New Tela With {.Titulo = "Cadastro de Benefícios Previdenciários", .Nome = "f77CadBenefPrevid", .Abre = Function() New f77CadBenefPrevid},
         New Tela With {.Titulo = "S-1070 - Tabela de Processos", .Nome = "f77ESOS1070TabProcessos", .Abre = Function() New f77ESOS1070TabProcessos},
         New Tela With {.Titulo = "S-2190 - Registro Preliminar de Admissão", .Nome = "f77ESORegPrelimS2190", .Abre = Function() New f77ESORegPrelimS2190},
+        New Tela With {.Titulo = "S-2200 - Carga Inicial", .Nome = "f77ESOS2100CadInicialVinc", .Abre = Function() AbreVinculo(1)},
+        New Tela With {.Titulo = "S-2200 - Admissões", .Nome = "f77ESOS2100CadInicialVinc", .Abre = Function() AbreVinculo(2)},
+        New Tela With {.Titulo = "S-2300 - Trabalhador Sem Vínculo - Início", .Nome = "f77ESOS2100CadInicialVinc", .Abre = Function() AbreVinculo(3)},
+        New Tela With {.Titulo = "S-2190 - Admissão Preliminar (geração)", .Nome = "f77ESOS2100CadInicialVinc", .Abre = Function() AbreVinculo(4)},
+        New Tela With {.Titulo = "S-2300 - Carga Inicial", .Nome = "f77ESOS2100CadInicialVinc", .Abre = Function() AbreVinculo(8)},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
         New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))},
         New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018 V2", .Nome = "CR_sGeraMapaRiscosNDE012018V2Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscosNDE012018V2Detalhado(e, i, f, t, Pergunta(PerguntaEvento, MapaRiscos)))},
@@ -48,6 +53,13 @@ Partial Module PrivSoc30
         Dim n As Short
         Short.TryParse(pTexto, n)
         Return n
+    End Function
+
+    ''' <summary>The workers' events screen in a mode: 1 S-2200 initial load, 2 admissions, 3 S-2300 starts, 4 S-2190, 8 S-2300 initial load.</summary>
+    Friend Function AbreVinculo(ByVal pTipoEvento As Short) As Form
+        Dim f As New f77ESOS2100CadInicialVinc
+        f.CR_TipoEvento = pTipoEvento
+        Return f
     End Function
 
     ''' <summary>Opens the process screen as its opener does: mode 0 a new process, other the process of the branch and number.</summary>

@@ -422,3 +422,30 @@ CREATE TABLE TIPO_SALARIO (tsaTipoSalario VARCHAR(10) PRIMARY KEY, tsaDenominaca
 CREATE TABLE SINDICATO (sinCodSindicato VARCHAR(10) PRIMARY KEY, sinNome VARCHAR(100), sinCNPJ VARCHAR(14), sinMesDataBase SMALLINT);
 CREATE TABLE GRUPO_HORARIO (CodEmpresa VARCHAR(10) NOT NULL, CodGrupo VARCHAR(10) NOT NULL, QtdHorasSemanais DOUBLE, PRIMARY KEY (CodEmpresa, CodGrupo));
 CREATE TABLE SAU_EXAME_TOXICOLOGICO (CodPessoa INTEGER NOT NULL, DataExame DATE NOT NULL, Resultado VARCHAR(100), PRIMARY KEY (CodPessoa, DataExame));
+
+-- Kinds of person (employee, apprentice, intern ...) with their eSocial category and bond.
+CREATE TABLE TIPO_PESSOA (
+  tppCodTipoPessoa VARCHAR(10) PRIMARY KEY, tppDenominacao VARCHAR(100), tppESParticipaESocial SMALLINT, tppESTipoVinculo SMALLINT,
+  tppESTipoCategoria SMALLINT);
+
+-- Trainings: course attendances, events and courses with their eSocial training code, and regulatory trainings.
+CREATE TABLE TRN_CURSO (crsCodEmpresa VARCHAR(10) NOT NULL, crsCodCurso VARCHAR(10) NOT NULL, crsDenominacao VARCHAR(100), crscodTreiCap VARCHAR(4), PRIMARY KEY (crsCodEmpresa, crsCodCurso));
+CREATE TABLE TRN_EVENTO (eveCodEmpresa VARCHAR(10) NOT NULL, eveCodEvento VARCHAR(10) NOT NULL, eveCodCurso VARCHAR(10) NOT NULL, PRIMARY KEY (eveCodEmpresa, eveCodEvento, eveCodCurso));
+CREATE TABLE CRL_TREINAMENTO (CodEmpresa VARCHAR(10) NOT NULL, CodEvento VARCHAR(10) NOT NULL, CodCurso VARCHAR(10) NOT NULL, CodPessoa INTEGER NOT NULL, PRIMARY KEY (CodEmpresa, CodEvento, CodCurso, CodPessoa));
+CREATE TABLE CRL_CURSO (CodPessoa INTEGER NOT NULL, codTreiCap VARCHAR(4) NOT NULL, PRIMARY KEY (CodPessoa, codTreiCap));
+CREATE TABLE TREINAM_NR (tnrCodPessoa INTEGER NOT NULL, tnrcodTreiCap VARCHAR(4) NOT NULL, PRIMARY KEY (tnrCodPessoa, tnrcodTreiCap));
+
+-- Leaves, their kinds with the eSocial code, and the people's situations (2 away).
+CREATE TABLE TIPO_AFASTAMENTO (tafTipoAfastamento VARCHAR(10) PRIMARY KEY, tafDenominacao VARCHAR(100), tafESCodESocial VARCHAR(2), tafESIntegraeSocial SMALLINT);
+CREATE TABLE HIST_AFASTAMENTO (hafCodPessoa INTEGER NOT NULL, hafTipoAfastamento VARCHAR(10), hafDataInicioAfast DATE NOT NULL, hafDataRetorno DATE, PRIMARY KEY (hafCodPessoa, hafDataInicioAfast));
+CREATE TABLE SITUACAO_PESSOA (sitCodPessoa INTEGER NOT NULL, sitCodSituacao VARCHAR(2), sitDataInicio DATE NOT NULL, sitDataFim DATE, PRIMARY KEY (sitCodPessoa, sitDataInicio));
+
+-- Salary and bonus history with the reasons of change (HSTSALAR) and the bonus tables' values.
+CREATE TABLE HSTSALAR (cadCodDetAssunto VARCHAR(10) PRIMARY KEY, cadDenominacao VARCHAR(100), cadCodRAIS INTEGER);
+CREATE TABLE RGL_HISTORICO_SALARIAL (codPessoa INTEGER NOT NULL, codMotivo VARCHAR(10), ValorSalario DOUBLE, DataAlteracao DATE NOT NULL, PRIMARY KEY (codPessoa, DataAlteracao));
+CREATE TABLE RGL_HISTORICO_GRATIFICACAO (
+  codPessoa INTEGER NOT NULL, codMotivo VARCHAR(10), DataAlteracao DATE NOT NULL, CodEmpresaGratificacao VARCHAR(10), CodTabela VARCHAR(10),
+  DataVigencia DATE, CodGratificacao VARCHAR(10), PRIMARY KEY (codPessoa, DataAlteracao));
+CREATE TABLE GRATIF_VALOR (
+  gvlCodEmpresa VARCHAR(10) NOT NULL, gvlCodTabela VARCHAR(10) NOT NULL, gvlDataVigencia DATE NOT NULL, gvlCodGratificacao VARCHAR(10) NOT NULL,
+  gvlCodCBO VARCHAR(12), gvlDenominacao VARCHAR(100), PRIMARY KEY (gvlCodEmpresa, gvlCodTabela, gvlDataVigencia, gvlCodGratificacao));

@@ -29,7 +29,7 @@ Namespace CRSelMat80
             mCodigos.Clear()
             Dim rs As ADODB.Recordset = CR77Lib.Consulta("SELECT mteCodPessoa, mteNroMatrExterno, mteNomeExtenso FROM MATRICULA_EXTERNA WHERE mteCodEmpresa = ? AND (mteCandidato = 0 OR mteCandidato IS NULL)" & If(pSomenteAtivos, " AND (mteUltSituacao <> '3' OR mteUltSituacao IS NULL)", "") & " ORDER BY mteNomeExtenso", HSIS.CodEmpresa)
             Do While Not rs.EOF
-                cbPessoa.Items.Add(CStr(rs("mteNroMatrExterno").Value) & " - " & CStr(rs("mteNomeExtenso").Value))
+                cbPessoa.Items.Add(rs("mteNroMatrExterno").Value & " - " & rs("mteNomeExtenso").Value)
                 mCodigos.Add(CInt(rs("mteCodPessoa").Value))
                 rs.MoveNext()
             Loop
