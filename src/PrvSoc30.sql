@@ -30,18 +30,18 @@ CREATE TABLE PESSOA_FIS_FUNC (
   pffCodSindicato VARCHAR(255), pffESCECategOrigem VARCHAR(255), pffESCNPJCedente VARCHAR(255),
   pffESCNPJEmpregadorAnterior VARCHAR(255), pffESESAreaAtuacao VARCHAR(255),
   pffESESCodAgenteIntegracao VARCHAR(255), pffESESCodInstEnsino VARCHAR(255),
-  pffESESCoordEstagioCPF VARCHAR(255), pffESESNatEstagio VARCHAR(255), pffESESNivEstagio VARCHAR(255),
-  pffESESNrApolice VARCHAR(255), pffESIdAbPerman VARCHAR(255), pffESIdRemCrgCedente VARCHAR(255),
-  pffESIdTetoRegGeral VARCHAR(255), pffESIndAdmissao VARCHAR(255), pffESMSCNPJOrigem VARCHAR(255),
+  pffESESCoordEstagioCPF VARCHAR(255), pffESESNatEstagio SMALLINT, pffESESNivEstagio VARCHAR(255),
+  pffESESNrApolice VARCHAR(255), pffESIdAbPerman SMALLINT, pffESIdRemCrgCedente SMALLINT,
+  pffESIdTetoRegGeral SMALLINT, pffESIndAdmissao SMALLINT, pffESMSCNPJOrigem VARCHAR(255),
   pffESMSCategOrigem VARCHAR(255), pffESMSMatricOrigem VARCHAR(255), pffESMatriculaAnterior VARCHAR(255),
-  pffESMatriculaCedente VARCHAR(255), pffESNatAtividade VARCHAR(255), pffESObsVincAnterior VARCHAR(255),
-  pffESProcJud VARCHAR(255), pffESTpAdmissao VARCHAR(255), pffESTpProvim VARCHAR(255),
-  pffESTpRegimeJor VARCHAR(255), pffESTpRegimePrev VARCHAR(255), pffESTpRegimeTrab VARCHAR(255),
+  pffESMatriculaCedente VARCHAR(255), pffESNatAtividade SMALLINT, pffESObsVincAnterior VARCHAR(255),
+  pffESProcJud VARCHAR(255), pffESTpAdmissao SMALLINT, pffESTpProvim SMALLINT,
+  pffESTpRegimeJor SMALLINT, pffESTpRegimePrev SMALLINT, pffESTpRegimeTrab SMALLINT,
   pffESUnidSalVariavel VARCHAR(255), pffEScpfAntMdCpf VARCHAR(255), pffEScpfSubstituido VARCHAR(255),
-  pffESmatricAntMdCpf VARCHAR(255), pffESmotivoContratacao VARCHAR(255), pffESobservacaoMdCpf VARCHAR(255),
+  pffESmatricAntMdCpf VARCHAR(255), pffESmotivoContratacao SMALLINT, pffESobservacaoMdCpf VARCHAR(255),
   pffRacaCor VARCHAR(255), pffESJustifContr VARCHAR(255), pffESNrInscrEstabVinc VARCHAR(255),
   pffESNrProcJudEstat VARCHAR(255), pffESTAprdNrInscr VARCHAR(255), pffESTAprdTpInscr VARCHAR(255),
-  pffESTTpPlanRP VARCHAR(255), pffESTpInscrEstabVinc VARCHAR(255), pffESJustifProrrogContr VARCHAR(255));
+  pffESTTpPlanRP SMALLINT, pffESTpInscrEstabVinc SMALLINT, pffESJustifProrrogContr VARCHAR(255));
 
 -- Code tables by name (TPBNPRPP benefit types, TPCEBNPR cessation reasons ...), read by pick lists and descriptions.
 CREATE TABLE CAD_CARACTERISTICA (
@@ -404,15 +404,15 @@ CREATE TABLE PESSOA_PESS (
   pesESEndCodMunicipio VARCHAR(255), pesESEndTpLogradouro VARCHAR(255), pesESExtBairro VARCHAR(255),
   pesESExtCodPostal VARCHAR(255), pesESExtComplemento VARCHAR(255), pesESExtDescLogradouro VARCHAR(255),
   pesESExtNomeCidade VARCHAR(255), pesESExtNrLogradouro VARCHAR(255), pesESExtPaisResidencia VARCHAR(255),
-  pesESResidExterior VARCHAR(255), pesEmail VARCHAR(255), pesEndBairro VARCHAR(255), pesEndCEP VARCHAR(255),
+  pesESResidExterior SMALLINT, pesEmail VARCHAR(255), pesEndBairro VARCHAR(255), pesEndCEP VARCHAR(255),
   pesEndComplem VARCHAR(255), pesEndEstado VARCHAR(255), pesEndNumero VARCHAR(255), pesEndRua VARCHAR(255),
   pesTelefone VARCHAR(255), pesTipoPessoa VARCHAR(255));
 CREATE TABLE PESSOA_FISICA (
   pfiCodPessoa INTEGER PRIMARY KEY, pfiPISNumeroDigito VARCHAR(11), pfiESCotaPNE VARCHAR(1),
-  pfiDataNascimento DATE, pfiCPFNumeroDigito VARCHAR(255), pfiESDeficDeAuditiva VARCHAR(255),
-  pfiESDeficDeIntelectual VARCHAR(255), pfiESDeficDeMental VARCHAR(255), pfiESDeficDeMotora VARCHAR(255),
-  pfiESDeficDeVisual VARCHAR(255), pfiESDeficObservacao VARCHAR(255), pfiESDeficReabilitado VARCHAR(255),
-  pfiESEstrClassifCond VARCHAR(255), pfiESEstrTmpResid VARCHAR(255), pfiESNascCodPaisNascto VARCHAR(255),
+  pfiDataNascimento DATE, pfiCPFNumeroDigito VARCHAR(255), pfiESDeficDeAuditiva SMALLINT,
+  pfiESDeficDeIntelectual SMALLINT, pfiESDeficDeMental SMALLINT, pfiESDeficDeMotora SMALLINT,
+  pfiESDeficDeVisual SMALLINT, pfiESDeficObservacao VARCHAR(255), pfiESDeficReabilitado SMALLINT,
+  pfiESEstrClassifCond SMALLINT, pfiESEstrTmpResid SMALLINT, pfiESNascCodPaisNascto VARCHAR(255),
   pfiEstadoCivil VARCHAR(255), pfiGrauInstrucao VARCHAR(255), pfiNacionalidade VARCHAR(255),
   pfiSexo VARCHAR(255), pfiNomeSocial VARCHAR(255));
 

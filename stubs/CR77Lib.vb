@@ -430,12 +430,12 @@ Namespace CR77Lib
 
         ''' <summary>
         ''' A person admitted by transfer (eSocial admission types 2 to 4) began the bond at
-        ''' pInicioVinculo: pDataInicio gets it and 1 returns; 0 otherwise, pDataInicio unchanged.
+        ''' pInicioVinculo: pDataInicio gets it and 1 returns; otherwise pDataInicio is "" and 0 returns.
         ''' </summary>
         Public Function CR_f77BuscaTransfEntradaEmpresa(ByVal pCodEmpresa As String, ByVal pNroFilial As Short, ByVal pCodPessoa As Integer, ByVal pDataReferencia As Object, ByRef pDataInicio As Object, ByVal pTpAdmissao As Object, ByVal pInicioVinculo As Object) As Short
-            If Val(pTpAdmissao & "") < 2 OrElse Val(pTpAdmissao & "") > 4 OrElse Not IsDate(pInicioVinculo) Then Return 0
-            pDataInicio = pInicioVinculo
-            Return 1
+            Dim transferido As Boolean = Val(pTpAdmissao & "") >= 2 AndAlso Val(pTpAdmissao & "") <= 4 AndAlso IsDate(pInicioVinculo)
+            pDataInicio = If(transferido, pInicioVinculo, "")
+            Return If(transferido, 1S, 0S)
         End Function
 
         ''' <summary>The job's title in CES_CARGO; "" when absent.</summary>

@@ -17,10 +17,13 @@ Namespace CRCadPes80
         Public CR_oRetorno As Integer
 
         Public CR_EEMNroFilial As Short
+        Public CR_PESESResidExterior, CR_PFFESESNatEstagio, CR_PFFESIdAbPerman, CR_PFFESIdRemCrgCedente, CR_PFFESIdTetoRegGeral, CR_PFFESIndAdmissao, CR_PFFESNatAtividade, CR_PFFESTpAdmissao As Short
+        Public CR_PFFESTpProvim, CR_PFFESTpRegimeJor, CR_PFFESTpRegimePrev, CR_PFFESTpRegimeTrab, CR_PFFESmotivoContratacao, CR_PFIESDeficDeAuditiva, CR_PFIESDeficDeIntelectual, CR_PFIESDeficDeMental As Short
+        Public CR_PFIESDeficDeMotora, CR_PFIESDeficDeVisual, CR_PFIESDeficReabilitado, CR_PFIESEstrClassifCond, CR_PFIESEstrTmpResid, CR_pffESTTpPlanRP, CR_pffESTpInscrEstabVinc As Short
         Public CR_EEMNomeExtenso As String
         Public CR_PESESEndCodMunicipio, CR_PESESEndTpLogradouro, CR_PESESExtBairro, CR_PESESExtCodPostal As String
         Public CR_PESESExtComplemento, CR_PESESExtDescLogradouro, CR_PESESExtNomeCidade, CR_PESESExtNrLogradouro As String
-        Public CR_PESESExtPaisResidencia, CR_PESESResidExterior, CR_PESEmail, CR_PESEndBairro, CR_PESEndCEP As String
+        Public CR_PESESExtPaisResidencia, CR_PESEmail, CR_PESEndBairro, CR_PESEndCEP As String
         Public CR_PESEndComplem, CR_PESEndEstado, CR_PESEndNumero, CR_PESEndRua, CR_PESTelefone, CR_PESTipoPessoa As String
         Public CR_PFFValorSalario As Double
         Public CR_PFFNroRegistro As Integer
@@ -29,19 +32,17 @@ Namespace CRCadPes80
         Public CR_PFFESdtAltCPFMdCpf As Object
         Public CR_PFFCodCargo, CR_PFFCodHorario, CR_PFFCodSindicato, CR_PFFESCECategOrigem, CR_PFFESCNPJCedente As String
         Public CR_PFFESCNPJEmpregadorAnterior, CR_PFFESESAreaAtuacao, CR_PFFESESCodAgenteIntegracao, CR_PFFESESCodInstEnsino As String
-        Public CR_PFFESESCoordEstagioCPF, CR_PFFESESNatEstagio, CR_PFFESESNivEstagio, CR_PFFESESNrApolice As String
-        Public CR_PFFESIdAbPerman, CR_PFFESIdRemCrgCedente, CR_PFFESIdTetoRegGeral, CR_PFFESIndAdmissao As String
+        Public CR_PFFESESCoordEstagioCPF, CR_PFFESESNivEstagio, CR_PFFESESNrApolice As String
         Public CR_PFFESMSCNPJOrigem, CR_PFFESMSCategOrigem, CR_PFFESMSMatricOrigem, CR_PFFESMatriculaAnterior As String
-        Public CR_PFFESMatriculaCedente, CR_PFFESNatAtividade, CR_PFFESObsVincAnterior, CR_PFFESProcJud As String
-        Public CR_PFFESTpAdmissao, CR_PFFESTpProvim, CR_PFFESTpRegimeJor, CR_PFFESTpRegimePrev, CR_PFFESTpRegimeTrab As String
+        Public CR_PFFESMatriculaCedente, CR_PFFESObsVincAnterior, CR_PFFESProcJud As String
         Public CR_PFFESUnidSalVariavel, CR_PFFEScpfAntMdCpf, CR_PFFEScpfSubstituido, CR_PFFESmatricAntMdCpf As String
-        Public CR_PFFESmotivoContratacao, CR_PFFESobservacaoMdCpf, CR_PFFRacaCor, CR_pffESJustifContr As String
+        Public CR_PFFESobservacaoMdCpf, CR_PFFRacaCor, CR_pffESJustifContr As String
         Public CR_pffESNrInscrEstabVinc, CR_pffESNrProcJudEstat, CR_pffESTAprdNrInscr, CR_pffESTAprdTpInscr As String
-        Public CR_pffESTTpPlanRP, CR_pffESTpInscrEstabVinc, CR_pffESJustifProrrogContr As String
+        Public CR_pffESJustifProrrogContr As String
         Public CR_PFIDataNascimento As Object
-        Public CR_PFIPISNumeroDigito, CR_PFICPFNumeroDigito, CR_PFIESDeficDeAuditiva, CR_PFIESDeficDeIntelectual, CR_PFIESDeficDeMental As String
-        Public CR_PFIESDeficDeMotora, CR_PFIESDeficDeVisual, CR_PFIESDeficObservacao, CR_PFIESDeficReabilitado As String
-        Public CR_PFIESEstrClassifCond, CR_PFIESEstrTmpResid, CR_PFIESNascCodPaisNascto, CR_PFIEstadoCivil As String
+        Public CR_PFIPISNumeroDigito, CR_PFICPFNumeroDigito As String
+        Public CR_PFIESDeficObservacao As String
+        Public CR_PFIESNascCodPaisNascto, CR_PFIEstadoCivil As String
         Public CR_PFIGrauInstrucao, CR_PFINacionalidade, CR_PFISexo, CR_pfiNomeSocial As String
         Public CR_PFUDtInicioContrato, CR_PFUDtTermProrrogContr, CR_PFUDtTerminoContrato As Object
         Public CR_PFUCodGRPS As Short
