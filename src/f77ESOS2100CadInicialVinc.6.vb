@@ -155,10 +155,8 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                             viTipoCategoria = ""
                             viTipoVinculo = ""
                             viHipLeg = ""
-                            ' vtESTipoCategoria must have entries up to index 15, and
-                            ' vtESTipoVinculo up to index 10. A shorter array raises an error that
-                            ' goes to L_Err. A code missing from a table leaves its column empty.
-                            For iCtLinha = 1 To 15
+                            ' A code missing from a table leaves its column empty.
+                            For iCtLinha = 1 To UBound(vtESTipoCategoria)
                                 If .ESTipoCategoria = vtESTipoCategoria(iCtLinha).CodTipo Then
                                     viTipoCategoria = vtESTipoCategoria(iCtLinha).DenTipo
                                     Exit For

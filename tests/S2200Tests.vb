@@ -46,10 +46,44 @@ Public Class S2200Tests
         f.txeDataInicial.Text = "01/" & Format(Today, "MM/yyyy")
         f.txeDataFinal.Text = Format(New Date(Today.Year, Today.Month, Date.DaysInMonth(Today.Year, Today.Month)), "dd/MM/yyyy")
         f.cmdAtualizacao.PerformClick()
-        Console.WriteLine(String.Join(" | ", Mensagens))
         Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2200'"))
         Dim rs As ADODB.Recordset = Sql("SELECT * FROM ESO_CAD_TRABALHADOR")
         Assert.Equal("52998224725", rs("cpfTrab").Value)
         Assert.Equal("N", rs("cadIni").Value)
+    End Sub
+
+    Private Function Gera(ByVal titulo As String) As f77ESOS2100CadInicialVinc
+        Dim f As f77ESOS2100CadInicialVinc = Tela(titulo)
+        f.SSTab1.Tab = 1
+        f.txeDataInicial.Text = "01/" & Format(Today, "MM/yyyy")
+        f.txeDataFinal.Text = Format(New Date(Today.Year, Today.Month, Date.DaysInMonth(Today.Year, Today.Month)), "dd/MM/yyyy")
+        f.cmdAtualizacao.PerformClick()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub ABatch_FillsTheGrid_AndEnvioWritesASignedS2200Xml()
+        CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
+        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões")
+        Assert.Equal(1, f.lstLista.ListCount)
+        Assert.Matches("^\d\d/\d\d/\d{4} - \d\d:\d\d:\d\d - 0001$", CStr(f.lstLista.Items(0)))
+        f.SSTab1.Tab = 0
+        f.lstLista.SelectedIndex = 0
+        Assert.Equal("52998224725", f.GridHeader.TextMatrix(1, 6))
+        f.cmdExportacao.PerformClick()
+        Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
+        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value)
+        Assert.Equal("S", Sql("SELECT Exportado FROM ESO_CAD_TRABALHADOR")("Exportado").Value)
+        Dim xml As New XmlDocument With {.PreserveWhitespace = True}
+        xml.Load(PastaXml & "S2200_" & idEvento & ".xml")
+        Dim ns As New XmlNamespaceManager(xml.NameTable)
+        ns.AddNamespace("e", xml.DocumentElement.NamespaceURI)
+        Assert.Equal("52998224725", xml.SelectSingleNode("//e:trabalhador/e:cpfTrab", ns).InnerText)
+        Assert.Equal("Ana Souza", xml.SelectSingleNode("//e:trabalhador/e:nmTrab", ns).InnerText)
+        Assert.Equal(Mes & "-05", xml.SelectSingleNode("//e:infoCeletista/e:dtAdm", ns).InnerText)
+        Assert.Equal("ES-501", xml.SelectSingleNode("//e:vinculo/e:matricula", ns).InnerText)
+        Dim assinatura As New SignedXml(xml)
+        assinatura.LoadXml(CType(xml.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
+        Assert.True(assinatura.CheckSignature())
     End Sub
 End Class
