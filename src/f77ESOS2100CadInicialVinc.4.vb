@@ -322,7 +322,7 @@ Partial Class f77ESOS2100CadInicialVinc
         iFilialResp = Val(CR77Lib.oModObj.CR_f77GetParamEmpESocial(CR77LibLogin.HSIS.CodEmpresa, 1))
         If iFilialResp = 0 Then
             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-            Exit Sub
+            GoTo Sai
         End If
         ' The button stays disabled from here on and is enabled again only at Sai.
         cmdAtualizacao.Enabled = False
@@ -937,6 +937,7 @@ Partial Class f77ESOS2100CadInicialVinc
                         .cadIni = "N"
                     End If
                     If mTipoEvento = 1 Or mTipoEvento = 8 Then
+                        cmotiAfast = ""
                         Call pSePessTemAfast(Alunos.Fields("mteCodPessoa").Value, dt1, cDtIniAfast, cmotiAfast)
                         .CodMotAfast = cmotiAfast
                         .dtIniAfast = cDtIniAfast
@@ -1192,7 +1193,7 @@ Partial Class f77ESOS2100CadInicialVinc
                                 .bairroInstEnsTSVES = CR77Lib.ESO_Valida_Texto(ByVal6(oInstEns.BairroInst), 60)
                                 .cepInstEnsTSVES = oInstEns.CEPInst
                                 .codMunicipioInstEnsTSVES = oInstEns.CodMunicipioInst
-                                .ufAgIntTSVES = oInstEns.UFInst
+                                .ufInstEnsTSVES = oInstEns.UFInst
                             End If
                             oAgInt.CodAgenteIntegr = F_LEGAIS.oCadPes.CR_PFFESESCodAgenteIntegracao
                             oAgInt.TotalSet = False

@@ -41,11 +41,11 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
         On Error GoTo L_Err
 
-        GridHeader.Redraw = False
-
         If lstLista.Text = "" Then
             Exit Sub
         End If
+
+        GridHeader.Redraw = False
         Call sMontaGrid()
 
         ilacoEmp = 0

@@ -133,6 +133,12 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         ' The first row is reached by jumping to Continua2, which tests EOF again and enters
         ' Repete2. bGerouIndividual starts True only when there is at least one row. An empty
         ' batch goes straight to Fim2 and ends with the "no XML" message, listing no ids.
+        ' The output folder is checked before any record is marked exported.
+        If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
+            MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+            Exit Sub
+        End If
+
         If oRs1.EOF = False Then
             bGerouIndividual = True
             iCont = 0
@@ -422,7 +428,7 @@ Repete2:
                 eSocialInfoRegimeTrabInfoEstatutario.dtExercicio = If(IsDBNull(oRs1.Fields("dtExercicioEstat").Value), Empty6, CR77Lib.ESO_Valida_Data(oRs1.Fields("dtExercicioEstat").Value))
 
                 eSocialInfoRegimeTrabInfoEstatutario.tpPlanRP = If(IsDBNull(oRs1.Fields("tpPlanRP").Value), Empty6, If(oRs1.Fields("tpPlanRP").Value = 0, Empty6, oRs1.Fields("tpPlanRP").Value))
-                eSocialInfoRegimeTrabInfoEstatutario.indTetoRGPS = If(IsDBNull(oRs1.Fields("indTetoRGPS").Value), Empty6, If(oRs1.Fields("tpPindTetoRGPSlanRP").Value = 0, Empty6, oRs1.Fields("indTetoRGPS").Value))
+                eSocialInfoRegimeTrabInfoEstatutario.indTetoRGPS = If(IsDBNull(oRs1.Fields("indTetoRGPS").Value), Empty6, If(oRs1.Fields("indTetoRGPS").Value = 0, Empty6, oRs1.Fields("indTetoRGPS").Value))
                 ' indAbonoPerm is flagged only when filled. dtIniAbono below is flagged only when
                 ' it passes IsDate.
                 If (Not IsDBNull(oRs1.Fields("indAbonoPerm").Value)) AndAlso (oRs1.Fields("indAbonoPerm").Value <> "") Then
@@ -762,14 +768,6 @@ Repete2:
             End If
         Else
             eSocial.evtAdmissao.vinculo.cessao = Nothing
-        End If
-
-        ' This check runs inside the per-record loop, after the current record was already marked
-        ' exported. An empty folder parameter ends the whole run here, without closing the
-        ' progress window or the recordsets.
-        If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
-            MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
-            Exit Sub
         End If
 
         ' The output folder is created when it does not exist.

@@ -86,6 +86,12 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             Exit Sub
         End If
 
+        ' The output folder is checked before any row is marked exported.
+        If gCaminhoGeraXMLeSocial = "" Then
+            MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
+            Exit Sub
+        End If
+
         If Not oRs.EOF Then
             ' The run only starts as successful when at least one row exists. An empty selection
             ' leaves this False, so the user gets the "no files generated" warning and the event
@@ -326,7 +332,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoDirigenteSindical.dtAdmOrig = If(IsDBNull(oRs("dtAdmissaoOrigemTSVDS").Value), Empty6, ESO_Valida_Data(oRs("dtAdmissaoOrigemTSVDS").Value))
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoDirigenteSindical.matricOrig = If(IsDBNull(oRs("matricOrigemTSVDS").Value), Empty6, If(oRs("matricOrigemTSVDS").Value = "", Empty6, oRs("matricOrigemTSVDS").Value))
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoDirigenteSindical.tpRegTrab = If(IsDBNull(oRs("tpRegimeTrab").Value), 0, oRs("tpRegimeTrab").Value)
-                    vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoDirigenteSindical.tpRegPrev = If(IsDBNull(oRs("tpRegPrev").Value), 0, oRs("tpRegPrev").Value)
+                    vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoDirigenteSindical.tpRegPrev = If(IsDBNull(oRs("tpRegimePrev").Value), 0, oRs("tpRegimePrev").Value)
                 Else
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoDirigenteSindical = Nothing
                 End If
@@ -339,7 +345,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoTrabCedido.matricCed = If(IsDBNull(oRs("matriculaCedente").Value), "", oRs("matriculaCedente").Value)
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoTrabCedido.dtAdmCed = If(IsDBNull(oRs("dtAdmissaoCedente").Value), Empty6, ESO_Valida_Data(oRs("dtAdmissaoCedente").Value))
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoTrabCedido.tpRegTrab = If(IsDBNull(oRs("tpRegimeTrab").Value), 0, oRs("tpRegimeTrab").Value)
-                    vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoTrabCedido.tpRegPrev = If(IsDBNull(oRs("tpRegPrev").Value), 0, oRs("tpRegPrev").Value)
+                    vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoTrabCedido.tpRegPrev = If(IsDBNull(oRs("tpRegimePrev").Value), 0, oRs("tpRegimePrev").Value)
                 Else
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoTrabCedido = Nothing
                 End If
@@ -354,7 +360,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                         vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoMandElet.indRemunCargoSpecified = False
                     End If
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoMandElet.tpRegTrab = If(IsDBNull(oRs("tpRegimeTrab").Value), 0, oRs("tpRegimeTrab").Value)
-                    vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoMandElet.tpRegPrev = If(IsDBNull(oRs("tpRegPrev").Value), 0, oRs("tpRegPrev").Value)
+                    vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoMandElet.tpRegPrev = If(IsDBNull(oRs("tpRegimePrev").Value), 0, oRs("tpRegimePrev").Value)
                 Else
                     vARP.evtTSVInicio.infoTSVInicio.infoComplementares.infoMandElet = Nothing
                 End If
@@ -437,13 +443,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
                 '*****************************************************************************
                 'Não salvar no mesmo diretorio *****
-                If gCaminhoGeraXMLeSocial = "" Then
-                    ' This check sits inside the loop, so an empty path stops the run on the first
-                    ' row. That row has already been flagged as exported, and the summary message
-                    ' and recordset closing are never reached.
-                    MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
-                    Exit Sub
-                ElseIf Dir6(gCaminhoGeraXMLeSocial, vbDirectory) = "" Then
+                If Dir6(gCaminhoGeraXMLeSocial, vbDirectory) = "" Then
                     ' MkDir creates only the last folder of the path, so its parent must already
                     ' exist.
                     MkDir(gCaminhoGeraXMLeSocial)
@@ -515,6 +515,7 @@ Erro:
         ' Erl returns the last numeric label passed, so errors after label 10825 report 10825 and
         ' errors before it report 0.
         vErro = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
+        oProgresso.CR_Termina()
         Exit Sub
         Resume
 

@@ -85,6 +85,12 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             Exit Sub
         End If
 
+        ' The output folder is checked before any row is marked exported.
+        If gCaminhoGeraXMLeSocial = "" Then
+            MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+            Exit Sub
+        End If
+
         If Not lSet.EOF Then
             iStatus = True
             iCont = 0
@@ -177,13 +183,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                     x.evtAdmPrelim.infoRegPrelim.infoRegCTPS.dtTermSpecified = False
                 End If
 
-                ' This check runs after this row's UPDATE, so an empty path leaves that row
-                ' already marked exported.
-                If gCaminhoGeraXMLeSocial = "" Then
-                    MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
-                    Exit Sub
-                End If
-
                 If Dir6(gCaminhoGeraXMLeSocial, VB.FileAttribute.Directory) = "" Then
                     MkDir(gCaminhoGeraXMLeSocial)
                 End If
@@ -244,6 +243,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
 hErro:
         iRetorno = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Exportação XML ambiente eSocial Lin.: " & Erl, 0)
+        oProgresso.CR_Termina()
         Exit Sub
     End Sub
 
