@@ -86,4 +86,34 @@ Public Class S2200Tests
         assinatura.LoadXml(CType(xml.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
         Assert.True(assinatura.CheckSignature())
     End Sub
+
+    <Fact>
+    Public Sub CargaInicial_TakesEveryoneAdmittedUpToTheReferenceDate_AsInitialLoad()
+        Dim f As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
+        f.SSTab1.Tab = 1
+        f.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
+        f.cmdAtualizacao.PerformClick()
+        Assert.Equal(2, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2200' AND cadIni = 'S'"))
+        f.SSTab1.Tab = 1
+        f.txeDataReferencia.Text = ""
+        f.cmdAtualizacao.PerformClick()
+        Assert.Equal("Informe as duas datas do período.", Mensagens.Last())
+    End Sub
+
+    <Fact>
+    Public Sub TrabalhadorSemVinculo_GeneratesS2300ForTheInterns_AndItsSignedXml()
+        CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
+        Sql("INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNomeExtenso, mteNroMatrExterno, mteCandidato, mteUltSituacao) VALUES (30, '1', 1, 'Caio Reis', 503, 0, '1')")
+        Sql("INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesESResidExterior) VALUES (30, '5', 0); INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiDataNascimento, pfiSexo) VALUES (30, '39053344705', '2004-02-03', '1')")
+        Sql("INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo, pffESMatrESocialTx, pffValorSalario, pffCodHorario, pffESESNatEstagio, pffESESNivEstagio) VALUES (30, '10', 'ES-503', 900, 'H1', 1, '1')")
+        Sql("INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuTipoContrato, pfuESCodCateg, pfuCodGRPS, pfuTipoSalario) VALUES (30, '01', '" & Mes & "-07', '1', '901', 1, '5')")
+        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2300 - Trabalhador Sem Vínculo - Início")
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2300' AND cpfTrab = '39053344705'"))
+        f.SSTab1.Tab = 0
+        f.lstLista.SelectedIndex = 0
+        f.cmdExportacao.PerformClick()
+        Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
+        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value)
+        Assert.True(File.Exists(PastaXml & "S2300_" & idEvento & ".xml"))
+    End Sub
 End Class
