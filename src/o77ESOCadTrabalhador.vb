@@ -45,9 +45,11 @@ Friend Class o77ESOCadTrabalhador
             lsSql = lsSql & " AND chvIdentificacao = ?"
             valores.Add(chvIdentificacao)
         End If
-        If idEvento & "" <> "" Then
+        ' gAbrirSomenteEvento, set by a caller that opens one event, limits the set to idEvento once.
+        If CR77LibWS_eSocial.gAbrirSomenteEvento And idEvento & "" <> "" Then
             lsSql = lsSql & " AND idEvento = ?"
             valores.Add(idEvento)
+            CR77LibWS_eSocial.gAbrirSomenteEvento = False
         End If
         sMontaSet(lsSql & " ORDER BY nomeTrab", valores.ToArray())
     End Sub

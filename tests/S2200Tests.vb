@@ -116,4 +116,35 @@ Public Class S2200Tests
         Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value)
         Assert.True(File.Exists(PastaXml & "S2300_" & idEvento & ".xml"))
     End Sub
+
+    <Fact>
+    Public Sub EditaSalva_ChangesTheControlFieldsWithAudit_AndExcluiDeletesARowOrTheWholeBatch()
+        Sql("UPDATE PESSOA_FUNC SET pfuDtInicioContrato = '" & Mes & "-06' WHERE pfuCodPessoa = 20")
+        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões")
+        f.SSTab1.Tab = 0
+        f.lstLista.SelectedIndex = 0
+        Clica(f.GridHeader, 1)
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbEDIT)
+        f.txCampo(4).Text = "1.2.345"
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crTbSalvar)
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "nrReciboRetorno = '1.2.345'"))
+        Assert.Equal(1, Conta("AUDITORIA", "audTexto LIKE 'S2200 Admissões/Edita/%Recibo Retorno Informado: 1.2.345'"))
+
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbEDIT)
+        f.txCampo(4).Text = "9"
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbCancel)
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "nrReciboRetorno = '1.2.345'"))
+
+        Clica(f.GridHeader, 1)
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbEDIT)
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbDELETE)
+        Assert.Equal("Confirma a exclusão?", Mensagens.Last())
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR"))
+
+        f.lstLista.SelectedIndex = -1
+        f.lstLista.SelectedIndex = 0
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbDELETE)
+        Assert.StartsWith(" Você confirma a exclusão de toda geração", Mensagens.Last())
+        Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR"))
+    End Sub
 End Class
