@@ -34,8 +34,8 @@ Friend Class f77ESOS2100CadInicialVincDep
     Private Sub Form_Load() Handles MyBase.Load
         Text = "Dependentes - " & CR_NroMatricula & " - " & CR_NomeTrabalhador
         Dim oCmd As New ADODB.Command With {.ActiveConnection = HSIS.BDConexao,
-            .CommandText = "SELECT * FROM ESO_CAD_TRABALHADOR_DEP WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND NroFilial = ? AND chvIdentificacao = ? ORDER BY NroDependente"}
-        For Each v As Object In {CDate(CR_DataGeracao), CR_HoraGeracao, CR_CodEmpresa, CR_NroFilial, CR_chvIdentificacao}
+            .CommandText = "SELECT * FROM ESO_CAD_TRABALHADOR_DEP WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND chvIdentificacao = ? ORDER BY NroDependente"}
+        For Each v As Object In {CDate(CR_DataGeracao), CR_HoraGeracao, CR_CodEmpresa, CR_chvIdentificacao}
             oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, v))
         Next
         Dim Rst As ADODB.Recordset = oCmd.Execute()

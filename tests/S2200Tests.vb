@@ -147,4 +147,45 @@ Public Class S2200Tests
         Assert.StartsWith(" Você confirma a exclusão de toda geração", Mensagens.Last())
         Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR"))
     End Sub
+
+    <Fact>
+    Public Sub ExclusaoEventos_MakesS3000RowsOfTheMarkedSentRows_AndRefusesRowsWithoutReceipt()
+        Sql("UPDATE PESSOA_FUNC SET pfuDtInicioContrato = '" & Mes & "-06' WHERE pfuCodPessoa = 20")
+        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões")
+        Sql("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S', nrReciboRetorno = '1.1.777' WHERE cpfTrab = '52998224725'")
+        f.SSTab1.Tab = 0
+        f.lstLista.SelectedIndex = 0
+        Clica(f.GridHeader, 1)
+        f.cmdExcluiEvento.PerformClick()
+        Clica(f.GridHeader, 2)
+        Assert.Equal("Somente registros com Recibo de Retorno do ambiente do eSocial podem ser selecionados!", Mensagens.Last())
+        Clica(f.GridHeader, 1)
+        f.cmdGeraExclEvento.PerformClick()
+        Assert.StartsWith("Foi gerado o evento de exclusão", Mensagens.Last())
+        Dim rs As ADODB.Recordset = Sql("SELECT * FROM ESO_EXCL_EVENTOS")
+        Assert.Equal("S-2200", rs("Evento").Value)
+        Assert.Equal("1.1.777", rs("nrReciboEvento").Value)
+        Assert.Equal("52998224725", rs("cpfTrab").Value)
+        Assert.Equal("E", Sql("SELECT Exportado FROM ESO_CAD_TRABALHADOR WHERE cpfTrab = '52998224725'")("Exportado").Value)
+        Assert.Equal(1, Conta("ESO_EXCL_EVENTOS"))
+    End Sub
+
+    <Fact>
+    Public Sub Dependentes_ShowsTheWorkersDependantsOfTheBatch()
+        Sql("INSERT INTO DEPENDENTE (CodPessoa, NroDepend, ESTpDepESocial, NomeDepend, DataNascDep, CPFNumeroDigito, SexoDepend, ValidoIRRF, IdadeLimiteIRRF, ValidoSalFam, IdadeLimiteSF, ESIncapFisicaMental) VALUES (10, 1, '03', 'Lia Souza', '2015-04-02', '39053344705', '1', 1, 21, 1, 14, 0)")
+        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões")
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR_DEP", "nomeDep = 'Lia Souza'"))
+        f.SSTab1.Tab = 0
+        f.lstLista.SelectedIndex = 0
+        Clica(f.GridHeader, 1)
+        Dim dependentes As f77ESOS2100CadInicialVincDep = Nothing
+        AddHandler Application.Idle, Sub()
+                                         If dependentes Is Nothing Then
+                                             dependentes = Application.OpenForms.OfType(Of f77ESOS2100CadInicialVincDep)().FirstOrDefault()
+                                             If dependentes IsNot Nothing Then dependentes.Close()
+                                         End If
+                                     End Sub
+        f.cmdDependentes.PerformClick()
+        Assert.Equal("Lia Souza", dependentes.lvDependentes.Items(0).SubItems(2).Text)
+    End Sub
 End Class
