@@ -188,4 +188,41 @@ Public Class S2200Tests
         f.cmdDependentes.PerformClick()
         Assert.Equal("Lia Souza", dependentes.lvDependentes.Items(0).SubItems(2).Text)
     End Sub
+
+    <Fact>
+    Public Sub AdmissaoPreliminar_GeneratesS2190RowsAndExportsThem()
+        CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
+        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2190 - Admissão Preliminar (geração)")
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2190'"))
+        f.SSTab1.Tab = 0
+        f.lstLista.SelectedIndex = 0
+        f.cmdExportacao.PerformClick()
+        Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
+        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value)
+        Assert.True(File.Exists(PastaXml & "S2190_" & idEvento & ".xml"))
+    End Sub
+
+    <Fact>
+    Public Sub F4WritesTheGrid_ACallerOpensItsEvent_AndADoubleClickOpensThePanel()
+        Gera("S-2200 - Admissões").Close()
+        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value)
+        Dim f As f77ESOS2100CadInicialVinc = CType(PrivSoc30.AbreVinculo(2), f77ESOS2100CadInicialVinc)
+        f.CR_IdEvento = idEvento
+        Mostra(f)
+        CType(f, Form).Activate()
+        Application.DoEvents()
+        Assert.Equal("52998224725", f.GridHeader.TextMatrix(1, 6))
+
+        f.GridHeader.Row = 1
+        f.GridHeader.Col = 2
+        Tecla(f, Keys.F4)
+        Assert.Contains("52998224725", File.ReadAllText(CR77LibLogin.HSIS.DiretorioTemp & "S2200.csv"))
+
+        Clica(f.GridHeader, 1, True)
+        Application.DoEvents()
+        Dim painel As f77ESOPainelComunicacaoResumo = Application.OpenForms.OfType(Of f77ESOPainelComunicacaoResumo)().Single()
+        CType(painel, Form).Activate()
+        Assert.Contains(idEvento, painel.txResumo.Text)
+        painel.Close()
+    End Sub
 End Class
