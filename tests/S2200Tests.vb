@@ -225,4 +225,40 @@ Public Class S2200Tests
         Assert.Contains(idEvento, painel.txResumo.Text)
         painel.Close()
     End Sub
+
+    <Fact>
+    Public Sub CargaInicialTSV_AndThePersonSelector_LimitWhoIsGenerated()
+        Dim f As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
+        f.cmdTodDes(2).PerformClick()
+        f.CRMATR1.cbPessoa.SelectedIndex = f.CRMATR1.cbPessoa.Items.IndexOf("502 - Bruno Lima")
+        Assert.Equal(1, f.lstDados(3).ListCount)
+        f.SSTab1.Tab = 1
+        f.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
+        f.cmdAtualizacao.PerformClick()
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR"))
+        Assert.Equal("11144477735", Sql("SELECT cpfTrab FROM ESO_CAD_TRABALHADOR")("cpfTrab").Value)
+
+        Dim g As f77ESOS2100CadInicialVinc = Tela("S-2300 - Carga Inicial")
+        g.SSTab1.Tab = 1
+        g.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
+        g.cmdAtualizacao.PerformClick()
+        Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2300'"))
+    End Sub
+
+    <Fact>
+    Public Sub Geracao_StopsOnTheMissingParameters_AndAStartBeforeTheESocialStart()
+        Sql("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpNroSequencial = 1")
+        Gera("S-2200 - Admissões")
+        Assert.StartsWith("Defina a filial matriz/empregador", Mensagens.Last())
+        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form)(), Function(j) j.Text = "Admissões (S-2200)")
+
+        Sql("INSERT INTO ESO_PARAMETRO_EMPRESA VALUES ('1', 1, '1'); UPDATE ESO_PARAMETRO_FILIAL SET FilConteudoParam = '2099-01' WHERE FilNroSequencial = 1")
+        Gera("S-2200 - Admissões")
+        Assert.StartsWith("ATENÇÃO - O Evento S-2200 não pode ser gerado com data inferior a 01/01/2099", Mensagens.Last())
+
+        Sql("DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilNroSequencial = 630")
+        Gera("S-2200 - Admissões")
+        Assert.Equal("Informe o parametro de Filial nº 630", Mensagens.Last())
+        Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR"))
+    End Sub
 End Class
