@@ -115,6 +115,11 @@ Public Class S2200Tests
         Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
         Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value)
         Assert.True(File.Exists(PastaXml & "S2300_" & idEvento & ".xml"))
+
+        Sql("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpNroSequencial = 4; UPDATE ESO_CAD_TRABALHADOR SET Exportado = NULL")
+        f.cmdExportacao.PerformClick()
+        Assert.Equal("Informe o parâmetro de empresa nº 4", Mensagens.Last())
+        Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR", "Exportado = 'S'"))
     End Sub
 
     <Fact>
@@ -246,7 +251,14 @@ Public Class S2200Tests
     End Sub
 
     <Fact>
-    Public Sub Geracao_StopsOnTheMissingParameters_AndAStartBeforeTheESocialStart()
+    Public Sub Geracao_StopsOnReversedDates_TheMissingParameters_AndAStartBeforeTheESocialStart()
+        Dim f As f77ESOS2100CadInicialVinc = Tela("S-2200 - Admissões")
+        f.SSTab1.Tab = 1
+        f.txeDataInicial.Text = "10/" & Format(Today, "MM/yyyy")
+        f.txeDataFinal.Text = "09/" & Format(Today, "MM/yyyy")
+        f.cmdAtualizacao.PerformClick()
+        Assert.Equal("A data final não pode ser anterior à data inicial.", Mensagens.Last())
+
         Sql("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpNroSequencial = 1")
         Gera("S-2200 - Admissões")
         Assert.StartsWith("Defina a filial matriz/empregador", Mensagens.Last())
@@ -260,5 +272,23 @@ Public Class S2200Tests
         Gera("S-2200 - Admissões")
         Assert.Equal("Informe o parametro de Filial nº 630", Mensagens.Last())
         Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR"))
+    End Sub
+
+    <Fact>
+    Public Sub AMonthListsItsBatches_ABigBatchPagesBy1500_AndAnInvalidMonthShows535()
+        Gera("S-2200 - Admissões").Close()
+        Dim lote As ADODB.Recordset = Sql("SELECT DataGeracao, HoraGeracao FROM ESO_CAD_TRABALHADOR")
+        Sql("WITH RECURSIVE n(i) AS (SELECT 1 UNION ALL SELECT i + 1 FROM n WHERE i < 1501) INSERT INTO ESO_CAD_TRABALHADOR (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, Evento, cadIni, nomeTrab, cpfTrab) " &
+            "SELECT '" & Format(lote("DataGeracao").Value, "yyyy-MM-dd") & "', '" & lote("HoraGeracao").Value & "', '1', 1, 'x' || i || '_1', 'S-2200', 'N', 'Nome ' || substr('0000' || i, -4), '' FROM n")
+        Dim f As f77ESOS2100CadInicialVinc = Tela("S-2200 - Admissões")
+        f.txeCompet.Text = Format(Today, "yyyyMM")
+        Assert.Equal(1, f.lstLista.ListCount)
+        f.lstLista.SelectedIndex = 0
+        Assert.True(f.cmpProximo.Enabled)
+        Assert.Equal("", f.GridHeader.TextMatrix(1501, 6))
+        f.cmpProximo.PerformClick()
+        Assert.Equal("Nome 1501", f.GridHeader.TextMatrix(2, 29))
+        f.txeCompet.Text = "202413"
+        Assert.Equal("Competência inválida.", Mensagens.Last())
     End Sub
 End Class
