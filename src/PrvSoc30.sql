@@ -280,6 +280,7 @@ CREATE TABLE ESO_CAD_TRABALHADOR (
   obsContrTrab18 VARCHAR(255), obsContrTrab19 VARCHAR(255), obsContrTrab20 VARCHAR(255), dtAltCPFMD DATE,
   dtIngSvPub DATE, dtIngrCargo DATE, dtIniAbono DATE, dtIniCessao DATE, dtIniParc DATE, tmpResid SMALLINT,
   tpInscAnt SMALLINT, tpInscOrigemTSVDS SMALLINT, tpInscrAprend SMALLINT,
+  justprorr1 VARCHAR(255), justprorr2 VARCHAR(255), justprorr3 VARCHAR(255), justprorr4 VARCHAR(255), dscAlt VARCHAR(255), dtEf DATE,
   PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao));
 
 -- The dependants sent with a worker's event.

@@ -4,7 +4,7 @@ Partial Class f77ESOS2205AltCadVinc
     Inherits VBLibrary.VB6Form
 
     'Alterada 18/11/2021
-    Private Sub lstLista_Click()
+    Private Sub lstLista_Click() Handles lstLista.Click
         ' Every click starts from cleared fields, the first tab and the action buttons disabled,
         ' so nothing from the previously shown worker stays on screen.
         Call sLimpaCampos()
@@ -73,7 +73,7 @@ Partial Class f77ESOS2205AltCadVinc
     'Alterada 18/11/2021
     Private Sub sLimpaCampos()
         Dim X As Integer
-        For X = 0 To 3
+        For X = 0 To 4
             txCampo.Item(X).Text = ""
         Next
         ' Dependants stay unavailable while no worker is shown.
@@ -225,7 +225,7 @@ Partial Class f77ESOS2205AltCadVinc
     End Sub
 
     'Alterada 18/11/2021
-    Private Sub txeCompet_Change()
+    Private Sub txeCompet_Change() Handles txeCompet.Change
         ' Reloads the list that matches the current type. Any value other than 1 or 2, including 0
         ' before an option is picked, loads the type 3 list.
         If mTipoAlteracao = 1 Then

@@ -181,6 +181,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 		
 		dtDataEfetivaAlt = Format6(Format6(dia, "0#", 0, 0) & "/" & Format6(mês, "0#", 0, 0) & "/" & CStr(ano), "dd/mm/yyyy", 0, 0)
 		
+		iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
 		oParFil.FilCodEmpresa = HSIS.CodEmpresa
 		oParFil.FilNroFilial = iFilialResp
 		oParFil.FilNroSequencial = 1
@@ -1994,6 +1995,7 @@ Proxima_Filial:
 			End If
 		Next iTipoAlt
 		
+		mTipoAlteracao = 1
 		Call sCarregaListaAltCad() ' Lista a grade com o log de movimentos registrados
 		
 		SSTab1.Tab = 0

@@ -189,13 +189,13 @@ Partial Class f77ESOS2205AltCadVinc
                     'infoTSVAlteracao / infoComplementares / infoDirigenteSindical
 111000:             If Not IsDBNull(r.Fields("codCateg").Value) AndAlso r.Fields("codCateg").Value = "401" Then
                         ' A null tpRegPrev becomes 0 rather than leaving the group out.
-                        .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoDirigenteSindical.tpRegPrev = If(IsDBNull(r.Fields("tpRegPrev").Value), 0, r.Fields("tpRegPrev").Value)
+                        .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoDirigenteSindical.tpRegPrev = If(IsDBNull(r.Fields("tpRegimePrev").Value), 0, r.Fields("tpRegimePrev").Value)
                     Else
                         .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoDirigenteSindical = Nothing
                     End If
                     'infoTSVAlteracao / infoComplementares / infoTrabCedido
                     If Not IsDBNull(r.Fields("codCateg").Value) AndAlso r.Fields("codCateg").Value = "410" Then
-                        .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoTrabCedido.tpRegPrev = If(IsDBNull(r.Fields("tpRegPrev").Value), 0, r.Fields("tpRegPrev").Value)
+                        .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoTrabCedido.tpRegPrev = If(IsDBNull(r.Fields("tpRegimePrev").Value), 0, r.Fields("tpRegimePrev").Value)
                     Else
                         .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoTrabCedido = Nothing
                     End If
@@ -215,7 +215,7 @@ Partial Class f77ESOS2205AltCadVinc
                             ' HGERA 3".
                             .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoMandElet.indRemunCargoSpecified = False
                         End If
-                        .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoMandElet.tpRegPrev = If(IsDBNull(r.Fields("tpRegPrev").Value), 0, r.Fields("tpRegPrev").Value)
+                        .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoMandElet.tpRegPrev = If(IsDBNull(r.Fields("tpRegimePrev").Value), 0, r.Fields("tpRegimePrev").Value)
                     Else
                         .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoMandElet = Nothing
                     End If

@@ -138,9 +138,8 @@ Friend Partial Class f77ESOS2205AltCadVinc
 		If VBLibrary.VB6Methods.Len6(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet)) = 6 Then
 			sCompetNova = Strings.Left(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 4) & Strings.Right(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet), 2)
 			
-			' Only a month that the validator reports as CompAbaixo goes on. Any other result
-			' shows message 535 and returns focus to the field.
-			If Not oLib.CR_fValidaCompetencia(sCompetNova) = CRLib80.crEnumValCompetencia.crvalidacompetencia_CompAbaixo Then 
+			' A month the validator rejects shows message 535 and returns focus to the field.
+			If Not oLib.CR_fValidaCompetencia(sCompetNova) = CRLib80.crEnumValCompetencia.crEnumValCompetenciaValida Then 
 				X = oErr.CR_Msg(535, 16, "Crítica")
 				txeCompet.SetFocus()
 			Else

@@ -1,6 +1,8 @@
 Option Strict Off
 Option Explicit On
 
+Imports System.Reflection
+
 ''' <summary>
 ''' The workers' eSocial events (ESO_CAD_TRABALHADOR): S-2190, S-2200, S-2205, S-2206, S-2300 and
 ''' S-2306, one row per worker and event of a generation, keyed by DataGeracao, HoraGeracao,
@@ -18,6 +20,125 @@ Friend Class o77ESOCadTrabalhador
     Public obsContrTrab15, obsContrTrab16, obsContrTrab17, obsContrTrab18, obsContrTrab19, obsContrTrab20 As String
     Public dtAltCPFMD, dtIngSvPub, dtIngrCargo, dtIniAbono, dtIniCessao, dtIniParc As Object
     Public tmpResid, tpInscAnt, tpInscOrigemTSVDS, tpInscrAprend As Short
+    Public justProrr, dscAlt As String
+    Public dtEf As Object
+
+    ' The worker's previous version of each field (sBuscaHistorico).
+    Public ReadOnly Property HCBOCargo As String
+    Public ReadOnly Property HCBOFuncao As String
+    Public ReadOnly Property HEstadoCivil As Short
+    Public ReadOnly Property HObservacaoInfoDefic As String
+    Public ReadOnly Property HRacaCor As Short
+    Public ReadOnly Property HSexo As String
+    Public ReadOnly Property HacumCargo As String
+    Public ReadOnly Property HareaAtuacaoTSVES As String
+    Public ReadOnly Property HbairroEndBR As String
+    Public ReadOnly Property HbairroEndExt As String
+    Public ReadOnly Property HbairroInstEnsTSVES As String
+    Public ReadOnly Property HbairroLocTrabDom As String
+    Public ReadOnly Property HcepEndBR As String
+    Public ReadOnly Property HcepInstEnsTSVES As String
+    Public ReadOnly Property HcepLocTrabDom As String
+    Public ReadOnly Property HclassTrabEstrang As Short
+    Public ReadOnly Property HcnpjAgIntTSVES As String
+    Public ReadOnly Property HcnpjInstEnsinoTSVES As String
+    Public ReadOnly Property HcnpjSindCategProf As String
+    Public ReadOnly Property HcodCateg As String
+    Public ReadOnly Property HcodMunicLocTrabDom As String
+    Public ReadOnly Property HcodMunicipioEndBR As String
+    Public ReadOnly Property HcodMunicipioInstEnsTSVES As String
+    Public ReadOnly Property HcodPostalEndExt As String
+    Public ReadOnly Property HcodTreiCap1 As String
+    Public ReadOnly Property HcodTreiCap2 As String
+    Public ReadOnly Property HcomplementoEndBR As String
+    Public ReadOnly Property HcomplementoEndExt As String
+    Public ReadOnly Property HcomplementoLocTrabDom As String
+    Public ReadOnly Property HcpfCoordenadorTSVES As String
+    Public ReadOnly Property HdefAuditivaInfoDefic As String
+    Public ReadOnly Property HdefIntelectualInfoDefic As String
+    Public ReadOnly Property HdefMentalInfoDefic As String
+    Public ReadOnly Property HdefMotoraInfoDefic As String
+    Public ReadOnly Property HdefVisualInfoDefic As String
+    Public ReadOnly Property HdescLogradouroEndBR As String
+    Public ReadOnly Property HdescLogradouroEndExt As String
+    Public ReadOnly Property HdescLogradouroInstEnsTSVES As String
+    Public ReadOnly Property HdescSalVariavel As String
+    Public ReadOnly Property HdscJorn1 As String
+    Public ReadOnly Property HdscJorn2 As String
+    Public ReadOnly Property HdscJorn3 As String
+    Public ReadOnly Property HdscJorn4 As String
+    Public ReadOnly Property HdscLogradLocTrabDom As String
+    Public ReadOnly Property HdtPrevistoTerminoTSVES As Object
+    Public ReadOnly Property HdtTermino As Object
+    Public ReadOnly Property HemaiPrincipalContato As String
+    Public ReadOnly Property HfonePrincipalContato As String
+    Public ReadOnly Property HgrauInstrucao As Short
+    Public ReadOnly Property HhorNoturno As String
+    Public ReadOnly Property HindAbonoPerm As String
+    Public ReadOnly Property HindRemunCargo As String
+    Public ReadOnly Property HindTetoRGPS As String
+    Public ReadOnly Property HinfoCota As String
+    Public ReadOnly Property HjustProrr As String
+    Public ReadOnly Property HmesdataBase As Short
+    Public ReadOnly Property HnatAtividade As Short
+    Public ReadOnly Property HnatEstagioTSVES As String
+    Public ReadOnly Property HnivEstagioTSVES As String
+    Public ReadOnly Property HnmCargo As String
+    Public ReadOnly Property HnmFuncao As String
+    Public ReadOnly Property HnmSoc As String
+    Public ReadOnly Property HnomeCidadeEndExt As String
+    Public ReadOnly Property HnomeRazaoInstEnsTSVES As String
+    Public ReadOnly Property HnomeTrab As String
+    Public ReadOnly Property HnrApoliceTSVES As String
+    Public ReadOnly Property HnrInscrAprend As String
+    Public ReadOnly Property HnrInscricaoLocTrab As String
+    Public ReadOnly Property HnrLogradLocTrabDom As String
+    Public ReadOnly Property HnrLogradouroEndBR As String
+    Public ReadOnly Property HnrLogradouroEndExt As String
+    Public ReadOnly Property HnrLogradouroInstEnsTSVES As String
+    Public ReadOnly Property HnrProcJudAlvJud As String
+    Public ReadOnly Property HobjDet As String
+    Public ReadOnly Property HobsContrTrab0 As String
+    Public ReadOnly Property HobsContrTrab1 As String
+    Public ReadOnly Property HobsContrTrab10 As String
+    Public ReadOnly Property HobsContrTrab11 As String
+    Public ReadOnly Property HobsContrTrab12 As String
+    Public ReadOnly Property HobsContrTrab13 As String
+    Public ReadOnly Property HobsContrTrab14 As String
+    Public ReadOnly Property HobsContrTrab15 As String
+    Public ReadOnly Property HobsContrTrab16 As String
+    Public ReadOnly Property HobsContrTrab17 As String
+    Public ReadOnly Property HobsContrTrab18 As String
+    Public ReadOnly Property HobsContrTrab19 As String
+    Public ReadOnly Property HobsContrTrab2 As String
+    Public ReadOnly Property HobsContrTrab20 As String
+    Public ReadOnly Property HobsContrTrab3 As String
+    Public ReadOnly Property HobsContrTrab4 As String
+    Public ReadOnly Property HobsContrTrab5 As String
+    Public ReadOnly Property HobsContrTrab6 As String
+    Public ReadOnly Property HobsContrTrab7 As String
+    Public ReadOnly Property HobsContrTrab8 As String
+    Public ReadOnly Property HobsContrTrab9 As String
+    Public ReadOnly Property HpaisNacionalidade As String
+    Public ReadOnly Property HpaisResidenciaEndExt As String
+    Public ReadOnly Property HqtdHorasTF As Double
+    Public ReadOnly Property HreabilitacaoInfoDefic As String
+    Public ReadOnly Property HtmpParc As String
+    Public ReadOnly Property HtmpResid As Short
+    Public ReadOnly Property HtpContrato As Short
+    Public ReadOnly Property HtpInscrAprend As Short
+    Public ReadOnly Property HtpInscricaoLocTrab As Short
+    Public ReadOnly Property HtpJornadaTF As Short
+    Public ReadOnly Property HtpLogradLocTrabDom As String
+    Public ReadOnly Property HtpLogradouroEndBR As String
+    Public ReadOnly Property HtpPlanRP As Short
+    Public ReadOnly Property HtpRegimeJor As Short
+    Public ReadOnly Property HtpRegimePrev As Short
+    Public ReadOnly Property HufEndBR As String
+    Public ReadOnly Property HufInstEnsTSVES As String
+    Public ReadOnly Property HufLocTrabDom As String
+    Public ReadOnly Property HunidSalFixo As Short
+    Public ReadOnly Property HvlrSalFixo As Double
 
 
     Private mEvento As String = ""
@@ -155,14 +276,14 @@ Erro_Exclui:
     Public CodPessoa As Integer
     Public vlrSalFixo, qtdHorasTF, vlrBolsaTSVES As Double
 
-    ''' <summary>nmSoc is the column nomeSoc, and justContr is cut into justContr1..4 of 255 characters.</summary>
+    ''' <summary>nmSoc is the column nomeSoc, and justContr and justProrr are cut into four columns of 255 characters.</summary>
     Protected Overrides Sub sColuna(ByVal pLista As List(Of KeyValuePair(Of String, Object)), ByVal pCampo As String, ByVal pValor As Object)
         Select Case pCampo
             Case "nmSoc"
                 MyBase.sColuna(pLista, "nomeSoc", pValor)
-            Case "justContr"
+            Case "justContr", "justProrr"
                 For i As Integer = 1 To 4
-                    MyBase.sColuna(pLista, "justContr" & i, Mid(pValor & "", (i - 1) * 255 + 1, 255))
+                    MyBase.sColuna(pLista, pCampo & i, Mid(pValor & "", (i - 1) * 255 + 1, 255))
                 Next
             Case Else
                 MyBase.sColuna(pLista, pCampo, pValor)
@@ -210,5 +331,42 @@ Erro_BuscaRetificacao:
         mRetorno = 2
 
     End Function
+
+    ''' <summary>
+    ''' Loads the worker's (chvIdentificacao "&lt;pCodPessoa&gt;_...") last stored pEvento, or when there is
+    ''' none the initial S-2200 or S-2300, into the H properties (dates as dd/mm/yyyy text, like the
+    ''' person register's); Retorno 1 when the worker has none.
+    ''' </summary>
+    Public Sub sBuscaHistorico(ByVal pCodEmpresa As String, ByVal pNroFilial As Short, ByVal pCodPessoa As Integer, ByVal pEvento As String)
+
+        On Error GoTo Erro_sBuscaHistorico
+
+        Dim lsPessoa As String = pCodPessoa & "_"
+        Dim Rst As ADODB.Recordset = fComando("SELECT * FROM ESO_CAD_TRABALHADOR WHERE CodEmpresa = ? AND substr(chvIdentificacao, 1, ?) = ? AND Evento IN (?, 'S-2200', 'S-2300')" & _
+            " ORDER BY Evento = ? DESC, DataGeracao DESC, HoraGeracao DESC", pCodEmpresa, Len(lsPessoa), lsPessoa, pEvento, pEvento).Execute()
+        If Rst.EOF Then
+            mRetorno = 1
+            Exit Sub
+        End If
+        For Each p As PropertyInfo In GetType(o77ESOCadTrabalhador).GetProperties()
+            If Not p.Name.StartsWith("H") OrElse p.Name = "HoraGeracao" Then Continue For
+            Dim v As Object
+            Select Case p.Name
+                Case "HnmSoc" : v = Rst.Fields("nomeSoc").Value
+                Case "HjustProrr" : v = Rst.Fields("justprorr1").Value & "" & Rst.Fields("justprorr2").Value & Rst.Fields("justprorr3").Value & Rst.Fields("justprorr4").Value
+                Case Else : v = Rst.Fields(p.Name.Substring(1)).Value
+            End Select
+            If IsDBNull(v) Then v = If(p.PropertyType Is GetType(String) OrElse p.PropertyType Is GetType(Object), CObj(""), Activator.CreateInstance(p.PropertyType))
+            If TypeOf v Is Date Then v = CDate(v).ToString("dd/MM/yyyy")
+            GetType(o77ESOCadTrabalhador).GetField("_" & p.Name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Me, If(p.PropertyType Is GetType(Object), v, Convert.ChangeType(v, p.PropertyType)))
+        Next
+        mRetorno = 0
+        Exit Sub
+
+Erro_sBuscaHistorico:
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: sBuscaHistorico", 0)
+        mRetorno = 2
+
+    End Sub
 
 End Class

@@ -40,6 +40,8 @@ Namespace CR77Lib
         Public CR_oRegConexao As New RegConexao
         Public Const CR_Priv_Inclusao As CRSegMgr80.crEnumPrivilegios = CRSegMgr80.crEnumPrivilegios.PRIV_INSERE
         Public Const crPrivAlterar As CRSegMgr80.crEnumPrivilegios = CRSegMgr80.crEnumPrivilegios.CR_Alterar
+        ''' <summary>The kind of an error box's caller: the user's own operation.</summary>
+        Public Const crOpUsuario As Short = 0
 
         ''' <summary>The company whose schedules (HORARIO) and courses the screens use: the session's.</summary>
         Public ReadOnly Property P_EmpHorar As String
@@ -436,6 +438,17 @@ Namespace CR77Lib
             Dim transferido As Boolean = Val(pTpAdmissao & "") >= 2 AndAlso Val(pTpAdmissao & "") <= 4 AndAlso IsDate(pInicioVinculo)
             pDataInicio = If(transferido, pInicioVinculo, "")
             Return If(transferido, 1S, 0S)
+        End Function
+
+        ''' <summary>The person's regulatory trainings (TREINAM_NR), as a line of text.</summary>
+        Public Function CR_f77GetHistTreinaNR(ByVal pCodPessoa As Integer) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT tnrcodTreiCap FROM TREINAM_NR WHERE tnrCodPessoa = ? ORDER BY tnrcodTreiCap", pCodPessoa)
+            Dim codigos As New List(Of String)
+            Do While Not rs.EOF
+                codigos.Add(rs("tnrcodTreiCap").Value & "")
+                rs.MoveNext()
+            Loop
+            Return If(codigos.Count = 0, "", "Treinamentos NR: " & String.Join(", ", codigos))
         End Function
 
         ''' <summary>The job's title in CES_CARGO; "" when absent.</summary>

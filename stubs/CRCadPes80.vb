@@ -2,7 +2,8 @@
 ' creates one CRCadastroDePessoal at its start and connects it to the database. CR_EEMCodEmpresa
 ' and CR_EEMCodPessoa choose the person; CR_BuscaDadosPessoais reads PESSOA_PESS (CR_PES*) and
 ' PESSOA_FISICA (CR_PFI*), CR_BuscaDadosFuncionais MATRICULA_EXTERNA (CR_EEM*), PESSOA_FIS_FUNC
-' (CR_PFF*) and PESSOA_FUNC (CR_PFU*): each field is the column of its table's prefix and name.
+' (CR_PFF*) and PESSOA_FUNC (CR_PFU*): each field is the column of its table's prefix and name;
+' dates come as dd/mm/yyyy text.
 Imports System.Reflection
 
 Namespace CRCadPes80
@@ -76,7 +77,7 @@ Namespace CRCadPes80
                 If IsDBNull(v) Then
                     f.SetValue(Me, If(f.FieldType Is GetType(String) OrElse f.FieldType Is GetType(Object), CObj(""), Activator.CreateInstance(f.FieldType)))
                 Else
-                    f.SetValue(Me, If(f.FieldType Is GetType(Object), v, Convert.ChangeType(v, f.FieldType)))
+                    f.SetValue(Me, If(f.FieldType Is GetType(Object), If(TypeOf v Is Date, CObj(Format(v, "dd/MM/yyyy")), v), Convert.ChangeType(v, f.FieldType)))
                 End If
             Next
         End Sub

@@ -46,4 +46,14 @@ Namespace CRErro80
         End Function
     End Class
 
+    ''' <summary>Error numbers and box styles by name.</summary>
+    Public Module modErros
+        Public Const crErrSQLTraduz As Integer = 1019
+        Public Const crErrAviso As Integer = 48
+    End Module
+
+    Public Enum crTipoMsgOp
+        crErro = 16
+    End Enum
+
 End Namespace

@@ -16,6 +16,11 @@ Namespace CRSegMgr80
         privAlterar = 3
         crExclui = 4
         crPrivExclusao = 4
+        crPrivAcessar = 1
+        crPrivAcessoL = 1
+        crSalva = 2
+        CRPrivAtualizacao = 3
+        crPrvExec = 5
     End Enum
 
 End Namespace

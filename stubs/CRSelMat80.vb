@@ -97,16 +97,19 @@ Namespace CRSelMat80
     End Class
 
     Public Enum crEnumTipoCadastro
+        crCadTodos = 0
         crSomenteAtivos = 1
     End Enum
 
     Public Enum crEnumTipoPessoa
+        crTipoPessoaTodos = 0
         crSomenteFisica = 1
     End Enum
 
     ''' <summary>0 lists everyone; 1 leaves out the people dismissed.</summary>
     Public Enum crEnumUltimaSituacao
         crListaTodos = 0
+        crUltSitTodos = 0
     End Enum
 
 End Namespace

@@ -12,6 +12,7 @@ Namespace CR_IntegraSoc_S
         Public Admissao As String = "Admissao"
         Public TrabSVinc As String = "TrabSVinc"
         Public AdmPrelim As String = "AdmPrelim"
+        Public AltCad As String = "AltCad"
     End Class
 
     Public Module L_LIB

@@ -1,6 +1,7 @@
 ' Stand-in for HGeraXML_S, the maker's eSocial XML writer: the xsd-style event classes, one
 ' namespace per event (ns_evtTabProcesso S-1070, ns_evtAdmPrelim S-2190, ns_evtAdmissao S-2200,
-' ns_evtTSVInicio S-2300), and ClsGeraXML, whose
+' ns_evtTSVInicio S-2300, ns_evtAltCadastral S-2205, ns_evtAltContratual S-2206, ns_evtTSVAltContr
+' S-2306), and ClsGeraXML, whose
 ' GerarArquivo serialises an event with XmlSerializer into <CaminhoArquivo>Sxxxx_<Id>.xml.
 Imports System.IO
 Imports System.Text
@@ -19,11 +20,14 @@ Namespace HGeraXML_S
             eXSD_eSocial = 0
             hS2300 = 0
             taXML = 0
+            S2205 = 0
+            S2206 = 0
         End Enum
 
         ''' <summary>The file name prefix of each event, by the event's element under eSocial.</summary>
         Private Shared ReadOnly Eventos As New Dictionary(Of String, String) From {
-            {"evtTabProcesso", "S1070"}, {"evtAdmPrelim", "S2190"}, {"evtAdmissao", "S2200"}, {"evtTSVInicio", "S2300"}}
+            {"evtTabProcesso", "S1070"}, {"evtAdmPrelim", "S2190"}, {"evtAdmissao", "S2200"}, {"evtTSVInicio", "S2300"},
+            {"evtAltCadastral", "S2205"}, {"evtAltContratual", "S2206"}, {"evtTSVAltContr", "S2306"}}
 
         ''' <summary>
         ''' Serialises pEvento (an eSocial root object) into CaminhoArquivo &amp; "Sxxxx_" &amp; Id &amp; ".xml",
@@ -741,6 +745,403 @@ Namespace HGeraXML_S.ns_evtTSVInicio
     <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
     Public Class EvtTSVInicioInfoTSVInicioTermino
         Public dtTerm As String
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtAltCadastral
+
+    ''' <summary>The schema of S-2205, eSocial layout S-1.2. Dates are xs:date texts; a group or leaf left Nothing is not written.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtAltCadastral/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtAltCadastral As New EvtAltCadastral
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltCadastral
+        Public ideEvento As New T_ideEvento_trab
+        Public ideEmpregador As New T_ideEmpregador
+        Public ideTrabalhador As New EvtAltCadastralIdeTrabalhador
+        Public alteracao As New EvtAltCadastralAlteracao
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento_trab
+        Public indRetif As Integer
+        Public nrRecibo As String
+        Public tpAmb, procEmi As Integer
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltCadastralIdeTrabalhador
+        Public cpfTrab As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltCadastralAlteracao
+        Public dtAlteracao As String
+        Public dadosTrabalhador As New EvtAltCadastralAlteracaoDadosTrabalhador
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltCadastralAlteracaoDadosTrabalhador
+        Public nmTrab, sexo As String
+        Public racaCor As Integer
+        Public estCiv As Integer
+        <XmlIgnore()>
+        Public estCivSpecified As Boolean
+        Public grauInstr, nmSoc, paisNac As String
+        Public endereco As New EvtAltCadastralAlteracaoDadosTrabalhadorEndereco
+        Public trabImig As New EvtAltCadastralAlteracaoDadosTrabalhadorTrabImig
+        Public infoDeficiencia As New EvtAltCadastralAlteracaoDadosTrabalhadorInfoDeficiencia
+        <XmlElement("dependente")>
+        Public dependente As EvtAltCadastralAlteracaoDadosTrabalhadorDependente()
+        Public contato As New EvtAltCadastralAlteracaoDadosTrabalhadorContato
+    End Class
+
+    ''' <summary>endereco: brasil or exterior, by the type of Item.</summary>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltCadastralAlteracaoDadosTrabalhadorEndereco
+        <XmlElement("brasil", GetType(T_endereco_brasil))>
+        <XmlElement("exterior", GetType(T_endereco_exterior))>
+        Public Item As Object
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_endereco_brasil
+        Public tpLograd, dscLograd, nrLograd, complemento, bairro, cep, codMunic, uf As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_endereco_exterior
+        Public paisResid, dscLograd, nrLograd, complemento, bairro, nmCid, codPostal As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltCadastralAlteracaoDadosTrabalhadorTrabImig
+        Public tmpResid As Integer
+        <XmlIgnore()>
+        Public tmpResidSpecified As Boolean
+        Public condIng As Integer
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltCadastralAlteracaoDadosTrabalhadorInfoDeficiencia
+        Public defFisica, defVisual, defAuditiva, defMental, defIntelectual, reabReadap, infoCota As String
+        <XmlIgnore()>
+        Public infoCotaSpecified As Boolean
+        Public observacao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltCadastralAlteracaoDadosTrabalhadorDependente
+        Public tpDep, nmDep, dtNascto, cpfDep, sexoDep, depIRRF, depSF, incTrab As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltCadastralAlteracaoDadosTrabalhadorContato
+        Public fonePrinc, emailPrinc As String
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtAltContratual
+
+    ''' <summary>The schema of S-2206, eSocial layout S-1.2, in the writer's object model. A group or leaf left Nothing is not written.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtAltContratual/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtAltContratual As New EvtAltContratual
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratual
+        Public ideEvento As New T_ideEvento_trab
+        Public ideEmpregador As New T_ideEmpregador
+        Public ideVinculo As New EvtAltContratualIdeVinculo
+        Public altContratual As New EvtAltContratualAltContratual
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento_trab
+        Public indRetif As Short
+        Public nrRecibo As String
+        Public tpAmb, procEmi As Short
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Short
+        Public nrInsc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualIdeVinculo
+        Public cpfTrab, matricula As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratual
+        <XmlElement(DataType:="date")>
+        Public dtAlteracao As Date
+        <XmlElement(DataType:="date")>
+        Public dtEf As Date
+        <XmlIgnore()>
+        Public dtEfSpecified As Boolean
+        Public dscAlt As String
+        Public vinculo As New EvtAltContratualAltContratualVinculo
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculo
+        Public tpRegPrev As Short
+        Public infoRegimeTrab As New EvtAltContratualAltContratualVinculoInfoRegimeTrab
+        Public infoContrato As New EvtAltContratualAltContratualVinculoInfoContrato
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoRegimeTrab
+        Public infoCeletista As New EvtAltContratualAltContratualVinculoInfoRegimeTrabInfoCeletista
+        Public infoEstatutario As New EvtAltContratualAltContratualVinculoInfoRegimeTrabInfoEstatutario
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoRegimeTrabInfoCeletista
+        Public tpRegJor, natAtividade As Short
+        Public dtBase As Short
+        <XmlIgnore()>
+        Public dtBaseSpecified As Boolean
+        Public cnpjSindCategProf As String
+        Public trabTemporario As New EvtAltContratualAltContratualVinculoInfoRegimeTrabInfoCeletistaTrabTemporario
+        Public aprend As New EvtAltContratualAltContratualVinculoInfoRegimeTrabInfoCeletistaAprend
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoRegimeTrabInfoCeletistaTrabTemporario
+        Public justProrr As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoRegimeTrabInfoCeletistaAprend
+        Public tpInsc As Short
+        Public nrInsc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoRegimeTrabInfoEstatutario
+        Public tpPlanRP As Short
+        Public indTetoRGPS, indAbonoPerm As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoContrato
+        Public nmCargo, CBOCargo, nmFuncao, CBOFuncao, acumCargo As String
+        <XmlIgnore()>
+        Public acumCargoSpecified As Boolean
+        Public codCateg As String
+        Public remuneracao As New EvtAltContratualAltContratualVinculoInfoContratoRemuneracao
+        Public duracao As New EvtAltContratualAltContratualVinculoInfoContratoDuracao
+        Public localTrabalho As New EvtAltContratualAltContratualVinculoInfoContratoLocalTrabalho
+        Public horContratual As New EvtAltContratualAltContratualVinculoInfoContratoHorContratual
+        Public alvaraJudicial As New EvtAltContratualAltContratualVinculoInfoContratoAlvaraJudicial
+        <XmlElement("observacoes")>
+        Public observacoes As EvtAltContratualAltContratualVinculoInfoContratoObservacoes()
+        <XmlElement("treiCap")>
+        Public treiCap As T_treiCap()
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoContratoRemuneracao
+        Public vrSalFx As Decimal
+        Public undSalFixo As Short
+        Public dscSalVar As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoContratoDuracao
+        Public tpContr As Short
+        <XmlElement(DataType:="date")>
+        Public dtTerm As Date
+        <XmlIgnore()>
+        Public dtTermSpecified As Boolean
+        Public objDet As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoContratoLocalTrabalho
+        Public localTrabGeral As New T_localTrabGeral
+        Public localTempDom As New T_endereco_brasil
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_localTrabGeral
+        Public tpInsc As Short
+        Public nrInsc, descComp As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_endereco_brasil
+        Public tpLograd, dscLograd, nrLograd, complemento, bairro, cep, codMunic, uf As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoContratoHorContratual
+        Public qtdHrsSem As Decimal
+        <XmlIgnore()>
+        Public qtdHrsSemSpecified As Boolean
+        Public tpJornada, tmpParc As Short
+        Public horNoturno As String
+        <XmlIgnore()>
+        Public horNoturnoSpecified As Boolean
+        Public dscJorn As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoContratoAlvaraJudicial
+        Public nrProcJud As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtAltContratualAltContratualVinculoInfoContratoObservacoes
+        Public observacao As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_treiCap
+        Public codTreiCap As String
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtTSVAltContr
+
+    ''' <summary>The schema of S-2306, eSocial layout S-1.2. Dates are xs:date texts; a group or leaf left Nothing is not written.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtTSVAltContr/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtTSVAltContr As New EvtTSVAltContr
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContr
+        Public ideEvento As New T_ideEvento_trab
+        Public ideEmpregador As New T_ideEmpregador
+        Public ideTrabSemVinculo As New EvtTSVAltContrIdeTrabSemVinculo
+        Public infoTSVAlteracao As New EvtTSVAltContrInfoTSVAlteracao
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento_trab
+        Public indRetif As Integer
+        Public nrRecibo As String
+        Public tpAmb, procEmi As Integer
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrIdeTrabSemVinculo
+        Public cpfTrab, matricula, codCateg As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracao
+        Public dtAlteracao As String
+        Public natAtividade As Integer
+        <XmlIgnore()>
+        Public natAtividadeSpecified As Boolean
+        Public infoComplementares As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementares
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementares
+        Public cargoFuncao As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresCargoFuncao
+        Public remuneracao As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresRemuneracao
+        Public infoDirigenteSindical As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresRegime
+        Public infoTrabCedido As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresRegime
+        Public infoMandElet As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoMandElet
+        Public infoEstagiario As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiario
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresCargoFuncao
+        Public nmCargo, CBOCargo, nmFuncao, CBOFuncao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresRemuneracao
+        Public vrSalFx As Decimal
+        Public undSalFixo As Integer
+        Public dscSalVar As String
+    End Class
+
+    ''' <summary>infoDirigenteSindical and infoTrabCedido: the social security regime.</summary>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresRegime
+        Public tpRegPrev As Integer
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoMandElet
+        Public indRemunCargo As String
+        <XmlIgnore()>
+        Public indRemunCargoSpecified As Boolean
+        Public tpRegPrev As Integer
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiario
+        Public natEstagio, nivEstagio, areaAtuacao, nrApol, dtPrevTerm As String
+        Public instEnsino As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioInstEnsino
+        Public ageIntegracao As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioAgeIntegracao
+        Public supervisorEstagio As New EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioSupervisorEstagio
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioInstEnsino
+        Public cnpjInstEnsino, nmRazao, dscLograd, nrLograd, bairro, cep, codMunic, uf As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioAgeIntegracao
+        Public cnpjAgntInteg As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioSupervisorEstagio
+        Public cpfSupervisor As String
     End Class
 
 End Namespace

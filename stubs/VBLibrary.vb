@@ -122,6 +122,13 @@ Namespace VBLibrary
             End Get
         End Property
 
+        ''' <summary>Unqualified Right(s, n) inside a screen: the string function, not Form.Right.</summary>
+        Public Overloads ReadOnly Property Right(ByVal Texto As String, ByVal Tamanho As Integer) As String
+            Get
+                Return Strings.Right(Texto, Tamanho)
+            End Get
+        End Property
+
         Public Property MousePointer As VBRUN.MousePointerConstants
             Get
                 Return If(Cursor Is Cursors.WaitCursor, VBRUN.MousePointerConstants.vbHourglass, VBRUN.MousePointerConstants.vbDefault)
@@ -366,10 +373,16 @@ Namespace VBLibrary
         End Property
     End Class
 
+    ''' <summary>The data of a VB6 OLE drag and drop.</summary>
+    Public Class VB6DataObject
+    End Class
+
     Public Class VB6CommandButton
         Inherits Button
 
         Public Shadows Event Click()
+        ''' <summary>VB6 OLE drop; these buttons accept no drop, so it is never raised.</summary>
+        Public Event OLEDragDrop(ByRef data As VB6DataObject, ByRef effect As Integer, ByRef button As Short, ByRef shift As Short, ByRef x As Single, ByRef y As Single)
 
         Protected Overrides Sub OnClick(ByVal e As EventArgs)
             MyBase.OnClick(e)
@@ -844,11 +857,6 @@ Namespace VBLibrary
             Return Strings.Split(Expression, Delimiter, Limit, Compare)
         End Function
 
-        ''' <summary>VB6 DateAdd: "yyyy", "m", "d", "h", "n", "s" ... added to a date.</summary>
-        Public Function DateAdd6(ByVal Interval As String, ByVal Number As Double, ByVal DateValue As Object) As Date
-            Return DateAndTime.DateAdd(Interval, Number, DateValue)
-        End Function
-
         ''' <summary>The seconds since midnight.</summary>
         Public Function Timer6() As Double
             Return DateAndTime.Timer
@@ -934,9 +942,17 @@ Namespace VBLibrary
 
     Public Module ConstantesVb
         Public Const vbKeyReturn As Short = 13
+        ' ADO's options, as the upgraded code names them bare.
+        Public Const adCmdText As Integer = 1
+        Public Const adExecuteNoRecords As Integer = 128
     End Module
 
     Public Module VB6VariantMethods
+        ''' <summary>VB6 DateAdd: "yyyy", "m", "d", "h", "n", "s" ... added to a date.</summary>
+        Public Function DateAdd6(ByVal Interval As String, ByVal Number As Double, ByVal DateValue As Object) As Date
+            Return DateAndTime.DateAdd(Interval, Number, DateValue)
+        End Function
+
         ''' <summary>VB6's Empty: no value.</summary>
         Public ReadOnly Empty6 As Object = Nothing
 
@@ -961,6 +977,11 @@ Namespace VBLibrary
         <Extension()>
         Public Sub set_ItemData(ByVal Combo As VB6ComboBox, ByVal Index As Integer, ByVal Value As Integer)
             Combo.ItemData(Index) = Value
+        End Sub
+
+        <Extension()>
+        Public Sub set_Selected(ByVal Lista As VB6ListBox, ByVal Index As Integer, ByVal Value As Boolean)
+            Lista.Selected(Index) = Value
         End Sub
     End Module
 
