@@ -78,7 +78,7 @@ Friend MustInherit Class oTabelaBD
     Private Function fValor(ByVal pCampo As String) As Object
         Dim f As FieldInfo = Me.GetType().GetField(pCampo)
         Dim v As Object = f.GetValue(Me)
-        If f.FieldType Is GetType(Object) Then Return If(IsDate(v), CDate(v), Nothing)
+        If f.FieldType Is GetType(Object) Then Return If(IsDate(v), CObj(CDate(v)), Nothing)
         Return v
     End Function
 

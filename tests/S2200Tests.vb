@@ -28,6 +28,7 @@ Public Class S2200Tests
         Dim rs As ADODB.Recordset = Sql("SELECT * FROM ESO_CAD_TRABALHADOR")
         Assert.Equal("52998224725", rs("cpfTrab").Value)
         Assert.Equal("N", rs("cadIni").Value)
+        Assert.True(IsDBNull(rs("dtTermino").Value))
     End Sub
 
     Private Function Gera(ByVal titulo As String) As f77ESOS2100CadInicialVinc

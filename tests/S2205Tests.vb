@@ -37,4 +37,73 @@ Public Class S2205Tests
         Assert.Equal("Ana Souza Lima", rs("nomeTrab").Value)
         Assert.Contains("1", CStr(rs("ChaveAlteracao").Value))
     End Sub
+
+    <Fact>
+    Public Sub EachEventListsItsGenerations_AndEnvioWritesSignedS2205AndS2206Xml()
+        CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
+        Sql("UPDATE PESSOA_FIS_FUNC SET pffValorSalario = 1900 WHERE pffCodPessoa = 20")
+        Dim f As f77ESOS2205AltCadVinc = Gera()
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2206' AND cpfTrab = '11144477735'"))
+        Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2206' AND cpfTrab = '52998224725'"))
+        f.SSTab1.Tab = 0
+        f.txeCompet.Text = Format(Today, "yyyyMM")
+        Assert.Equal(1, f.lstLista.ListCount)
+        f.lstLista.SelectedIndex = 0
+        Assert.Equal("Ana Souza Lima", f.GridHeader.TextMatrix(1, 29))
+        f.cmdExportacao.PerformClick()
+        Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
+        Dim id2205 As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2205'")("idEvento").Value)
+        Dim xml As New XmlDocument With {.PreserveWhitespace = True}
+        xml.Load(PastaXml & "S2205_" & id2205 & ".xml")
+        Dim ns As New XmlNamespaceManager(xml.NameTable)
+        ns.AddNamespace("e", xml.DocumentElement.NamespaceURI)
+        Assert.Equal("Ana Souza Lima", xml.SelectSingleNode("//e:dadosTrabalhador/e:nmTrab", ns).InnerText)
+        Dim assinatura As New SignedXml(xml)
+        assinatura.LoadXml(CType(xml.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
+        Assert.True(assinatura.CheckSignature())
+
+        f.opAlter(1).Value = True
+        Assert.Equal(1, f.lstLista.ListCount)
+        f.lstLista.SelectedIndex = 0
+        f.cmdExportacao.PerformClick()
+        Dim id2206 As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2206'")("idEvento").Value)
+        xml.Load(PastaXml & "S2206_" & id2206 & ".xml")
+        ns = New XmlNamespaceManager(xml.NameTable)
+        ns.AddNamespace("e", xml.DocumentElement.NamespaceURI)
+        Assert.Equal("1900", xml.SelectSingleNode("//e:remuneracao/e:vrSalFx", ns).InnerText)
+        Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR", "Evento IN ('S-2205', 'S-2206') AND IFNULL(Exportado, '') <> 'S'"))
+
+        f.txeCompet.Text = "202413"
+        Assert.Equal("Competência inválida.", Mensagens.Last())
+    End Sub
+
+    <Fact>
+    Public Sub EditaSalva_Cancela_Exclui_AndS3000OfASentRow()
+        Dim f As f77ESOS2205AltCadVinc = Gera()
+        f.SSTab1.Tab = 0
+        f.txeCompet.Text = Format(Today, "yyyyMM")
+        f.lstLista.SelectedIndex = 0
+        Clica(f.GridHeader, 1)
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbEDIT)
+        f.txCampo(4).Text = "1.2.999"
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crTbSalvar)
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2205' AND nrReciboRetorno = '1.2.999'"))
+        Assert.Equal(1, Conta("AUDITORIA", "audTexto LIKE '%S2205%'"))
+
+        Sql("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE Evento = 'S-2205'")
+        f.lstLista.SelectedIndex = -1
+        f.lstLista.SelectedIndex = 0
+        Clica(f.GridHeader, 1)
+        f.cmdExcluiEvento.PerformClick()
+        Clica(f.GridHeader, 1)
+        f.cmdGeraExclEvento.PerformClick()
+        Assert.Equal("1.2.999", Sql("SELECT nrReciboEvento FROM ESO_EXCL_EVENTOS")("nrReciboEvento").Value)
+        Assert.Equal("S-2205", Sql("SELECT Evento FROM ESO_EXCL_EVENTOS")("Evento").Value)
+
+        f.lstLista.SelectedIndex = -1
+        f.lstLista.SelectedIndex = 0
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbDELETE)
+        Assert.StartsWith(" Você confirma a exclusão de toda geração", Mensagens.Last())
+        Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2205'"))
+    End Sub
 End Class
