@@ -106,4 +106,80 @@ Public Class S2205Tests
         Assert.StartsWith(" Você confirma a exclusão de toda geração", Mensagens.Last())
         Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2205'"))
     End Sub
+
+    <Fact>
+    Public Sub S2306ForAnIntern_AndTheGridsDependantsF4PanelAndMarks()
+        CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
+        Sql("INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNomeExtenso, mteNroMatrExterno, mteCandidato, mteUltSituacao) VALUES (30, '1', 1, 'Caio Reis', 503, 0, '1')")
+        Sql("INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesESResidExterior) VALUES (30, '5', 0); INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiDataNascimento, pfiSexo) VALUES (30, '39053344705', '2004-02-03', '1')")
+        Sql("INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo, pffESMatrESocialTx, pffValorSalario, pffCodHorario, pffESESNatEstagio, pffESESNivEstagio) VALUES (30, '10', 'ES-503', 900, 'H1', 1, '1')")
+        Sql("INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuTipoContrato, pfuESCodCateg, pfuCodGRPS, pfuTipoSalario) VALUES (30, '01', '" & Format(Today, "yyyy-MM") & "-07', '1', '901', 1, '5')")
+        Sql("INSERT INTO DEPENDENTE (CodPessoa, NroDepend, ESTpDepESocial, NomeDepend, DataNascDep, CPFNumeroDigito, SexoDepend, ValidoIRRF, IdadeLimiteIRRF, ValidoSalFam, IdadeLimiteSF, ESIncapFisicaMental) VALUES (10, 1, '03', 'Lia Souza', '2015-04-02', '39053344705', '1', 1, 21, 1, 14, 0)")
+        Dim inicio As f77ESOS2100CadInicialVinc = CType(Abre("S-2300 - Carga Inicial"), f77ESOS2100CadInicialVinc)
+        inicio.SSTab1.Tab = 1
+        inicio.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
+        inicio.cmdAtualizacao.PerformClick()
+        inicio.Close()
+        Threading.Thread.Sleep(1100)
+        Sql("UPDATE PESSOA_FIS_FUNC SET pffValorSalario = 950 WHERE pffCodPessoa = 30")
+
+        Dim f As f77ESOS2205AltCadVinc = Gera()
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2306'"))
+        f.SSTab1.Tab = 0
+        f.txeCompet.Text = Format(Today, "yyyyMM")
+        f.opAlter(2).Value = True
+        f.lstLista.SelectedIndex = 0
+        f.cmdExportacao.PerformClick()
+        Dim id2306 As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2306'")("idEvento").Value)
+        Assert.True(File.Exists(PastaXml & "S2306_" & id2306 & ".xml"))
+
+        f.opAlter(0).Value = True
+        f.lstLista.SelectedIndex = 0
+        Clica(f.GridHeader, 1)
+        f.cmdExcluiEvento.PerformClick()
+        f.cmdGeraExclEvento.PerformClick()
+        Assert.Equal("Não há nenhum evento selecionado para a exclusão!", Mensagens.Last())
+        f.cmdExcluiEvento.PerformClick()
+
+        Clica(f.GridHeader, 1)
+        Dim dependentes As f77ESOS2100CadInicialVincDep = Nothing
+        AddHandler Application.Idle, Sub()
+                                         If dependentes Is Nothing Then
+                                             dependentes = Application.OpenForms.OfType(Of f77ESOS2100CadInicialVincDep)().FirstOrDefault()
+                                             If dependentes IsNot Nothing Then dependentes.Close()
+                                         End If
+                                     End Sub
+        f.cmdDependentes.PerformClick()
+        Assert.Equal("Lia Souza", dependentes.lvDependentes.Items(0).SubItems(2).Text)
+
+        f.GridHeader.Row = 1
+        f.GridHeader.Col = 2
+        Tecla(f, Keys.F4)
+        Assert.Contains("Ana Souza Lima", File.ReadAllText(CR77LibLogin.HSIS.DiretorioTemp & "S2205.csv"))
+        Clica(f.GridHeader, 1, True)
+        Application.DoEvents()
+        Dim painel As f77ESOPainelComunicacaoResumo = Application.OpenForms.OfType(Of f77ESOPainelComunicacaoResumo)().Single()
+        painel.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ThePersonSelectorLimitsWhoIsCompared_AndACallerOpensItsEvent()
+        Dim f As f77ESOS2205AltCadVinc = CType(Abre(Titulo), f77ESOS2205AltCadVinc)
+        f.CRMATR1.cbPessoa.SelectedIndex = f.CRMATR1.cbPessoa.Items.IndexOf("502 - Bruno Lima")
+        f.lstDados(3).Selected(0) = True
+        f.SSTab1.Tab = 1
+        f.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
+        f.cmdAtualizacao.PerformClick()
+        Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2205'"))
+        f.Close()
+
+        Gera().Close()
+        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2205'")("idEvento").Value)
+        Dim g As New f77ESOS2205AltCadVinc
+        g.CR_IdEvento = idEvento
+        Mostra(g)
+        CType(g, Form).Activate()
+        Application.DoEvents()
+        Assert.Equal("Ana Souza Lima", g.GridHeader.TextMatrix(1, 29))
+    End Sub
 End Class
