@@ -26,6 +26,7 @@ Partial Module PrivSoc30
         New Tela With {.Titulo = "S-2190 - Admissão Preliminar (geração)", .Nome = "f77ESOS2100CadInicialVinc", .Abre = Function() AbreVinculo(4)},
         New Tela With {.Titulo = "S-2300 - Carga Inicial", .Nome = "f77ESOS2100CadInicialVinc", .Abre = Function() AbreVinculo(8)},
         New Tela With {.Titulo = "S-2205/S-2206/S-2306 - Alterações Cadastrais e Contratuais", .Nome = "f77ESOS2205AltCadVinc", .Abre = Function() New f77ESOS2205AltCadVinc},
+        New Tela With {.Titulo = "S-2410/2416/2418/2420 - Benefícios Previdenciários", .Nome = "f77EsoS2410BeneficiosPrevid", .Abre = Function() New f77EsoS2410BeneficiosPrevid},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
         New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))},
         New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018 V2", .Nome = "CR_sGeraMapaRiscosNDE012018V2Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscosNDE012018V2Detalhado(e, i, f, t, Pergunta(PerguntaEvento, MapaRiscos)))},

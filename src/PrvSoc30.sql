@@ -450,3 +450,42 @@ CREATE TABLE RGL_HISTORICO_GRATIFICACAO (
 CREATE TABLE GRATIF_VALOR (
   gvlCodEmpresa VARCHAR(10) NOT NULL, gvlCodTabela VARCHAR(10) NOT NULL, gvlDataVigencia DATE NOT NULL, gvlCodGratificacao VARCHAR(10) NOT NULL,
   gvlCodCBO VARCHAR(12), gvlDenominacao VARCHAR(100), PRIMARY KEY (gvlCodEmpresa, gvlCodTabela, gvlDataVigencia, gvlCodGratificacao));
+
+-- The benefit events S-2410 (start), S-2416 (change), S-2418 (reactivation) and S-2420 (termination) of a generation.
+CREATE TABLE ESO_S2410_BENEF_PREVID (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(8) NOT NULL, CodEmpresa VARCHAR(10) NOT NULL, Competencia INTEGER NOT NULL, NroFilial SMALLINT,
+  cpfTrab VARCHAR(11), nisTrab VARCHAR(11), CodPessoa INTEGER, chvIdentificacao VARCHAR(30) NOT NULL, matricula VARCHAR(30), ESTipoCategoria SMALLINT,
+  ESTipoVinculo SMALLINT, IndExportacao VARCHAR(1), Exportado VARCHAR(1), Evento VARCHAR(10), idEvento VARCHAR(40), indRetificacao SMALLINT,
+  nrRecibo VARCHAR(40), tpAmb SMALLINT, procEmi SMALLINT, verProc VARCHAR(20), tpInscricao SMALLINT, nrInscricao VARCHAR(14), nomeTrab VARCHAR(70),
+  cpfBenef VARCHAR(11), matrOrigem VARCHAR(30), cnpjOrigem VARCHAR(14), cadIni VARCHAR(1), nrBenef VARCHAR(20) NOT NULL, dtBenef DATE,
+  tpBenef VARCHAR(4) NOT NULL, vrBenef DOUBLE, tpPlanRP SMALLINT, dscSit VARCHAR(255), indDecJud VARCHAR(1), indHomologTC VARCHAR(1),
+  tpPenMorte SMALLINT, cpfInst VARCHAR(11), dtInst DATE, indAposentado VARCHAR(1), dtHomol DATE, nrAtoLegal VARCHAR(20),
+  nrReciboRetorno VARCHAR(40), dtTermBeneficio DATE, mtvBeneficio VARCHAR(2), IndSitBenef SMALLINT, DtPublic DATE, SACnpjOrgaoAnt VARCHAR(14),
+  SANrBeneficioAnt VARCHAR(20), SADtTransf DATE, SAObservacao VARCHAR(255), MDCpfAnt VARCHAR(11), MDNrBeneficioAnt VARCHAR(20),
+  MDDtAltCpf DATE, MDObservacao VARCHAR(255),
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia, chvIdentificacao, tpBenef, nrBenef));
+CREATE TABLE ESO_S2416_BENEF_PREVID (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(8) NOT NULL, CodEmpresa VARCHAR(10) NOT NULL, Competencia INTEGER NOT NULL, NroFilial SMALLINT,
+  cpfTrab VARCHAR(11), nisTrab VARCHAR(11), CodPessoa INTEGER, chvIdentificacao VARCHAR(30) NOT NULL, matricula VARCHAR(30), ESTipoCategoria SMALLINT,
+  ESTipoVinculo SMALLINT, IndExportacao VARCHAR(1), Exportado VARCHAR(1), Evento VARCHAR(10), idEvento VARCHAR(40), indRetificacao SMALLINT,
+  nrRecibo VARCHAR(40), tpAmb SMALLINT, procEmi SMALLINT, verProc VARCHAR(20), tpInscricao SMALLINT, nrInscricao VARCHAR(14), nomeTrab VARCHAR(70),
+  cpfBenef VARCHAR(11), nrReciboRetorno VARCHAR(40), tpBenef VARCHAR(4) NOT NULL, nrBenef VARCHAR(20) NOT NULL, dtBenef DATE,
+  tpPlanRP SMALLINT, dscSit VARCHAR(255), indDecJud VARCHAR(1), indHomologTC VARCHAR(1), indSuspensao VARCHAR(1), tpPenMorte SMALLINT,
+  nrAtoLegal VARCHAR(20), mtvSuspensao VARCHAR(2), dscSuspensao VARCHAR(255),
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia, chvIdentificacao, tpBenef, nrBenef));
+CREATE TABLE ESO_S2418_BENEF_PREVID (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(8) NOT NULL, CodEmpresa VARCHAR(10) NOT NULL, Competencia INTEGER NOT NULL, NroFilial SMALLINT,
+  cpfTrab VARCHAR(11), nisTrab VARCHAR(11), CodPessoa INTEGER, chvIdentificacao VARCHAR(30) NOT NULL, matricula VARCHAR(30), ESTipoCategoria SMALLINT,
+  ESTipoVinculo SMALLINT, IndExportacao VARCHAR(1), Exportado VARCHAR(1), Evento VARCHAR(10), idEvento VARCHAR(40), indRetificacao SMALLINT,
+  nrRecibo VARCHAR(40), tpAmb SMALLINT, procEmi SMALLINT, verProc VARCHAR(20), tpInscricao SMALLINT, nrInscricao VARCHAR(14), nomeTrab VARCHAR(70),
+  cpfBenef VARCHAR(11), nrReciboRetorno VARCHAR(40), tpBenef VARCHAR(4) NOT NULL, nrBenef VARCHAR(20) NOT NULL, dtBenef DATE,
+  dtEfetReativ DATE, dtEfeito DATE,
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia, chvIdentificacao, tpBenef, nrBenef));
+CREATE TABLE ESO_S2420_BENEF_PREVID (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(8) NOT NULL, CodEmpresa VARCHAR(10) NOT NULL, Competencia INTEGER NOT NULL, NroFilial SMALLINT,
+  cpfTrab VARCHAR(11), nisTrab VARCHAR(11), CodPessoa INTEGER, chvIdentificacao VARCHAR(30) NOT NULL, matricula VARCHAR(30), ESTipoCategoria SMALLINT,
+  ESTipoVinculo SMALLINT, IndExportacao VARCHAR(1), Exportado VARCHAR(1), Evento VARCHAR(10), idEvento VARCHAR(40), indRetificacao SMALLINT,
+  nrRecibo VARCHAR(40), tpAmb SMALLINT, procEmi SMALLINT, verProc VARCHAR(20), tpInscricao SMALLINT, nrInscricao VARCHAR(14), nomeTrab VARCHAR(70),
+  cpfBenef VARCHAR(11), nrReciboRetorno VARCHAR(40), tpBenef VARCHAR(4) NOT NULL, nrBenef VARCHAR(20) NOT NULL, dtBenef DATE,
+  mtvTermino VARCHAR(2), SUCnpjOrgaoSuc VARCHAR(14), SUNovoCpf VARCHAR(11),
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia, chvIdentificacao, tpBenef, nrBenef));

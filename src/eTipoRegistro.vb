@@ -21,3 +21,9 @@ Friend Enum TipoContratoESocial
     Indeterminado = 1
     Determinado = 2
 End Enum
+
+''' <summary>How the benefit classes save: SalvaPadrao includes (1), SalvaEvtExcl alters a row marked excluded (2).</summary>
+Friend Enum enumSalvaCriterio
+    SalvaPadrao = 1
+    SalvaEvtExcl = 2
+End Enum

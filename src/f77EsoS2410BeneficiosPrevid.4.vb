@@ -428,13 +428,13 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
       sMarcaDesmarcaTodos((lstDados(Index)), True)
 	End Sub
 	
-	Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+	Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
       Dim sMsgInd As Short
       ' 16 is the critical-icon message style; the returned value is not used afterwards.
       sMsgInd = CShort(CR77Lib.oErr.CR_ExibeErros(CodErro, Descricao, 16, "Seleção de Matrícula", Tipo))
    End Sub
 
-   Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+   Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
       Dim I As Short
       Dim bAchouTpPes As Boolean
 

@@ -40,6 +40,8 @@ Namespace CR77Lib
         Public CR_oRegConexao As New RegConexao
         Public Const CR_Priv_Inclusao As CRSegMgr80.crEnumPrivilegios = CRSegMgr80.crEnumPrivilegios.PRIV_INSERE
         Public Const crPrivAlterar As CRSegMgr80.crEnumPrivilegios = CRSegMgr80.crEnumPrivilegios.CR_Alterar
+        Public Const crPriMnt As CRSegMgr80.crEnumPrivilegios = CRSegMgr80.crEnumPrivilegios.PRIV_MONTA
+        Public Const crChecaModeloAlterar As CRSegMgr80.crEnumPrivilegios = CRSegMgr80.crEnumPrivilegios.CR_Alterar
         ''' <summary>The kind of an error box's caller: the user's own operation.</summary>
         Public Const crOpUsuario As Short = 0
 

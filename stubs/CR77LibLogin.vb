@@ -22,6 +22,13 @@ Namespace CR77LibLogin
 
     Public Module modLogin
         Public HSIS As New Sessao
+
+        ''' <summary>The session under the name some screens use; the same object as HSIS.</summary>
+        Public ReadOnly Property ZENTATRA As Sessao
+            Get
+                Return HSIS
+            End Get
+        End Property
     End Module
 
 End Namespace

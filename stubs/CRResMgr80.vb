@@ -7,6 +7,7 @@ Namespace CRResMgr80
     Public Enum crEnumRESNomeArquivo
         RES_SEM_DATA = 0
         resIncluiEmpresa = 1
+        crRESTexto = 0
     End Enum
 
     Public Class CRGerenciadorResumos

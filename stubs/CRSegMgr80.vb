@@ -21,6 +21,10 @@ Namespace CRSegMgr80
         crSalva = 2
         CRPrivAtualizacao = 3
         crPrvExec = 5
+        crPrivAlteracao = 3
+        crPrivAlterar = 3
+        crePrivTodas = 5
+        crePrvInc = 2
     End Enum
 
 End Namespace

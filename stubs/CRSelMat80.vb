@@ -98,11 +98,13 @@ Namespace CRSelMat80
 
     Public Enum crEnumTipoCadastro
         crCadTodos = 0
+        cadTodos = 0
         crSomenteAtivos = 1
     End Enum
 
     Public Enum crEnumTipoPessoa
         crTipoPessoaTodos = 0
+        pesTodos = 0
         crSomenteFisica = 1
     End Enum
 
@@ -110,6 +112,7 @@ Namespace CRSelMat80
     Public Enum crEnumUltimaSituacao
         crListaTodos = 0
         crUltSitTodos = 0
+        sitTodos = 0
     End Enum
 
 End Namespace

@@ -1,7 +1,8 @@
 ' Stand-in for HGeraXML_S, the maker's eSocial XML writer: the xsd-style event classes, one
 ' namespace per event (ns_evtTabProcesso S-1070, ns_evtAdmPrelim S-2190, ns_evtAdmissao S-2200,
 ' ns_evtTSVInicio S-2300, ns_evtAltCadastral S-2205, ns_evtAltContratual S-2206, ns_evtTSVAltContr
-' S-2306), and ClsGeraXML, whose
+' S-2306, ns_evtCdBenIn S-2410, ns_evtCdBenAlt S-2416, ns_evtReativBen S-2418, ns_evtCdBenTerm
+' S-2420), and ClsGeraXML, whose
 ' GerarArquivo serialises an event with XmlSerializer into <CaminhoArquivo>Sxxxx_<Id>.xml.
 Imports System.IO
 Imports System.Text
@@ -22,12 +23,16 @@ Namespace HGeraXML_S
             taXML = 0
             S2205 = 0
             S2206 = 0
+            Xsd_S_1_0 = 0
+            hS_2418_ReativBeneficio = 0
+            tpS2410 = 0
         End Enum
 
         ''' <summary>The file name prefix of each event, by the event's element under eSocial.</summary>
         Private Shared ReadOnly Eventos As New Dictionary(Of String, String) From {
             {"evtTabProcesso", "S1070"}, {"evtAdmPrelim", "S2190"}, {"evtAdmissao", "S2200"}, {"evtTSVInicio", "S2300"},
-            {"evtAltCadastral", "S2205"}, {"evtAltContratual", "S2206"}, {"evtTSVAltContr", "S2306"}}
+            {"evtAltCadastral", "S2205"}, {"evtAltContratual", "S2206"}, {"evtTSVAltContr", "S2306"},
+            {"evtCdBenIn", "S2410"}, {"evtCdBenAlt", "S2416"}, {"evtReativBen", "S2418"}, {"evtCdBenTerm", "S2420"}}
 
         ''' <summary>
         ''' Serialises pEvento (an eSocial root object) into CaminhoArquivo &amp; "Sxxxx_" &amp; Id &amp; ".xml",
@@ -1142,6 +1147,262 @@ Namespace HGeraXML_S.ns_evtTSVAltContr
     <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
     Public Class EvtTSVAltContrInfoTSVAlteracaoInfoComplementaresInfoEstagiarioSupervisorEstagio
         Public cpfSupervisor As String
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtCdBenIn
+
+    ''' <summary>The schema of S-2410, eSocial layout S-1.2. Dates are xs:date texts; a group or leaf left Nothing is not written.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtCdBenIn/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtCdBenIn As New EvtCdBenIn
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenIn
+        Public ideEvento As New T_ideEvento
+        Public ideEmpregador As New T_ideEmpregador
+        Public beneficiario As New EvtCdBenInBeneficiario
+        Public infoBenInicio As New EvtCdBenInInfoBenInicio
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento
+        Public indRetif As Integer
+        Public nrRecibo As String
+        Public tpAmb, procEmi As Integer
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenInBeneficiario
+        Public cpfBenef, matricula, cnpjOrigem As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenInInfoBenInicio
+        Public cadIni As String
+        Public indSitBenef As Integer
+        Public nrBeneficio, dtIniBeneficio, dtPublic As String
+        Public dadosBeneficio As New EvtCdBenInInfoBenInicioDadosBeneficio
+        Public sucessaoBenef As New EvtCdBenInInfoBenInicioSucessaoBenef
+        Public mudancaCPF As New EvtCdBenInInfoBenInicioMudancaCPF
+        Public infoBenTermino As New EvtCdBenInInfoBenInicioInfoBenTermino
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenInInfoBenInicioDadosBeneficio
+        Public tpBeneficio As String
+        Public tpPlanRP As Integer
+        Public dsc, indDecJud As String
+        Public infoPenMorte As New EvtCdBenInInfoBenInicioDadosBeneficioInfoPenMorte
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenInInfoBenInicioDadosBeneficioInfoPenMorte
+        Public tpPenMorte As Integer
+        Public instPenMorte As New EvtCdBenInInfoBenInicioDadosBeneficioInfoPenMorteInstPenMorte
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenInInfoBenInicioDadosBeneficioInfoPenMorteInstPenMorte
+        Public cpfInst, dtInst As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenInInfoBenInicioSucessaoBenef
+        Public cnpjOrgaoAnt, nrBeneficioAnt, dtTransf, observacao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenInInfoBenInicioMudancaCPF
+        Public cpfAnt, nrBeneficioAnt, dtAltCPF, observacao As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenInInfoBenInicioInfoBenTermino
+        Public dtTermBeneficio, mtvTermino As String
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtCdBenAlt
+
+    ''' <summary>The schema of S-2416, eSocial layout S-1.2. Dates are xs:date texts; a group or leaf left Nothing is not written.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtCdBenAlt/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtCdBenAlt As New EvtCdBenAlt
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenAlt
+        Public ideEvento As New T_ideEvento
+        Public ideEmpregador As New T_ideEmpregador
+        Public ideBeneficio As New T_ideBeneficio
+        Public infoBenAlteracao As New EvtCdBenAltInfoBenAlteracao
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento
+        Public indRetif As Integer
+        Public nrRecibo As String
+        Public tpAmb, procEmi As Integer
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideBeneficio
+        Public cpfBenef, nrBeneficio As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenAltInfoBenAlteracao
+        Public dtAltBeneficio As String
+        Public dadosBeneficio As New EvtCdBenAltInfoBenAlteracaoDadosBeneficio
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenAltInfoBenAlteracaoDadosBeneficio
+        Public tpBeneficio As String
+        Public tpPlanRP As Integer
+        Public dsc, indSuspensao As String
+        Public infoPenMorte As New EvtCdBenAltInfoBenAlteracaoDadosBeneficioInfoPenMorte
+        Public suspensao As New EvtCdBenAltInfoBenAlteracaoDadosBeneficioSuspensao
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenAltInfoBenAlteracaoDadosBeneficioInfoPenMorte
+        Public tpPenMorte As Integer
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenAltInfoBenAlteracaoDadosBeneficioSuspensao
+        Public mtvSuspensao, dscSuspensao As String
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtReativBen
+
+    ''' <summary>The schema of S-2418, eSocial layout S-1.2. Dates are xs:date texts; a group or leaf left Nothing is not written.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtReativBen/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtReativBen As New EvtReativBen
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtReativBen
+        Public ideEvento As New T_ideEvento
+        Public ideEmpregador As New T_ideEmpregador
+        Public ideBeneficio As New T_ideBeneficio
+        Public infoReativ As New EvtReativBenInfoReativ
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento
+        Public indRetif As Integer
+        Public nrRecibo As String
+        Public tpAmb, procEmi As Integer
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideBeneficio
+        Public cpfBenef, nrBeneficio As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtReativBenInfoReativ
+        Public dtEfetReativ, dtEfeito As String
+    End Class
+
+End Namespace
+
+Namespace HGeraXML_S.ns_evtCdBenTerm
+
+    ''' <summary>The schema of S-2420, eSocial layout S-1.2. Dates are xs:date texts; a group or leaf left Nothing is not written.</summary>
+    Friend Module Esquema
+        Friend Const NS As String = "http://www.esocial.gov.br/schema/evt/evtCdBenTerm/v_S_01_02_00"
+    End Module
+
+    <XmlRoot("eSocial", Namespace:=Esquema.NS, IsNullable:=False)>
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class eSocial
+        Public evtCdBenTerm As New EvtCdBenTerm
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenTerm
+        Public ideEvento As New T_ideEvento
+        Public ideEmpregador As New T_ideEmpregador
+        Public ideBeneficio As New T_ideBeneficio
+        Public infoBenTermino As New EvtCdBenTermInfoBenTermino
+        <XmlAttribute("Id")>
+        Public Id As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEvento
+        Public indRetif As Integer
+        Public nrRecibo As String
+        Public tpAmb, procEmi As Integer
+        Public verProc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideEmpregador
+        Public tpInsc As Integer
+        Public nrInsc As String
+    End Class
+
+    <XmlType(Namespace:=Esquema.NS)>
+    Public Class T_ideBeneficio
+        Public cpfBenef, nrBeneficio As String
+    End Class
+
+    <XmlType(AnonymousType:=True, Namespace:=Esquema.NS)>
+    Public Class EvtCdBenTermInfoBenTermino
+        Public dtTermBeneficio, mtvTermino As String
     End Class
 
 End Namespace

@@ -862,6 +862,11 @@ Namespace VBLibrary
             Return DateAndTime.Timer
         End Function
 
+        ''' <summary>VB6 Unload: closes the form.</summary>
+        Public Sub Unload6(ByVal Formulario As Form)
+            Formulario.Close()
+        End Sub
+
         ''' <summary>LoadPicture with no file: the empty picture.</summary>
         Public Function LoadPicture6(Optional ByVal FileName As Object = Nothing, Optional ByVal Size As Object = Nothing, Optional ByVal ColorDepth As Object = Nothing, Optional ByVal X As Object = Nothing, Optional ByVal Y As Object = Nothing) As Image
             Return Nothing
@@ -942,6 +947,7 @@ Namespace VBLibrary
 
     Public Module ConstantesVb
         Public Const vbKeyReturn As Short = 13
+        Public Const vbKeyF4 As Short = 115
         ' ADO's options, as the upgraded code names them bare.
         Public Const adCmdText As Integer = 1
         Public Const adExecuteNoRecords As Integer = 128
