@@ -35,8 +35,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
   End Sub
 
   Private Sub txeCompet_Change() Handles txeCompet.Change
-    ' Only alteration types 1 to 3 reload the list when the competence changes. Type 4 keeps the
-    ' list it already has.
+    ' Every alteration type reloads its list when the competence changes.
     Select Case mTipoAlteracao
 
       Case 1
@@ -46,6 +45,9 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
         sCarregaLista()
 
       Case 3
+        sCarregaLista()
+
+      Case 4
         sCarregaLista()
 
     End Select

@@ -179,7 +179,7 @@ Partial Class f77EsoS2410BeneficiosPrevid
                         iFilialResp = Val(oModObj.CR_f77GetParamEmpESocial(HSIS.CodEmpresa, 1))
                         If iFilialResp = 0 Then
                             MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical, "Crítica")
-                            Exit Sub
+                            GoTo Sair
                         End If
 
                         oParFil.FilCodEmpresa = HSIS.CodEmpresa
@@ -367,7 +367,7 @@ Partial Class f77EsoS2410BeneficiosPrevid
                                     vsSQL = vsSQL & ",'" & Replace(viCateg(viIndex), "'", "''") & "'"
                                 End If
                             Next
-                            vsSQL = vsSQL & ")"
+                            If UBound6(viCateg, 1) > 0 Then vsSQL = vsSQL & ")"
 
                             '' Pessoa
                             If lstDados(3).SelCount > 0 Then
@@ -696,7 +696,7 @@ Partial Class f77EsoS2410BeneficiosPrevid
                                     oEsoS2416BnPrv.mtvSuspensao = 0 & vrRs.Fields("cbpMtvSuspensao").Value
                                     oEsoS2416BnPrv.dscSuspensao = "" & vrRs.Fields("cbpDescrSuspensao").Value
 
-                                    oEsoS2410BnPrv.VerifExistenciaRecAnterior(vsReciboAnterior)
+                                    oEsoS2416BnPrv.VerifExistenciaRecAnterior(vsReciboAnterior)
 
                                     If opRet_001.Value = True Then
                                         If vsReciboAnterior <> "" Then
@@ -738,7 +738,7 @@ Partial Class f77EsoS2410BeneficiosPrevid
                                     oEsoS2420BnPrv.SUCnpjOrgaoSuc = "" & vrRs.Fields("cbpSUCnpjOrgaoSuc").Value
                                     oEsoS2420BnPrv.SUNovoCpf = "" & vrRs.Fields("cbpSUNovoCpf").Value
 
-                                    oEsoS2410BnPrv.VerifExistenciaRecAnterior(vsReciboAnterior)
+                                    oEsoS2420BnPrv.VerifExistenciaRecAnterior(vsReciboAnterior)
 
                                     If opRet_001.Value = True Then
                                         If vsReciboAnterior <> "" Then
@@ -779,7 +779,7 @@ Partial Class f77EsoS2410BeneficiosPrevid
                                     oEsoS2418BnPrv.dtEfetReativ = vrRs.Fields("cbpDtEfetivReativ").Value
                                     oEsoS2418BnPrv.dtEfeito = vrRs.Fields("cbpDtEfeitoReativ").Value
 
-                                    oEsoS2410BnPrv.VerifExistenciaRecAnterior(vsReciboAnterior)
+                                    oEsoS2418BnPrv.VerifExistenciaRecAnterior(vsReciboAnterior)
 
                                     If opRet_001.Value = True Then
                                         If vsReciboAnterior <> "" Then

@@ -391,16 +391,8 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
       ' empty rows, where column 1 is empty, are skipped without a message.
       For I = 1 To GridHeader.Rows - 1
          GridHeader.Row = I
-         If mTipoAlteracao = 1 Then 'S-2410
-            ' The receipt column is 44 for S-2410 and 31 for the other events.
-            GridHeader.Col = 44
-         Else
-            If mTipoAlteracao = 1 Then 'S-2410
-               GridHeader.Col = 39
-            Else
-               GridHeader.Col = 31
-            End If
-         End If
+         ' Column 19 holds the return receipt in every event's layout.
+         GridHeader.Col = 19
          lsRetImportTAF = GridHeader.Text
          GridHeader.Col = 15
          If GridHeader.Text = "S" And lsRetImportTAF <> "" Then

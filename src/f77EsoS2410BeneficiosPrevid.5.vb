@@ -160,12 +160,13 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                 If mTipoAlteracao = 1 Then
                     With oEsoS2410BnPrv
                         If iExclGeracao Then
-                            ' A batch delete keys only on date, time and the session company.
+                            ' A batch delete keys only on date, time, the session company and the competence.
                             ' NroFilial 0 and an empty chvIdentificacao are sent instead of a
                             ' single row's branch and key.
                             .DataGeracao = Strings.Left(lstLista.Text, 10)
                             .HoraGeracao = Mid(lstLista.Text, 14, 8)
                             .CodEmpresa = HSIS.CodEmpresa
+                            .Competencia = CInt(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet))
                             .NroFilial = 0
                             .chvIdentificacao = ""
                         Else
@@ -192,6 +193,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                             .DataGeracao = Strings.Left(lstLista.Text, 10)
                             .HoraGeracao = Mid(lstLista.Text, 14, 8)
                             .CodEmpresa = HSIS.CodEmpresa
+                            .Competencia = CInt(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet))
                             .NroFilial = 0
                             .chvIdentificacao = ""
                         Else
@@ -219,6 +221,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                             .DataGeracao = Strings.Left(lstLista.Text, 10)
                             .HoraGeracao = Mid(lstLista.Text, 14, 8)
                             .CodEmpresa = HSIS.CodEmpresa
+                            .Competencia = CInt(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet))
                             .NroFilial = 0
                             .chvIdentificacao = ""
                         Else
@@ -245,6 +248,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                             .DataGeracao = Strings.Left(lstLista.Text, 10)
                             .HoraGeracao = Mid(lstLista.Text, 14, 8)
                             .CodEmpresa = HSIS.CodEmpresa
+                            .Competencia = CInt(CRLib80.CRBiblioteca.GetTextBoxValue(txeCompet))
                             .NroFilial = 0
                             .chvIdentificacao = ""
                         Else

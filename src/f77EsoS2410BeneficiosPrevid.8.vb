@@ -127,7 +127,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 				xES.evtCdBenIn.beneficiario.cpfBenef = If(IsDBNull(rsrc.Fields("cpfTrab").Value), "", rsrc.Fields("cpfTrab").Value)
 				xES.evtCdBenIn.beneficiario.matricula = If(IsDBNull(rsrc.Fields("matricula").Value), "", rsrc.Fields("matricula").Value)
 				xES.evtCdBenIn.beneficiario.cnpjOrigem = If(IsDBNull(rsrc.Fields("cnpjOrigem").Value), "", rsrc.Fields("cnpjOrigem").Value)
-				xES.evtCdBenIn.infoBenInicio.cadIni = If(IsDBNull(rsrc.Fields("cnpjOrigem").Value), "", rsrc.Fields("cnpjOrigem").Value)
+				xES.evtCdBenIn.infoBenInicio.cadIni = If(IsDBNull(rsrc.Fields("cadIni").Value), "", rsrc.Fields("cadIni").Value)
 				xES.evtCdBenIn.infoBenInicio.indSitBenef = If(IsDBNull(rsrc.Fields("IndSitBenef").Value), 0, rsrc.Fields("IndSitBenef").Value)
 				xES.evtCdBenIn.infoBenInicio.nrBeneficio = If(IsDBNull(rsrc.Fields("nrbenef").Value), "", rsrc.Fields("nrbenef").Value)
 				xES.evtCdBenIn.infoBenInicio.dtIniBeneficio = If(IsDBNull(rsrc.Fields("dtBenef").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(rsrc.Fields("dtBenef").Value))

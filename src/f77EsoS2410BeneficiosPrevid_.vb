@@ -173,13 +173,7 @@ Partial Class f77EsoS2410BeneficiosPrevid
             With GridHeader
                 .Col = 1
                 If .Text = "" Then Exit Sub
-                If mTipoAlteracao = 1 Then
-                    .Col = 44
-                ElseIf mTipoAlteracao = 1 Then
-                    .Col = 39
-                Else
-                    .Col = 31
-                End If
+                .Col = 19
                 lsRecibo = .Text
 
                 .Col = 15
@@ -329,7 +323,7 @@ L1:
                 CRTBAR1.CR_ClicaBotao(7)
                 Exit Sub
             End If
-            .Col = 20
+            .Col = 17
             f77ESOPainelComunicacaoResumo.CR_IdEvento = VB.Trim(.Text)
             .Col = 0
             Call f77ESOPainelComunicacaoResumo.Show(0, Nothing)

@@ -85,4 +85,30 @@ Erro_ExcluiVinc:
 
     End Sub
 
+    ''' <summary>
+    ''' The latest return receipt of this benefit already sent (Exportado S or E) in the current
+    ''' environment, of the competence when it is set; "" and False when there is none.
+    ''' </summary>
+    Public Function VerifExistenciaRecAnterior(ByRef pnrReciboRetorno As String) As Boolean
+
+        On Error GoTo Erro_VerifExistenciaRecAnterior
+
+        pnrReciboRetorno = ""
+        Dim lsSql As String = "SELECT nrReciboRetorno FROM " & mTabelaEvento & " WHERE CodEmpresa = ? AND chvIdentificacao = ? AND tpBenef = ? AND nrBenef = ?" & _
+            " AND Exportado IN ('S', 'E') AND tpAmb = ? AND nrReciboRetorno IS NOT NULL AND nrReciboRetorno <> ''"
+        Dim valores As New List(Of Object) From {CodEmpresa, chvIdentificacao, tpBenef, nrBenef, CR77LibWS_eSocial.gTipoAmbAtualeSocial}
+        If Competencia <> 0 Then
+            lsSql = lsSql & " AND Competencia = ?"
+            valores.Add(Competencia)
+        End If
+        Dim Rst As ADODB.Recordset = fComando(lsSql & " ORDER BY DataGeracao DESC, HoraGeracao DESC, nrReciboRetorno DESC", valores.ToArray()).Execute()
+        If Not Rst.EOF Then pnrReciboRetorno = Rst.Fields("nrReciboRetorno").Value & ""
+        Return pnrReciboRetorno <> ""
+
+Erro_VerifExistenciaRecAnterior:
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Método: VerifExistenciaRecAnterior", 0)
+        mRetorno = 2
+
+    End Function
+
 End Class

@@ -26,7 +26,7 @@ Public Class S2410Tests
     End Function
 
     <Fact>
-    Public Sub Geracao_WritesAnS2410ForTheBenefitThatBegan_AndItsSignedXml()
+    Public Sub Geracao_WritesAnS2410ForTheBenefitThatBegan_ItsSignedXml_AndACallerOpensIt()
         CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
         Dim f As f77EsoS2410BeneficiosPrevid = Gera()
         Assert.Equal(1, Conta("ESO_S2410_BENEF_PREVID"))
@@ -44,5 +44,98 @@ Public Class S2410Tests
         Dim assinatura As New SignedXml(xml)
         assinatura.LoadXml(CType(xml.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
         Assert.True(assinatura.CheckSignature())
+
+        Dim g As New f77EsoS2410BeneficiosPrevid
+        g.CR_IdEvento = idEvento
+        Mostra(g)
+        CType(g, Form).Activate()
+        Application.DoEvents()
+        Assert.Equal("1234567890", g.GridHeader.TextMatrix(1, 30))
+    End Sub
+
+    <Fact>
+    Public Sub Geracao_WritesS2416S2420AndS2418_ForChangedEndedAndReactivatedBenefits_AndEachEventListsItsOwn()
+        CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
+        Sql("INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpNroBenef, cbpTipoBenef, cbpDataInicio, cbpTpPlanRP, cbpIndSitBenef, cbpTpPenMorte, cbpDataAlteracao, cbpDataFim, cbpMotivoFim, cbpIndSuspensao) VALUES " &
+            "(20, 1, '2222222222', '0101', '2020-01-01', 0, 1, 0, '" & Mes & "-04', NULL, NULL, 0), (20, 2, '3333333333', '0101', '2020-01-01', 0, 1, 0, NULL, '" & Mes & "-10', '01', 0)")
+        Sql("INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpNroBenef, cbpTipoBenef, cbpDataInicio, cbpTpPlanRP, cbpIndSitBenef, cbpTpPenMorte, cbpDtEfetivReativ, cbpDtEfeitoReativ) VALUES " &
+            "(20, 3, '4444444444', '0101', '2020-01-01', 0, 1, 0, '" & Mes & "-12', '" & Mes & "-12')")
+        Dim f As f77EsoS2410BeneficiosPrevid = Gera()
+        Assert.Equal({"1234567890"}, Coluna("ESO_S2410_BENEF_PREVID", "nrBenef"))
+        Assert.Equal({"2222222222"}, Coluna("ESO_S2416_BENEF_PREVID", "nrBenef"))
+        Assert.Equal({"3333333333"}, Coluna("ESO_S2420_BENEF_PREVID", "nrBenef"))
+        Assert.Equal({"4444444444"}, Coluna("ESO_S2418_BENEF_PREVID", "nrBenef"))
+
+        f.SSTab1.Tab = 0
+        f.txeCompet.Text = Format(Today, "yyyyMM")
+        For Each evento As Integer In {1, 2, 3}
+            f.opAlter(evento).Value = True
+            Assert.Equal(1, f.lstLista.ListCount)
+            f.lstLista.SelectedIndex = 0
+            f.cmdExportacao.PerformClick()
+            Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
+        Next
+        Dim id2420 As String = CStr(Sql("SELECT idEvento FROM ESO_S2420_BENEF_PREVID")("idEvento").Value)
+        Dim xml As New XmlDocument With {.PreserveWhitespace = True}
+        xml.Load(PastaXml & "S2420_" & id2420 & ".xml")
+        Dim ns As New XmlNamespaceManager(xml.NameTable)
+        ns.AddNamespace("e", xml.DocumentElement.NamespaceURI)
+        Assert.Equal("3333333333", xml.SelectSingleNode("//e:ideBeneficio/e:nrBeneficio", ns).InnerText)
+        Assert.Equal(Mes & "-10", xml.SelectSingleNode("//e:infoBenTermino/e:dtTermBeneficio", ns).InnerText)
+        Assert.Equal(0, Conta("ESO_S2416_BENEF_PREVID", "IFNULL(Exportado, '') <> 'S'"))
+        Assert.Equal(0, Conta("ESO_S2418_BENEF_PREVID", "IFNULL(Exportado, '') <> 'S'"))
+
+        f.txeCompet.Text = "202413"
+        Assert.Equal("Competência inválida.", Mensagens.Last())
+    End Sub
+
+    Private Function Coluna(ByVal tabela As String, ByVal campo As String) As List(Of String)
+        Dim r As New List(Of String)
+        Dim rs As ADODB.Recordset = Sql("SELECT " & campo & " FROM " & tabela & " ORDER BY " & campo)
+        Do While Not rs.EOF
+            r.Add(rs(campo).Value & "")
+            rs.MoveNext()
+        Loop
+        Return r
+    End Function
+
+    <Fact>
+    Public Sub EditaSalva_S3000OfASentRow_ExcluiTheGeneration_AndF4()
+        Dim f As f77EsoS2410BeneficiosPrevid = Gera()
+        f.SSTab1.Tab = 0
+        f.txeCompet.Text = Format(Today, "yyyyMM")
+        f.lstLista.SelectedIndex = 0
+        Clica(f.GridHeader, 1)
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbEDIT)
+        f.txCampo(9).Text = "1.9.1"
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.crTbSalvar)
+        Assert.Equal("1.9.1", Sql("SELECT nrRecibo FROM ESO_S2410_BENEF_PREVID")("nrRecibo").Value)
+        Assert.Equal(1, Conta("AUDITORIA", "audTexto LIKE '%2410%'"))
+
+        f.GridHeader.Row = 1
+        f.GridHeader.Col = 2
+        Tecla(f, Keys.F4)
+        Assert.Contains("1234567890", File.ReadAllText(CR77LibLogin.HSIS.DiretorioTemp & "S2410.csv"))
+
+        Sql("UPDATE ESO_S2410_BENEF_PREVID SET Exportado = 'S', nrReciboRetorno = '1.1.55'")
+        f.SSTab1.Tab = 0
+        f.lstLista.SelectedIndex = -1
+        f.lstLista.SelectedIndex = 0
+        Clica(f.GridHeader, 1)
+        f.cmdExcluiEvento.PerformClick()
+        Clica(f.GridHeader, 1)
+        f.cmdGeraExclEvento.PerformClick()
+        Assert.Equal("1.1.55", Sql("SELECT nrReciboEvento FROM ESO_EXCL_EVENTOS")("nrReciboEvento").Value)
+        Assert.Equal("E", Sql("SELECT Exportado FROM ESO_S2410_BENEF_PREVID")("Exportado").Value)
+
+        f.lstLista.SelectedIndex = -1
+        f.lstLista.SelectedIndex = 0
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbDELETE)
+        Assert.Equal(1, Conta("ESO_S2410_BENEF_PREVID"))
+        Sql("UPDATE ESO_S2410_BENEF_PREVID SET Exportado = NULL")
+        f.lstLista.SelectedIndex = -1
+        f.lstLista.SelectedIndex = 0
+        f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbDELETE)
+        Assert.Equal(0, Conta("ESO_S2410_BENEF_PREVID"))
     End Sub
 End Class
