@@ -489,3 +489,125 @@ CREATE TABLE ESO_S2420_BENEF_PREVID (
   cpfBenef VARCHAR(11), nrReciboRetorno VARCHAR(40), tpBenef VARCHAR(4) NOT NULL, nrBenef VARCHAR(20) NOT NULL, dtBenef DATE,
   mtvTermino VARCHAR(2), SUCnpjOrgaoSuc VARCHAR(14), SUNovoCpf VARCHAR(11),
   PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia, chvIdentificacao, tpBenef, nrBenef));
+
+-- The SST event files imported (S-2210, S-2220, S-2230, S-2240), one row per file, and the log lines of each import run.
+CREATE TABLE ESO_INTEGRA_SST (
+  DataGeracao DATE, HoraGeracao VARCHAR(255), CodEmpresa VARCHAR(255) NOT NULL, Evento VARCHAR(255), idEvento VARCHAR(255),
+  tpAmb VARCHAR(255), procEmi VARCHAR(255), verProc VARCHAR(255), idEventoTerc VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255),
+  matricula VARCHAR(255), nroRecibo VARCHAR(255), NroFilial SMALLINT, CodPessoa INTEGER, PRIMARY KEY (CodEmpresa, idEventoTerc));
+
+CREATE TABLE ESO_INTEGRA_SST_LOG (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(255) NOT NULL, CodEmpresa VARCHAR(255) NOT NULL, textoLog VARCHAR(255),
+  NroFilial SMALLINT NOT NULL, indexSeq INTEGER NOT NULL,
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, indexSeq));
+
+-- The imported SST events: work accidents (CAT) with body parts and agents, health exams with their exams, leaves,
+-- and work-environment conditions with their environments and activities, agents, EPIs and responsibles.
+CREATE TABLE ESO_ACID_TRAB (
+  DataGeracao DATE, HoraGeracao VARCHAR(255), CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255), nisTrab VARCHAR(255),
+  CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255), NroFilial SMALLINT NOT NULL,
+  DtInicioIntervGeracao DATE, DtFinalIntervGeracao DATE, DtGeracao DATE, idEvento VARCHAR(255), IndExportacao VARCHAR(255),
+  Exportado VARCHAR(255), Evento VARCHAR(255), nrRecibo VARCHAR(255), tpAmb VARCHAR(255), procEmi VARCHAR(255),
+  verProc VARCHAR(255), tpInscricao VARCHAR(255), nrInscricao VARCHAR(255), nomeTrab VARCHAR(255), codCateg VARCHAR(255),
+  nrReciboRetorno VARCHAR(255), indRetificacao SMALLINT, ESTipoCategoria SMALLINT, ESTipoVinculo SMALLINT,
+  dtOcorrencia DATE NOT NULL, dtAcidente DATE, dtNascto DATE, dtObito DATE, dtAtendimento DATE, CodCargo VARCHAR(255),
+  tpAcidente VARCHAR(255), HoraAcidente VARCHAR(255), horasTrabAntesAcidente VARCHAR(255), tpCat VARCHAR(255),
+  indCatObito VARCHAR(255), indComunicPolicia VARCHAR(255), codSitGeradora VARCHAR(255), iniciatCAT VARCHAR(255),
+  observacaoCAT VARCHAR(255), observacaoCAT1 VARCHAR(255), observacaoCAT2 VARCHAR(255), observacaoCAT3 VARCHAR(255),
+  tpLocal VARCHAR(255), descLocal VARCHAR(255), tpLograd VARCHAR(255), descLogradouro VARCHAR(255),
+  nrLogradouroLocal VARCHAR(255), complementoLocal VARCHAR(255), bairroLocal VARCHAR(255), cepLocal VARCHAR(255),
+  CodMunicipio VARCHAR(255), uf VARCHAR(255), paisLocalAcid VARCHAR(255), codPostalLocalAcid VARCHAR(255),
+  tpInscLocal VARCHAR(255), nrInscLocal VARCHAR(255), hrAtendimento VARCHAR(255), indInternacao VARCHAR(255),
+  durTratamento VARCHAR(255), indAfastamento VARCHAR(255), dscLesao VARCHAR(255), descLesao1 VARCHAR(255),
+  diagProvavel1 VARCHAR(255), codCID VARCHAR(255), Observacao1 VARCHAR(255), Observacao2 VARCHAR(255), Observacao3 VARCHAR(255),
+  Observacao4 VARCHAR(255), nomeMedico VARCHAR(255), ideOC VARCHAR(255), nrCRM VARCHAR(255), ufCRM VARCHAR(255),
+  nrCatOrigem VARCHAR(255), PRIMARY KEY (CodEmpresa, NroFilial, chvIdentificacao, dtOcorrencia));
+
+CREATE TABLE ESO_ACID_TRAB_PATING (
+  DataGeracao DATE, HoraGeracao VARCHAR(255), CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255), nisTrab VARCHAR(255),
+  CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255), NroFilial SMALLINT NOT NULL,
+  DtOcorrencia DATE NOT NULL, codParteAtingida VARCHAR(255) NOT NULL, nomeParteAtingida VARCHAR(255), lateralidade VARCHAR(255),
+  PRIMARY KEY (CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia, codParteAtingida));
+
+CREATE TABLE ESO_ACID_TRAB_AGCAUS (
+  DataGeracao DATE, HoraGeracao VARCHAR(255), CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255), nisTrab VARCHAR(255),
+  CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255), NroFilial SMALLINT NOT NULL,
+  DtOcorrencia DATE NOT NULL, codAgenteCausador VARCHAR(255) NOT NULL, nomeAgenteCausador VARCHAR(255),
+  PRIMARY KEY (CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia, codAgenteCausador));
+
+CREATE TABLE ESO_MONIT_SAU_TRAB (
+  DataGeracao DATE, HoraGeracao VARCHAR(255), CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255), nisTrab VARCHAR(255),
+  CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255), NroFilial SMALLINT NOT NULL,
+  DtInicioIntervGeracao DATE, DtFinalIntervGeracao DATE, DtGeracao DATE, idEvento VARCHAR(255), IndExportacao VARCHAR(255),
+  Exportado VARCHAR(255), Evento VARCHAR(255), nrRecibo VARCHAR(255), tpAmb VARCHAR(255), procEmi VARCHAR(255),
+  verProc VARCHAR(255), tpInscricao VARCHAR(255), nrInscricao VARCHAR(255), nomeTrab VARCHAR(255), codCateg VARCHAR(255),
+  nrReciboRetorno VARCHAR(255), indRetificacao SMALLINT, ESTipoCategoria SMALLINT, ESTipoVinculo SMALLINT, dtASO DATE NOT NULL,
+  tpASO VARCHAR(255) NOT NULL, resultadoASO VARCHAR(255), nomeMedico VARCHAR(255), nrCRM VARCHAR(255), ufCRM VARCHAR(255),
+  cpfResponsavelMonit VARCHAR(255), nomeResponsavelMonit VARCHAR(255), nrCRMRespMonit VARCHAR(255), ufCRMRespMonit VARCHAR(255),
+  PRIMARY KEY (CodEmpresa, NroFilial, chvIdentificacao, dtASO, tpASO));
+
+CREATE TABLE ESO_MONIT_SAU_EXAMES (
+  DataGeracao DATE, HoraGeracao VARCHAR(255), CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255), nisTrab VARCHAR(255),
+  CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255), NroFilial SMALLINT NOT NULL,
+  dtASO DATE NOT NULL, dtExame DATE, tpASO VARCHAR(255) NOT NULL, codExame VARCHAR(255) NOT NULL, descExame VARCHAR(255),
+  procRealizado VARCHAR(255), ObsProc VARCHAR(255), ObsProc1 VARCHAR(255), ObsProc2 VARCHAR(255), ObsProc3 VARCHAR(255),
+  ordemExame VARCHAR(255), indResultado VARCHAR(255),
+  PRIMARY KEY (CodEmpresa, NroFilial, chvIdentificacao, dtASO, tpASO, codExame));
+
+CREATE TABLE ESO_AF_TEMPORARIO (
+  DataGeracao DATE, HoraGeracao VARCHAR(255), CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255), nisTrab VARCHAR(255),
+  CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255), NroFilial SMALLINT NOT NULL,
+  DtInicioIntervGeracao DATE, DtFinalIntervGeracao DATE, DtGeracao DATE, idEvento VARCHAR(255), IndExportacao VARCHAR(255),
+  Exportado VARCHAR(255), Evento VARCHAR(255), nrRecibo VARCHAR(255), tpAmb VARCHAR(255), procEmi VARCHAR(255),
+  verProc VARCHAR(255), tpInscricao VARCHAR(255), nrInscricao VARCHAR(255), nomeTrab VARCHAR(255), codCateg VARCHAR(255),
+  nrReciboRetorno VARCHAR(255), indRetificacao SMALLINT, ESTipoCategoria SMALLINT, ESTipoVinculo SMALLINT, dtAfastamento DATE,
+  DtOcorrencia DATE NOT NULL, PerAqsDtInicio DATE, PerAqsDtFim DATE, dtRetorno DATE, codMotAfastamento VARCHAR(255),
+  CodMotivo VARCHAR(255), infoMesmoMtv VARCHAR(255), observacaoAf1 VARCHAR(255), observacaoAf2 VARCHAR(255),
+  observacaoAf3 VARCHAR(255), observacaoAf4 VARCHAR(255), cnpjCessionario VARCHAR(255), cnpjSindicato VARCHAR(255),
+  MEcnpjMandElet VARCHAR(255), MEindRemunCargo VARCHAR(255), RetifNrProc VARCHAR(255), TpOcrAfast SMALLINT NOT NULL,
+  tpAcidenteTransito SMALLINT, infoOnus SMALLINT, infoOnusRemuneracao SMALLINT, RetifOrigRetif SMALLINT, RetifTpProc SMALLINT,
+  PRIMARY KEY (CodEmpresa, NroFilial, chvIdentificacao, DtOcorrencia, TpOcrAfast));
+
+CREATE TABLE ESO_CN_AM_TR (
+  DataGeracao DATE, HoraGeracao VARCHAR(255), CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255), nisTrab VARCHAR(255),
+  CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255), NroFilial SMALLINT NOT NULL,
+  DtInicioIntervGeracao DATE, DtFinalIntervGeracao DATE, DtGeracao DATE, idEvento VARCHAR(255), IndExportacao VARCHAR(255),
+  Exportado VARCHAR(255), Evento VARCHAR(255), nrRecibo VARCHAR(255), tpAmb VARCHAR(255), procEmi VARCHAR(255),
+  verProc VARCHAR(255), tpInscricao VARCHAR(255), nrInscricao VARCHAR(255), nomeTrab VARCHAR(255), codCateg VARCHAR(255),
+  nrReciboRetorno VARCHAR(255), indRetificacao SMALLINT, ESTipoCategoria SMALLINT, ESTipoVinculo SMALLINT,
+  dtIniCondicao DATE NOT NULL, CodAmbiente VARCHAR(255), PRIMARY KEY (CodEmpresa, NroFilial, chvIdentificacao, dtIniCondicao));
+
+CREATE TABLE ESO_CN_AM_TR_ATIV (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(255) NOT NULL, CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255),
+  nisTrab VARCHAR(255), CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255),
+  NroFilial SMALLINT NOT NULL, CodAmbiente VARCHAR(255) NOT NULL, dscSetor VARCHAR(255), nrInsc VARCHAR(255),
+  dscAtivDes VARCHAR(255), dscAtivDes1 VARCHAR(255), dscAtivDes2 VARCHAR(255), dscAtivDes3 VARCHAR(255), nroSeql SMALLINT,
+  localAmbiente SMALLINT, tpInsc SMALLINT,
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente));
+
+CREATE TABLE ESO_CN_AM_TR_RISCO (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(255) NOT NULL, CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255),
+  nisTrab VARCHAR(255), CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255),
+  NroFilial SMALLINT NOT NULL, CodAmbiente VARCHAR(255) NOT NULL, codAgente VARCHAR(255) NOT NULL, dscFatRisc1 VARCHAR(255),
+  dscFatRisc2 VARCHAR(255), dscFatRisc3 VARCHAR(255), dscFatRisc4 VARCHAR(255), intensidConcentracao VARCHAR(255),
+  limTolerancia VARCHAR(255), unMed VARCHAR(255), tecMedicao VARCHAR(255), utilizacaoEPC VARCHAR(255), eficaciaEpc VARCHAR(255),
+  utilizacaoEPI VARCHAR(255), CodGrupoRisco SMALLINT, CodRisco SMALLINT, tpAval SMALLINT,
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, codAgente));
+
+CREATE TABLE ESO_CN_AM_TR_EPI (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(255) NOT NULL, CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255),
+  nisTrab VARCHAR(255), CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255),
+  NroFilial SMALLINT NOT NULL, CodAmbiente VARCHAR(255) NOT NULL, codAgente VARCHAR(255) NOT NULL,
+  CodEquipamento VARCHAR(255) NOT NULL, caEPI VARCHAR(255), dscEpi1 VARCHAR(255), dscEpi2 VARCHAR(255), dscEpi3 VARCHAR(255),
+  dscEpi4 VARCHAR(255), eficaciaEPI VARCHAR(255), medProtecao VARCHAR(255), condFuncionamento VARCHAR(255),
+  usoIninterrupto VARCHAR(255), prazoValidade VARCHAR(255), periodicTroca VARCHAR(255), higienizacao VARCHAR(255),
+  CodGrupoRisco SMALLINT, CodRisco SMALLINT,
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, codAgente, CodEquipamento));
+
+CREATE TABLE ESO_CN_AM_TR_RESP (
+  DataGeracao DATE NOT NULL, HoraGeracao VARCHAR(255) NOT NULL, CodEmpresa VARCHAR(255) NOT NULL, cpfTrab VARCHAR(255),
+  nisTrab VARCHAR(255), CodPessoa VARCHAR(255), chvIdentificacao VARCHAR(255) NOT NULL, matricula VARCHAR(255),
+  NroFilial SMALLINT NOT NULL, CodAmbiente VARCHAR(255) NOT NULL, cpfResp VARCHAR(255) NOT NULL, dscOC VARCHAR(255),
+  nrOcRegAmb VARCHAR(255), ufOcRegAmb VARCHAR(255), observacao1 VARCHAR(255), observacao2 VARCHAR(255), observacao3 VARCHAR(255),
+  Observacao4 VARCHAR(255), ideOC SMALLINT,
+  PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao, CodAmbiente, cpfResp));

@@ -3,7 +3,6 @@ Imports VB6 = VBLibrary.VB6Methods
 Partial Friend Class f77ESOIntegraSST
    Inherits VBLibrary.VB6Form
 
-   Dim midEvento As String
 
 
    Private Sub cmdImportar_Click() Handles cmdImportar.Click

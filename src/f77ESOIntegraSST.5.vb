@@ -24,7 +24,7 @@ Partial Friend Class f77ESOIntegraSST
 
         ' A file that does not deserialize against the eSocial schema is left in the processing
         ' folder.
-        If Not IntegraSOC.Desserializar(vNomeArq, objS2230) Then
+        If IntegraSOC.Desserializar(vNomeArq, objS2230) Then
             ListLog("*** ERRO NA IMPORTAÇÃO DO ARQUIVO *** (XML em desconformidade com o eSocial)")
             ListLog("O Arquivo será mantido na pasta de processamento!")
             ListLog("-------------------------------------------------------------------------------------------------------------")

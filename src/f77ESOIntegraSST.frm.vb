@@ -125,7 +125,7 @@ Partial Class f77ESOIntegraSST
         End With
     End Sub
 
-    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short)
+    Private Sub CRMATR1_Erro(ByVal CodErro As Integer, ByVal Descricao As String, ByVal Onde As String, ByVal Tipo As Short) Handles CRMATR1.Erro
 
         Dim iResultado As Short
         iResultado = CR77Lib.oErr.CR_ExibeErros(CodErro, Descricao, 16, "Seleção de Matrícula", Tipo)
@@ -240,7 +240,7 @@ ErrProg:
 
         On Error GoTo ErrProg
 
-        lstProcessamento.Clear()
+        lstProcessado.Clear()
 
         sSql = ""
 
@@ -288,7 +288,7 @@ ErrProg:
         Resume SAIDA
 
     End Sub
-    Private Sub CRMATR1_Resposta(ByVal Status As Boolean)
+    Private Sub CRMATR1_Resposta(ByVal Status As Boolean) Handles CRMATR1.Resposta
         VBLibrary.VB6Methods.DoEvents6()
         If Status = True Then
             lCodPessoa = CRMATR1.CR_oCodPessoa
@@ -369,6 +369,15 @@ ErrProg:
         ' txCampo index (1, 2, 4, 5, 7), so those controls must exist.
         If gCaminhoImportaXMLSoc <> "" Then
 
+            ' Dir6 returns an empty string when a folder is missing; it is created before counting.
+            If VBLibrary.VB6Methods.Dir6(gCaminhoImportaXMLSoc, FileAttribute.Directory) = "" Then
+                MkDir(gCaminhoImportaXMLSoc)
+            End If
+
+            If VBLibrary.VB6Methods.Dir6(gCaminhoImportadoXMLSoc, FileAttribute.Directory) = "" Then
+                MkDir(gCaminhoImportadoXMLSoc)
+            End If
+
             txCampo.Item(1).Text = CR_77ContaArquivosXMLEvento(gCaminhoImportaXMLSoc, "evtCAT")
 
             txCampo.Item(2).Text = CR_77ContaArquivosXMLEvento(gCaminhoImportaXMLSoc, "evtMonit")
@@ -379,17 +388,6 @@ ErrProg:
 
             txCampo.Item(7).Text = CR_77ContaArquivosXML(gCaminhoImportaXMLSoc)
 
-        End If
-
-
-        ' Dir6 returns an empty string when the folder is missing. The folder is then created on
-        ' this tick, after the counts above have already run.
-        If VBLibrary.VB6Methods.Dir6(gCaminhoImportaXMLSoc, FileAttribute.Directory) = "" Then
-            MkDir(gCaminhoImportaXMLSoc)
-        End If
-
-        If VBLibrary.VB6Methods.Dir6(gCaminhoImportadoXMLSoc, FileAttribute.Directory) = "" Then
-            MkDir(gCaminhoImportadoXMLSoc)
         End If
 
         VBLibrary.VB6Methods.DoEvents6()

@@ -152,6 +152,10 @@ Err_Renamed:
             ' Retorno is zero while a record is current; the loop ends as soon as it turns
             ' nonzero, so an empty result leaves only the blank preset rows.
             Do Until .Retorno
+                ' Grows the grid by one row only when the records outnumber the preset rows.
+                If liLinha > (grdAmbAtiv.Rows - 1) Then
+                    grdAmbAtiv.Rows = liLinha + 1
+                End If
                 With grdAmbAtiv
                     .Row = liLinha
                     ' Any value other than 1 is shown as third-party.
@@ -178,11 +182,6 @@ Err_Renamed:
                 txAtivDesemp.Text = ltexto
 
 
-
-                ' Grows the grid by one row only when the records outnumber the preset rows.
-                If liLinha > (grdAmbAtiv.Rows - 1) Then
-                    grdAmbAtiv.Rows = liLinha + 1
-                End If
                 liLinha = liLinha + 1
                 .LeProximo()
             Loop

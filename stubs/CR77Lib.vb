@@ -1,4 +1,4 @@
-' Stand-in for CR77Lib, the maker's shared library of the eSocial programs: the global objects the
+﻿' Stand-in for CR77Lib, the maker's shared library of the eSocial programs: the global objects the
 ' start creates (oErr, oLib, oModObj, oSQL, oAudit), the selector settings MATRIC and the privilege
 ' check. The lookups read this program's database for real.
 Imports CR77LibLogin
@@ -155,6 +155,19 @@ Namespace CR77Lib
             Return arquivo
         End Function
 
+        ''' <summary>Marks row pLinha of the grid in bold, the other rows not, and leaves it the current row.</summary>
+        Public Sub CR_77SelecionaLinhaGrid(ByVal pGrade As VB6MSFlexGrid, ByRef pLinha As Integer, ByVal pNegrito As Boolean)
+            For r As Integer = 1 To pGrade.Rows - 1
+                pGrade.Row = r
+                For c As Integer = 0 To pGrade.Cols - 1
+                    pGrade.Col = c
+                    pGrade.CellFontBold = pNegrito AndAlso r = pLinha
+                Next
+            Next
+            pGrade.Row = pLinha
+            pGrade.Col = 0
+        End Sub
+
         ''' <summary>There is no help file here; the screens keep their own HelpContextID.</summary>
         Public Sub setaHelpContextID(ByVal pForm As Form)
         End Sub
@@ -237,7 +250,32 @@ Namespace CR77Lib
     End Class
 
     ''' <summary>Lookups over the register tables.</summary>
+    ''' <summary>The styles of the error boxes by name.</summary>
+    Public Enum CR_Erro
+        CR_ERRO_CRITICA = 16
+    End Enum
+
     Public Class ModObj
+        ''' <summary>The person's name (MATRICULA_EXTERNA); "" when absent.</summary>
+        Public Function CR_fGetNomePessoa(ByVal pCodPessoa As Integer) As String
+            Dim rs As ADODB.Recordset = Consulta("SELECT mteNomeExtenso FROM MATRICULA_EXTERNA WHERE mteCodPessoa = ?", pCodPessoa)
+            Return If(rs.EOF, "", rs("mteNomeExtenso").Value & "")
+        End Function
+
+        Public Function CR_fGetExisteTabela(ByVal pTabela As String, ByVal pDono As String) As Boolean
+            Return CR_f77ExisteColunaTabela(pTabela, "*")
+        End Function
+
+        ''' <summary>Fills the combo with the distinct values of a table's column, in the order given.</summary>
+        Public Sub CR_f77pCarregaCboGenerica30(ByVal pTabela As String, ByVal pCampo As String, ByVal pCampo2 As String, ByVal pCampo3 As String, ByVal pFiltro As String, ByVal pDistintos As Boolean, ByVal pOrdem As String, ByVal pCombo As VB6ComboBox, ByVal pBranco As Boolean)
+            pCombo.Clear()
+            Dim rs As ADODB.Recordset = Consulta("SELECT DISTINCT " & pCampo & " AS v FROM " & pTabela & " ORDER BY " & pOrdem)
+            Do While Not rs.EOF
+                pCombo.AddItem(rs("v").Value & "")
+                rs.MoveNext()
+            Loop
+        End Sub
+
         ''' <summary>The description of a code in the code table pTabela; "" when absent.</summary>
         Public Function CR_fGetDescrCarac(ByVal pTabela As String, ByVal pCodigo As Object) As String
             Dim rs As ADODB.Recordset = Consulta("SELECT carDescricao FROM CAD_CARACTERISTICA WHERE carTabela = ? AND carCodigo = ?", pTabela, CStr(pCodigo))

@@ -1,4 +1,4 @@
-' Stand-in for CRErro80, the maker's message and error library (oErr): each message number has its
+﻿' Stand-in for CRErro80, the maker's message and error library (oErr): each message number has its
 ' text in a small table here, and every box goes through VBLibrary's MsgBox6.
 Imports VBLibrary
 
@@ -54,6 +54,15 @@ Namespace CRErro80
 
     Public Enum crTipoMsgOp
         crErro = 16
+    End Enum
+
+    Public Enum crEnumERRTipoMsgExib
+        crerrTipoMsgCritica = 16
+    End Enum
+
+    ''' <summary>Who raised the error: the program's own (VB) code.</summary>
+    Public Enum crEnumERRObjGerou
+        crerrObjVB = 0
     End Enum
 
 End Namespace

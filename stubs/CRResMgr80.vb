@@ -1,4 +1,4 @@
-' Stand-in for CRResMgr80, the maker's run summary: the lines a run writes go to a text file in the
+﻿' Stand-in for CRResMgr80, the maker's run summary: the lines a run writes go to a text file in the
 ' work folder (name + station number, .txt), and CR_ExibeResumo shows that file in a window.
 Imports VBLibrary
 
@@ -8,6 +8,7 @@ Namespace CRResMgr80
         RES_SEM_DATA = 0
         resIncluiEmpresa = 1
         crRESTexto = 0
+        crNomeAuto = 0
     End Enum
 
     Public Class CRGerenciadorResumos

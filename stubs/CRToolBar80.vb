@@ -1,4 +1,4 @@
-' Stand-in for CRToolBar80, the maker's toolbar control: the buttons INCLUI, EDITA, EXCLUI, SALVA,
+﻿' Stand-in for CRToolBar80, the maker's toolbar control: the buttons INCLUI, EDITA, EXCLUI, SALVA,
 ' CANCELA, BUSCA and IMPRIME (positions 1 to 7 of CR_SetBarra's mask) and SAI, raising Clicado with
 ' the button's key when one is clicked.
 Imports VBLibrary
@@ -30,6 +30,8 @@ Namespace CRToolBar80
         CR_Buscar = 7
         ctlbPesquisar = 7
         crTBAR80_DESMARCATODOS = 9
+        ''' <summary>No button: the pointer goes back to the arrow.</summary>
+        crToolSetArrow = 10
     End Enum
 
     Public Enum crEnumTBBotaoStatus

@@ -1,4 +1,4 @@
-' Stand-in for VBLibrary, the VB6 migration library the upgraded screens are built on: VB6Form, the
+﻿' Stand-in for VBLibrary, the VB6 migration library the upgraded screens are built on: VB6Form, the
 ' VB6* controls over their Windows Forms counterparts, control arrays, and the VB6-style functions
 ' and enums the code calls.
 Imports System.ComponentModel
@@ -612,6 +612,14 @@ Namespace VBLibrary
             Items.Clear()
         End Sub
 
+        Public OLEDragMode As VBRUN.OLEDragConstants
+
+        Public ReadOnly Property List(ByVal Index As Integer) As String
+            Get
+                Return CStr(Items(Index))
+            End Get
+        End Property
+
         Public ReadOnly Property ListCount As Integer
             Get
                 Return Items.Count
@@ -630,6 +638,8 @@ Namespace VBLibrary
 
     Public Class VB6Frame
         Inherits GroupBox
+
+        Public ToolTipText As String
 
         Public Property Caption As String
             Get
@@ -699,10 +709,80 @@ Namespace VBLibrary
             End Set
         End Property
 
+        ''' <summary>Raised when another tab is chosen, with the one left.</summary>
+        Public Shadows Event Click(ByRef PreviousTab As Short)
+        Private mAnterior As Short
+
+        Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
+            MyBase.OnSelectedIndexChanged(e)
+            Dim anterior As Short = mAnterior
+            mAnterior = CShort(SelectedIndex)
+            RaiseEvent Click(anterior)
+        End Sub
+
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    ''' <summary>VB6's Timer: enabled from the start, raising Timer every Interval milliseconds.</summary>
+    Public Class VB6Timer
+        Inherits Timer
+
+        Public Name6 As String
+        Public ParentForm As Form
+        Public Event Timer()
+
+        Public Sub New(ByVal pContainer As IContainer)
+            MyBase.New(pContainer)
+            Enabled = True
+        End Sub
+
+        Protected Overrides Sub OnTick(ByVal e As EventArgs)
+            MyBase.OnTick(e)
+            RaiseEvent Timer()
+        End Sub
+    End Class
+
+    ''' <summary>VB6's status bar, shown by the StatusStrip it holds.</summary>
+    Public Class VB6StatusBar
+        Inherits Control
+        Implements ISupportInitialize
+
+        Public StatusStrip As StatusStrip
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+    End Class
+
+    ''' <summary>The Scripting runtime's FileSystemObject over System.IO: a file's size, a folder's files.</summary>
+    <Runtime.InteropServices.ProgId("Scripting.FileSystemObject")>
+    Public Class VB6FileSystemObject
+        Public Function GetFile(ByVal Caminho As String) As VB6File
+            Return New VB6File(Caminho)
+        End Function
+
+        Public Function GetFolder(ByVal Caminho As String) As VB6Folder
+            Return New VB6Folder With {.Files = IO.Directory.GetFiles(Caminho).Select(Function(c) New VB6File(c)).ToList()}
+        End Function
+    End Class
+
+    Public Class VB6Folder
+        Public Files As List(Of VB6File)
+    End Class
+
+    Public Class VB6File
+        Public ReadOnly Name As String
+        Public ReadOnly Size As Long
+
+        Public Sub New(ByVal Caminho As String)
+            Name = IO.Path.GetFileName(Caminho)
+            Size = New IO.FileInfo(Caminho).Length
         End Sub
     End Class
 
@@ -857,6 +937,28 @@ Namespace VBLibrary
             Return Strings.Split(Expression, Delimiter, Limit, Compare)
         End Function
 
+        Public Function IsArray6(ByVal Valor As Object) As Boolean
+            Return IsArray(Valor)
+        End Function
+
+        Public Function Str6(ByVal Numero As Object) As String
+            Return Str(Numero)
+        End Function
+
+        ''' <summary>
+        ''' VB6 CreateObject without COM: a new object of the loaded class whose ProgId attribute, or
+        ''' whose full name, is the ProgId asked for.
+        ''' </summary>
+        Public Function CreateObject6(ByVal ProgId As String, Optional ByVal Servidor As String = "") As Object
+            For Each a As Assembly In AppDomain.CurrentDomain.GetAssemblies()
+                For Each t As Type In a.GetTypes()
+                    Dim p As Runtime.InteropServices.ProgIdAttribute = t.GetCustomAttribute(Of Runtime.InteropServices.ProgIdAttribute)()
+                    If String.Equals(If(p Is Nothing, t.FullName, p.Value), ProgId, StringComparison.OrdinalIgnoreCase) Then Return Activator.CreateInstance(t)
+                Next
+            Next
+            Throw New Exception("ActiveX component can't create object: " & ProgId)
+        End Function
+
         ''' <summary>The seconds since midnight.</summary>
         Public Function Timer6() As Double
             Return DateAndTime.Timer
@@ -925,6 +1027,11 @@ Namespace VBLibrary
         ''' <summary>A new array of indices Inferior to Superior (empty when Superior is below Inferior).</summary>
         Public Sub Redim6(Of T)(ByRef Matriz As T(), ByVal Inferior As Integer, ByVal Superior As Integer)
             Matriz = New T(Superior) {}
+        End Sub
+
+        ''' <summary>A new array of the bounds given as {lower, upper}.</summary>
+        Public Sub Redim6(ByRef Matriz As Object, ByVal Limites As Integer())
+            Matriz = New Object(Limites(1)) {}
         End Sub
 
         ''' <summary>The array resized to Superior, keeping its elements.</summary>
@@ -1018,6 +1125,11 @@ Namespace VBLibrary
 
         Public Enum ScaleModeConstants
             vbPixels = 3
+        End Enum
+
+        Public Enum OLEDragConstants
+            vbOLEDragManual = 0
+            vbOLEDragAutomatic = 1
         End Enum
 
         Public Enum ScrollBarConstants
