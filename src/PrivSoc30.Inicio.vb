@@ -27,6 +27,7 @@ Partial Module PrivSoc30
         New Tela With {.Titulo = "S-2300 - Carga Inicial", .Nome = "f77ESOS2100CadInicialVinc", .Abre = Function() AbreVinculo(8)},
         New Tela With {.Titulo = "S-2205/S-2206/S-2306 - Alterações Cadastrais e Contratuais", .Nome = "f77ESOS2205AltCadVinc", .Abre = Function() New f77ESOS2205AltCadVinc},
         New Tela With {.Titulo = "S-2410/2416/2418/2420 - Benefícios Previdenciários", .Nome = "f77EsoS2410BeneficiosPrevid", .Abre = Function() New f77EsoS2410BeneficiosPrevid},
+        New Tela With {.Titulo = "Certificado da Seguridade Social", .Nome = "frmEmite_Certificado_SS", .Abre = Function() My.Forms.frmEmite_Certificado_SS},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
         New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))},
         New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018 V2", .Nome = "CR_sGeraMapaRiscosNDE012018V2Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscosNDE012018V2Detalhado(e, i, f, t, Pergunta(PerguntaEvento, MapaRiscos)))},
@@ -78,6 +79,7 @@ Partial Module PrivSoc30
         Dim cfg As Specialized.NameValueCollection = ConfigurationManager.AppSettings
         Inicia(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cfg("BancoDados")), cfg("CodEmpresa"), cfg("Usuario"))
         vCaminhoCertificado = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cfg("Certificado"))
+        stCgrCodigo = cfg("CgrCodigo")
         CriaJanelaPrincipal()
         If args.Length > 0 Then AbreTela(args(0))
         Application.Run(FMDI)

@@ -187,7 +187,8 @@ Partial Module PrivSoc30
 
         ' A missing sub-establishment is treated as a failure and returns 1.
         If Not Verifica_Existencia_SubEst(iEst_CodEst, out_RazaoSocial, out_CNPJEmp, out_UFEmp, 4, out_PensaoAliment) Then
-            GoTo Erro_Rotina_Certificado_SS
+            Rotina_Certificado_SS = 1
+            GoTo Fim_Rotina_Certificado_SS
         End If
 
         ' Unchecked means the old layout, which takes the rescission pension value. That value is
@@ -196,13 +197,13 @@ Partial Module PrivSoc30
         If frmEmite_Certificado_SS.chk_modelo_novo.CheckState = 0 Then
             oExecRptW81340.SetStoredProcValue(1, out_PensaoEnv, 10)
         Else
-            oExecRptW81340.SetStoredProcValue(1, IIf(out_PensaoAliment = "S", "1", "2"), 10)
+            oExecRptW82904.SetStoredProcValue(1, IIf(out_PensaoAliment = "S", "1", "2"), 10)
         End If
 
         ' Parameters 2 and 3 are only set for a complementary rescission.
         If iTipoEmissao = mdlRecisao.nRC_RecisaoComplementar Then
-            oExecRptW81340.SetStoredProcValue(2, out_dtdemissao, 10)
-            oExecRptW81340.SetStoredProcValue(3, out_Motivo, 10)
+            IIf(frmEmite_Certificado_SS.chk_modelo_novo.CheckState = 0, oExecRptW81340, oExecRptW82904).SetStoredProcValue(2, out_dtdemissao, 10)
+            IIf(frmEmite_Certificado_SS.chk_modelo_novo.CheckState = 0, oExecRptW81340, oExecRptW82904).SetStoredProcValue(3, out_Motivo, 10)
         End If
 
         '-------------------------------------------------------

@@ -489,3 +489,21 @@ CREATE TABLE ESO_S2420_BENEF_PREVID (
   cpfBenef VARCHAR(11), nrReciboRetorno VARCHAR(40), tpBenef VARCHAR(4) NOT NULL, nrBenef VARCHAR(20) NOT NULL, dtBenef DATE,
   mtvTermino VARCHAR(2), SUCnpjOrgaoSuc VARCHAR(14), SUNovoCpf VARCHAR(11),
   PRIMARY KEY (DataGeracao, HoraGeracao, CodEmpresa, Competencia, chvIdentificacao, tpBenef, nrBenef));
+
+-- The Social Security certificate (PrivSoc30.Rotina_Certificado_SS): the report names, the work
+-- table of the configured code (setting CgrCodigo), the sub-establishments, the payrolls' cutoff
+-- dates, the rescission documents, and the processes with their types.
+CREATE TABLE Temp_NomeRel (NomeRel VARCHAR(100));
+CREATE TABLE WRK_NumProg_1 (
+  Sel_GR_CodGr INTEGER, Sel_codEst INTEGER, txt_CodFol INTEGER, txt_MesReferencia VARCHAR(6), txt_CodFunc VARCHAR(20),
+  txt_CodFil5 VARCHAR(20), FL00116 VARCHAR(50), FL00118 VARCHAR(50), FL00119 VARCHAR(50), C005 VARCHAR(20));
+CREATE TABLE CAD_SubEst (
+  Est_CodEst INTEGER, SubEst_Tipo SMALLINT, SubEst_RazaoSocial VARCHAR(100), SubEst_CNPJ VARCHAR(14), SubEst_UF VARCHAR(2),
+  SubEst_PensaoAliment VARCHAR(1));
+CREATE TABLE CAD_Folha (Fol_CodFol INTEGER PRIMARY KEY, Fol_DtLimite DATETIME);
+CREATE TABLE DOC_RESCISORIO (
+  Fol_CodFol INTEGER, Doc_Tipo SMALLINT, Doc_PensaoEnv VARCHAR(1), Doc_DtDemissao DATETIME, Doc_Motivo VARCHAR(50));
+CREATE TABLE TIPO_PROCESSO (
+  TpP_CodTpProcesso INTEGER PRIMARY KEY, TpP_Sistema SMALLINT, TpP_Tipo SMALLINT, TpP_Sigla VARCHAR(20), TpP_Sequencia SMALLINT,
+  TpP_NomeRel VARCHAR(100));
+CREATE TABLE PROCESSO (Proc_Numero INTEGER PRIMARY KEY AUTOINCREMENT, TpP_CodTpProcesso INTEGER, Proc_Descricao VARCHAR(100));

@@ -50,7 +50,8 @@ Namespace ADODB
 
         Public Function Execute(ByVal CommandText As String, Optional ByRef RecordsAffected As Object = Nothing, Optional ByVal Options As Integer = -1) As Recordset
             Using cmd As SqliteCommand = mCon.CreateCommand()
-                cmd.CommandText = CommandText
+                ' T-SQL's DELETE <table>, without FROM, as SQLite needs it.
+                cmd.CommandText = Text.RegularExpressions.Regex.Replace(CommandText, "^\s*DELETE\s+(?!FROM\s)", "DELETE FROM ", Text.RegularExpressions.RegexOptions.IgnoreCase)
                 Return Recordset.Carrega(cmd, RecordsAffected)
             End Using
         End Function

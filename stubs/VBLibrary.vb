@@ -867,6 +867,17 @@ Namespace VBLibrary
             Formulario.Close()
         End Sub
 
+        ''' <summary>There is no COM: a new object of the loaded class whose ProgId attribute or full name is Class.</summary>
+        Public Function CreateObject(ByVal [Class] As String, Optional ByVal ServerName As String = "") As Object
+            For Each a As Assembly In AppDomain.CurrentDomain.GetAssemblies()
+                For Each t As Type In a.GetTypes()
+                    Dim p As Runtime.InteropServices.ProgIdAttribute = t.GetCustomAttribute(Of Runtime.InteropServices.ProgIdAttribute)()
+                    If String.Equals(If(p Is Nothing, t.FullName, p.Value), [Class], StringComparison.OrdinalIgnoreCase) Then Return Activator.CreateInstance(t)
+                Next
+            Next
+            Throw New Exception("ActiveX component can't create object: " & [Class])
+        End Function
+
         ''' <summary>LoadPicture with no file: the empty picture.</summary>
         Public Function LoadPicture6(Optional ByVal FileName As Object = Nothing, Optional ByVal Size As Object = Nothing, Optional ByVal ColorDepth As Object = Nothing, Optional ByVal X As Object = Nothing, Optional ByVal Y As Object = Nothing) As Image
             Return Nothing

@@ -1,0 +1,63 @@
+Option Strict Off
+Option Explicit On
+
+''' <summary>
+''' Emission of the Social Security certificate: the layout (chk_modelo_novo), the sort
+''' (option_ordenacao) and the button that asks the arguments and runs Rotina_Certificado_SS.
+''' </summary>
+Friend Class frmEmite_Certificado_SS
+    Inherits VBLibrary.VB6Form
+
+    Private Const Titulo As String = "Certificado da Seguridade Social"
+    Friend chk_modelo_novo As New VBLibrary.VB6CheckBox With {.Text = "Modelo novo", .Location = New Point(12, 12), .AutoSize = True}
+    Friend option_ordenacao As Ordenacao
+    Friend WithEvents cmdEmite As New VBLibrary.VB6CommandButton With {.Text = "Emitir", .Location = New Point(12, 100)}
+
+    Public Sub New()
+        Text = Titulo
+        Size = New Size(320, 180)
+        Dim opcoes As VBLibrary.VB6OptionButton() = {
+            New VBLibrary.VB6OptionButton With {.Name = "option_ordenacao_000", .Text = "Por grupo", .Location = New Point(12, 40), .AutoSize = True, .Checked = True},
+            New VBLibrary.VB6OptionButton With {.Name = "option_ordenacao_001", .Text = "Por estabelecimento e nome", .Location = New Point(12, 66), .AutoSize = True}}
+        option_ordenacao = New Ordenacao(opcoes)
+        Controls.AddRange(opcoes)
+        Controls.Add(chk_modelo_novo)
+        Controls.Add(cmdEmite)
+    End Sub
+
+    ''' <summary>The mouse pointer, as the routine puts it back: MousePointer.CrDefault().</summary>
+    Public Shadows ReadOnly Property MousePointer As New Ponteiro With {.Tela = Me}
+
+    Private Sub cmdEmite_Click() Handles cmdEmite.Click
+        ' The routine leaves stMsgErro as it was when it stops before the database work.
+        stMsgErro = ""
+        Dim iRetorno As Integer = Rotina_Certificado_SS(Pergunta("Grupo", Titulo), Pergunta("Tipo de empresa", Titulo), Pergunta("Estabelecimento", Titulo), Pergunta("Mês de referência (aaaamm)", Titulo), Pergunta("Número da folha", Titulo), Pergunta("Código da folha", Titulo), Pergunta("Tipo de emissão (" & mdlRecisao.nRC_RecisaoComplementar & " rescisão complementar, outro normal)", Titulo))
+        MsgBox6("Retorno: " & iRetorno & IIf(stMsgErro = "", "", vbNewLine & stMsgErro), MsgBoxStyle.Information, Titulo)
+    End Sub
+
+    ''' <summary>The sort options as a control array; as a number, the chosen one: 1 the first, 2 the second.</summary>
+    Friend Class Ordenacao
+        Inherits VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)
+
+        Public Sub New(ByVal Controles As VBLibrary.VB6OptionButton())
+            MyBase.New(Controles)
+        End Sub
+
+        Public Shared Operator =(ByVal o As Ordenacao, ByVal n As Integer) As Boolean
+            Return If(o(0).Checked, 1, 2) = n
+        End Operator
+
+        Public Shared Operator <>(ByVal o As Ordenacao, ByVal n As Integer) As Boolean
+            Return Not o = n
+        End Operator
+    End Class
+
+    Friend Class Ponteiro
+        Public Tela As Form
+
+        Public Sub CrDefault()
+            Tela.Cursor = Cursors.Default
+        End Sub
+    End Class
+
+End Class
