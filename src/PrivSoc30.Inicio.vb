@@ -31,6 +31,7 @@ Partial Module PrivSoc30
         New Tela With {.Titulo = "S-2210/S-2230 - Acidentes e Afastamentos Importados", .Nome = "f77ESOSAfastLegais", .Abre = Function() My.Forms.f77ESOSAfastLegais},
         New Tela With {.Titulo = "S-2220 - Monitoramento da Saúde Importado", .Nome = "f77ESOMonitSauTrab", .Abre = Function() My.Forms.f77ESOMonitSauTrab},
         New Tela With {.Titulo = "S-2240 - Condições Ambientais Importadas", .Nome = "f77ESOCondAmbFatRisco", .Abre = Function() My.Forms.f77ESOCondAmbFatRisco},
+        New Tela With {.Titulo = "Certificado da Seguridade Social", .Nome = "frmEmite_Certificado_SS", .Abre = Function() My.Forms.frmEmite_Certificado_SS},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
         New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))},
         New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018 V2", .Nome = "CR_sGeraMapaRiscosNDE012018V2Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscosNDE012018V2Detalhado(e, i, f, t, Pergunta(PerguntaEvento, MapaRiscos)))},
@@ -82,6 +83,7 @@ Partial Module PrivSoc30
         Dim cfg As Specialized.NameValueCollection = ConfigurationManager.AppSettings
         Inicia(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cfg("BancoDados")), cfg("CodEmpresa"), cfg("Usuario"))
         vCaminhoCertificado = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cfg("Certificado"))
+        stCgrCodigo = cfg("CgrCodigo")
         CriaJanelaPrincipal()
         If args.Length > 0 Then AbreTela(args(0))
         Application.Run(FMDI)

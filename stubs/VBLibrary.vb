@@ -945,18 +945,9 @@ Namespace VBLibrary
             Return Str(Numero)
         End Function
 
-        ''' <summary>
-        ''' VB6 CreateObject without COM: a new object of the loaded class whose ProgId attribute, or
-        ''' whose full name, is the ProgId asked for.
-        ''' </summary>
+        ''' <summary>VB6 CreateObject, as the upgraded code names it: CreateObject below.</summary>
         Public Function CreateObject6(ByVal ProgId As String, Optional ByVal Servidor As String = "") As Object
-            For Each a As Assembly In AppDomain.CurrentDomain.GetAssemblies()
-                For Each t As Type In a.GetTypes()
-                    Dim p As Runtime.InteropServices.ProgIdAttribute = t.GetCustomAttribute(Of Runtime.InteropServices.ProgIdAttribute)()
-                    If String.Equals(If(p Is Nothing, t.FullName, p.Value), ProgId, StringComparison.OrdinalIgnoreCase) Then Return Activator.CreateInstance(t)
-                Next
-            Next
-            Throw New Exception("ActiveX component can't create object: " & ProgId)
+            Return CreateObject(ProgId, Servidor)
         End Function
 
         ''' <summary>The seconds since midnight.</summary>
@@ -968,6 +959,17 @@ Namespace VBLibrary
         Public Sub Unload6(ByVal Formulario As Form)
             Formulario.Close()
         End Sub
+
+        ''' <summary>There is no COM: a new object of the loaded class whose ProgId attribute or full name is Class.</summary>
+        Public Function CreateObject(ByVal [Class] As String, Optional ByVal ServerName As String = "") As Object
+            For Each a As Assembly In AppDomain.CurrentDomain.GetAssemblies()
+                For Each t As Type In a.GetTypes()
+                    Dim p As Runtime.InteropServices.ProgIdAttribute = t.GetCustomAttribute(Of Runtime.InteropServices.ProgIdAttribute)()
+                    If String.Equals(If(p Is Nothing, t.FullName, p.Value), [Class], StringComparison.OrdinalIgnoreCase) Then Return Activator.CreateInstance(t)
+                Next
+            Next
+            Throw New Exception("ActiveX component can't create object: " & [Class])
+        End Function
 
         ''' <summary>LoadPicture with no file: the empty picture.</summary>
         Public Function LoadPicture6(Optional ByVal FileName As Object = Nothing, Optional ByVal Size As Object = Nothing, Optional ByVal ColorDepth As Object = Nothing, Optional ByVal X As Object = Nothing, Optional ByVal Y As Object = Nothing) As Image
