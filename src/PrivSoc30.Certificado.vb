@@ -31,10 +31,7 @@ Partial Module PrivSoc30
 
     ''' <summary>Reads the sub-establishment of the kind iTipo of the establishment from CAD_SubEst; False when there is none.</summary>
     Public Function Verifica_Existencia_SubEst(ByVal iEst_CodEst As Integer, ByRef sRazaoSocial As String, ByRef sCNPJ As String, ByRef sUF As String, ByVal iTipo As Integer, ByRef sPensaoAliment As String) As Boolean
-        Dim oCmd As New ADODB.Command With {.ActiveConnection = HSIS.BDConexao, .CommandText = "SELECT * FROM CAD_SubEst WHERE Est_CodEst = ? AND SubEst_Tipo = ?"}
-        oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adSmallInt, ADODB.ParameterDirectionEnum.adParamInput, 0, iEst_CodEst))
-        oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adSmallInt, ADODB.ParameterDirectionEnum.adParamInput, 0, iTipo))
-        Dim rs As ADODB.Recordset = oCmd.Execute()
+        Dim rs As ADODB.Recordset = oTabelaBD.Comando(HSIS.BDConexao, "SELECT * FROM CAD_SubEst WHERE Est_CodEst = ? AND SubEst_Tipo = ?", iEst_CodEst, iTipo).Execute()
         If rs.EOF Then Return False
         sRazaoSocial = rs("SubEst_RazaoSocial").Value & ""
         sCNPJ = rs("SubEst_CNPJ").Value & ""
@@ -45,9 +42,7 @@ Partial Module PrivSoc30
 
     ''' <summary>The payroll's cutoff date for hires after it (CAD_Folha), as yyyy-mm-dd; "" when it has none.</summary>
     Public Sub Considera_Admitido_Posterior(ByVal iFolCodFol As Integer, ByRef sDt_Limite As String)
-        Dim oCmd As New ADODB.Command With {.ActiveConnection = HSIS.BDConexao, .CommandText = "SELECT Fol_DtLimite FROM CAD_Folha WHERE Fol_CodFol = ?"}
-        oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adSmallInt, ADODB.ParameterDirectionEnum.adParamInput, 0, iFolCodFol))
-        Dim rs As ADODB.Recordset = oCmd.Execute()
+        Dim rs As ADODB.Recordset = oTabelaBD.Comando(HSIS.BDConexao, "SELECT Fol_DtLimite FROM CAD_Folha WHERE Fol_CodFol = ?", iFolCodFol).Execute()
         sDt_Limite = If(rs.EOF, "", Format6(rs("Fol_DtLimite").Value, "yyyy-mm-dd"))
     End Sub
 

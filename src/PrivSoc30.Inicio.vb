@@ -103,9 +103,7 @@ Partial Module PrivSoc30
         HSIS.BDClasse = 2
         HSIS.CodEmpresa = pCodEmpresa
         HSIS.Usuario = pUsuario
-        Dim cmd As New ADODB.Command With {.ActiveConnection = HSIS.BDConexao, .CommandText = "SELECT empNome FROM EMPRESA WHERE empCodEmpresa = ?"}
-        cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 10, pCodEmpresa))
-        Dim rs As ADODB.Recordset = cmd.Execute()
+        Dim rs As ADODB.Recordset = oTabelaBD.Comando(HSIS.BDConexao, "SELECT empNome FROM EMPRESA WHERE empCodEmpresa = ?", pCodEmpresa).Execute()
         HSIS.NomeEmpresa = If(rs.EOF, "", rs("empNome").Value & "")
         oErr = New CRErro80.CRErros
         oLib = New CRLib80.CRBiblioteca

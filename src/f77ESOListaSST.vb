@@ -25,11 +25,8 @@ Friend MustInherit Class f77ESOListaSST
 
     ''' <summary>Lists the rows again: the import's date and hour, event, CPF, matrícula, name, occurrence, exported.</summary>
     Public Sub sCarregaLista()
-        Dim oCmd As New ADODB.Command With {.ActiveConnection = HSIS.BDConexao, .CommandText = String.Join(" UNION ALL ", Array.ConvertAll(mTabelas, Function(t) "SELECT DataGeracao, HoraGeracao, Evento, cpfTrab, matricula, nomeTrab, " & t.Split("."c)(1) & " AS Ocorrencia, Exportado, NroFilial, chvIdentificacao, CodPessoa FROM " & t.Split("."c)(0) & " WHERE CodEmpresa = ?")) & " ORDER BY DataGeracao DESC, HoraGeracao DESC"}
-        For Each t As String In mTabelas
-            oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, HSIS.CodEmpresa))
-        Next
-        Dim Rst As ADODB.Recordset = oCmd.Execute()
+        Dim Rst As ADODB.Recordset = oTabelaBD.Comando(HSIS.BDConexao, String.Join(" UNION ALL ", Array.ConvertAll(mTabelas, Function(t) "SELECT DataGeracao, HoraGeracao, Evento, cpfTrab, matricula, nomeTrab, " & t.Split("."c)(1) & " AS Ocorrencia, Exportado, NroFilial, chvIdentificacao, CodPessoa FROM " & t.Split("."c)(0) & " WHERE CodEmpresa = ?")) & " ORDER BY DataGeracao DESC, HoraGeracao DESC",
+            Enumerable.Repeat(Of Object)(HSIS.CodEmpresa, mTabelas.Length).ToArray()).Execute()
         Dim colunas() As String = {"Data", "Hora", "Evento", "CPF", "Matrícula", "Nome", "Ocorrência", "Exportado", "", "", ""}
         grdLista.Clear()
         grdLista.Cols = colunas.Length

@@ -26,7 +26,6 @@ Friend Class f77ESOPainelComunicacaoResumo
     End Property
 
     Private Sub sCarregaResumo()
-        Dim oCmd As ADODB.Command
         Dim Rst As ADODB.Recordset
         Dim i As Integer
         Dim sTexto As String = "Evento: " & mIdEvento & vbNewLine
@@ -34,11 +33,7 @@ Friend Class f77ESOPainelComunicacaoResumo
         ' Every event table (ESO_...) with an idEvento column.
         Dim rsTab As ADODB.Recordset = HSIS.BDConexao.Execute("SELECT m.name FROM sqlite_master m WHERE m.type = 'table' AND m.name LIKE 'ESO%' AND EXISTS (SELECT 1 FROM pragma_table_info(m.name) p WHERE lower(p.name) = 'idevento')")
         Do While Not rsTab.EOF
-            oCmd = New ADODB.Command
-            oCmd.ActiveConnection = HSIS.BDConexao
-            oCmd.CommandText = "SELECT * FROM " & rsTab.Fields("name").Value & " WHERE idEvento = ?"
-            oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, mIdEvento))
-            Rst = oCmd.Execute()
+            Rst = oTabelaBD.Comando(HSIS.BDConexao, "SELECT * FROM " & rsTab.Fields("name").Value & " WHERE idEvento = ?", mIdEvento).Execute()
             Do While Not Rst.EOF
                 sTexto = sTexto & vbNewLine & rsTab.Fields("name").Value & vbNewLine
                 For i = 0 To Rst.Fields.Count - 1

@@ -33,12 +33,8 @@ Friend Class f77ESOS2100CadInicialVincDep
 
     Private Sub Form_Load() Handles MyBase.Load
         Text = "Dependentes - " & CR_NroMatricula & " - " & CR_NomeTrabalhador
-        Dim oCmd As New ADODB.Command With {.ActiveConnection = HSIS.BDConexao,
-            .CommandText = "SELECT * FROM ESO_CAD_TRABALHADOR_DEP WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND chvIdentificacao = ? ORDER BY NroDependente"}
-        For Each v As Object In {CDate(CR_DataGeracao), CR_HoraGeracao, CR_CodEmpresa, CR_chvIdentificacao}
-            oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, v))
-        Next
-        Dim Rst As ADODB.Recordset = oCmd.Execute()
+        Dim Rst As ADODB.Recordset = oTabelaBD.Comando(HSIS.BDConexao, "SELECT * FROM ESO_CAD_TRABALHADOR_DEP WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND chvIdentificacao = ? ORDER BY NroDependente",
+            CDate(CR_DataGeracao), CR_HoraGeracao, CR_CodEmpresa, CR_chvIdentificacao).Execute()
         Do While Not Rst.EOF
             lvDependentes.Items.Add(New ListViewItem({Rst("NroDependente").Value & "", Rst("tpDep").Value & "", Rst("nomeDep").Value & "",
                 VBLibrary.VB6Methods.Format6(Rst("dtNascto").Value, "dd/mm/yyyy"), Rst("cpfDep").Value & "", Rst("sexoDep").Value & "",

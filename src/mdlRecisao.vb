@@ -9,10 +9,7 @@ Module mdlRecisao
 
     ''' <summary>Reads the payroll's rescission document of the type (DOC_RESCISORIO): pension sent, dismissal date (yyyy-mm-dd) and reason; False when there is none.</summary>
     Public Function Verifica_Existencia_Documento_Rescisorio(ByVal iFolCodFol As Integer, ByVal iTipoDoc As Integer, ByRef sPensaoEnv As String, ByRef sDtDemissao As String, ByRef sMotivo As String) As Boolean
-        Dim oCmd As New ADODB.Command With {.ActiveConnection = HSIS.BDConexao, .CommandText = "SELECT * FROM DOC_RESCISORIO WHERE Fol_CodFol = ? AND Doc_Tipo = ?"}
-        oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adSmallInt, ADODB.ParameterDirectionEnum.adParamInput, 0, iFolCodFol))
-        oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adSmallInt, ADODB.ParameterDirectionEnum.adParamInput, 0, iTipoDoc))
-        Dim rs As ADODB.Recordset = oCmd.Execute()
+        Dim rs As ADODB.Recordset = oTabelaBD.Comando(HSIS.BDConexao, "SELECT * FROM DOC_RESCISORIO WHERE Fol_CodFol = ? AND Doc_Tipo = ?", iFolCodFol, iTipoDoc).Execute()
         If rs.EOF Then Return False
         sPensaoEnv = rs("Doc_PensaoEnv").Value & ""
         sDtDemissao = Format6(rs("Doc_DtDemissao").Value, "yyyy-mm-dd")

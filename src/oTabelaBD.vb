@@ -64,10 +64,15 @@ Friend MustInherit Class oTabelaBD
         End Get
     End Property
 
-    ''' <summary>A command on the connection with its ? values in order.</summary>
+    ''' <summary>A command on the class's connection with its ? values in order.</summary>
     Protected Function fComando(ByVal pSql As String, ByVal ParamArray pValores() As Object) As ADODB.Command
+        Return Comando(mCnx, pSql, pValores)
+    End Function
+
+    ''' <summary>A command on the connection with its ? values in order; the program's other queries use it too.</summary>
+    Friend Shared Function Comando(ByVal pCnx As ADODB.Connection, ByVal pSql As String, ByVal ParamArray pValores() As Object) As ADODB.Command
         Dim oCmd As New ADODB.Command
-        oCmd.ActiveConnection = mCnx
+        oCmd.ActiveConnection = pCnx
         oCmd.CommandText = pSql
         For Each v As Object In pValores
             oCmd.Parameters.Append(oCmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, v))

@@ -72,10 +72,11 @@ Public Module CR77LibWS_eSocial
         Do While Not rs.EOF
             Dim grupo As New XElement(ns + pGrupo)
             For Each campo As String In pCampos
-                Dim valor As Object = rs(campo.Split("="c)(1)).Value
+                Dim partes() As String = campo.Split("="c)
+                Dim valor As Object = rs(partes(1)).Value
                 If IsDBNull(valor) OrElse valor & "" = "" Then Continue For
                 Dim pai As XElement = grupo
-                Dim nomes() As String = campo.Split("="c)(0).Split("/"c)
+                Dim nomes() As String = partes(0).Split("/"c)
                 For i As Integer = 0 To nomes.Length - 2
                     If pai.Element(ns + nomes(i)) Is Nothing Then pai.Add(New XElement(ns + nomes(i)))
                     pai = pai.Element(ns + nomes(i))
