@@ -75,6 +75,21 @@ Public MustInherit Class TesteBase
         Next
     End Sub
 
+    ''' <summary>Runs what opens a modal screen of type T, closes the screen once it shows and returns it.</summary>
+    Protected Shared Function Modal(Of T As Form)(ByVal abre As Action) As T
+        Dim tela As T = Nothing
+        Dim fecha As EventHandler = Sub()
+                                        If tela Is Nothing Then
+                                            tela = Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                            If tela IsNot Nothing Then tela.Close()
+                                        End If
+                                    End Sub
+        AddHandler Application.Idle, fecha
+        abre()
+        RemoveHandler Application.Idle, fecha
+        Return tela
+    End Function
+
     ''' <summary>A self-signed certificate of the test's own, as a .pfx without password.</summary>
     Protected Shared Function Certificado() As String
         Dim pasta As String = Path.Combine(Path.GetTempPath(), "prvsoc30-cert-" & Guid.NewGuid().ToString("N"))

@@ -142,14 +142,7 @@ Public Class S2205Tests
         f.cmdExcluiEvento.PerformClick()
 
         Clica(f.GridHeader, 1)
-        Dim dependentes As f77ESOS2100CadInicialVincDep = Nothing
-        AddHandler Application.Idle, Sub()
-                                         If dependentes Is Nothing Then
-                                             dependentes = Application.OpenForms.OfType(Of f77ESOS2100CadInicialVincDep)().FirstOrDefault()
-                                             If dependentes IsNot Nothing Then dependentes.Close()
-                                         End If
-                                     End Sub
-        f.cmdDependentes.PerformClick()
+        Dim dependentes As f77ESOS2100CadInicialVincDep = Modal(Of f77ESOS2100CadInicialVincDep)(AddressOf f.cmdDependentes.PerformClick)
         Assert.Equal("Lia Souza", dependentes.lvDependentes.Items(0).SubItems(2).Text)
 
         f.GridHeader.Row = 1
