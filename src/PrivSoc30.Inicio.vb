@@ -34,24 +34,47 @@ Partial Module PrivSoc30
         New Tela With {.Titulo = "Certificado da Seguridade Social", .Nome = "frmEmite_Certificado_SS", .Abre = Function() My.Forms.frmEmite_Certificado_SS},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
         New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))},
-        New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018 V2", .Nome = "CR_sGeraMapaRiscosNDE012018V2Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscosNDE012018V2Detalhado(e, i, f, t, Pergunta(PerguntaEvento, MapaRiscos)))},
-        New Tela With {.Titulo = "Mapa de Riscos Detalhado - eSocial 2.5", .Nome = "CR_sGeraMapaRiscos_eSocial_25Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscos_eSocial_25Detalhado(e, i, f, t, Pergunta(PerguntaEvento, MapaRiscos)))},
-        New Tela With {.Titulo = "Mapa de Riscos Detalhado - eSocial 3.0", .Nome = "CR_sGeraMapaRiscos_eSocial_30Detalhado", .Abre = Function() GeraMapa(Sub(e, i, f, t) F_LEGAIS.CR_sGeraMapaRiscos_eSocial_30Detalhado(e, i, f, t, Pergunta("Pessoas (códigos separados por vírgula; vazio: todas)", MapaRiscos)))},
-        New Tela With {.Titulo = "Mapa de Riscos Detalhado - Detalhado", .Nome = "CR_sGeraMapaRiscosDetalhado", .Abre = Function() GeraMapa(AddressOf F_LEGAIS.CR_sGeraMapaRiscosDetalhado)},
-        New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018", .Nome = "CR_sGeraMapaRiscosNDE012018Detalhado", .Abre = Function() GeraMapa(AddressOf F_LEGAIS.CR_sGeraMapaRiscosNDE012018Detalhado)}}
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018 V2", .Nome = "CR_sGeraMapaRiscosNDE012018V2Detalhado", .Abre = Function() GeraMapa(Sub(r) F_LEGAIS.CR_sGeraMapaRiscosNDE012018V2Detalhado(r(0), r(1), r(2), r(3), r(4)), PerguntaEvento)},
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - eSocial 2.5", .Nome = "CR_sGeraMapaRiscos_eSocial_25Detalhado", .Abre = Function() GeraMapa(Sub(r) F_LEGAIS.CR_sGeraMapaRiscos_eSocial_25Detalhado(r(0), r(1), r(2), r(3), r(4)), PerguntaEvento)},
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - eSocial 3.0", .Nome = "CR_sGeraMapaRiscos_eSocial_30Detalhado", .Abre = Function() GeraMapa(Sub(r) F_LEGAIS.CR_sGeraMapaRiscos_eSocial_30Detalhado(r(0), r(1), r(2), r(3), r(4)), "Pessoas (códigos separados por vírgula; vazio: todas)")},
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - Detalhado", .Nome = "CR_sGeraMapaRiscosDetalhado", .Abre = Function() GeraMapa(Sub(r) F_LEGAIS.CR_sGeraMapaRiscosDetalhado(r(0), r(1), r(2), r(3)))},
+        New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018", .Nome = "CR_sGeraMapaRiscosNDE012018Detalhado", .Abre = Function() GeraMapa(Sub(r) F_LEGAIS.CR_sGeraMapaRiscosNDE012018Detalhado(r(0), r(1), r(2), r(3)))},
+        New Tela With {.Titulo = "Emissão RAIS/Seguridade Social - Parcela do 13º", .Nome = "frmEmite_RAIS_SS", .Abre = Function() My.Forms.frmEmite_RAIS_SS}}
 
-    ''' <summary>Asks the user for a value (InputBox); the tests answer it themselves.</summary>
-    Friend Pergunta As Func(Of String, String, String) = Function(texto, titulo) InputBox(texto, titulo)
+    ''' <summary>Asks the user for a value: Nothing when the user cancels. The tests answer it themselves.</summary>
+    Friend Pergunta As Func(Of String, String, String) = AddressOf CaixaPergunta
+
+    Private Function CaixaPergunta(ByVal pTexto As String, ByVal pTitulo As String) As String
+        Using f As New Form With {.Text = pTitulo, .FormBorderStyle = FormBorderStyle.FixedDialog, .StartPosition = FormStartPosition.CenterScreen, .ClientSize = New Size(380, 110), .MinimizeBox = False, .MaximizeBox = False}
+            Dim caixa As New TextBox With {.Location = New Point(12, 45), .Width = 356}
+            Dim ok As New Button With {.Text = "OK", .DialogResult = DialogResult.OK, .Location = New Point(212, 75)}
+            Dim cancela As New Button With {.Text = "Cancelar", .DialogResult = DialogResult.Cancel, .Location = New Point(293, 75)}
+            f.Controls.AddRange({New Label With {.Text = pTexto, .Location = New Point(12, 9), .Size = New Size(356, 32)}, caixa, ok, cancela})
+            f.AcceptButton = ok
+            f.CancelButton = cancela
+            Return If(f.ShowDialog() = DialogResult.OK, caixa.Text, Nothing)
+        End Using
+    End Function
+
+    ''' <summary>Asks each question in turn; Nothing when the user cancels one.</summary>
+    Friend Function Perguntas(ByVal pTitulo As String, ByVal ParamArray pTextos() As String) As String()
+        Dim r(pTextos.Length - 1) As String
+        For i As Integer = 0 To pTextos.Length - 1
+            r(i) = Pergunta(pTextos(i), pTitulo)
+            If r(i) Is Nothing Then Return Nothing
+        Next
+        Return r
+    End Function
 
     Private Const MapaRiscos As String = "Mapa de Riscos Detalhado"
     Private Const PerguntaEvento As String = "Evento (S-1060: só os ambientes que faltam, sem equipamentos; vazio: todos)"
 
-    ''' <summary>Runs a risk-map generator with the company of the medical exams, the period and the company type typed.</summary>
-    Private Function GeraMapa(ByVal pGerador As Action(Of String, String, String, String)) As Form
-        Dim empresa As String = Pergunta("Empresa dos exames médicos", MapaRiscos)
-        Dim inicio As String = Pergunta("Data inicial (dd/mm/aaaa)", MapaRiscos)
-        Dim fim As String = Pergunta("Data final (dd/mm/aaaa)", MapaRiscos)
-        pGerador(empresa, inicio, fim, Pergunta("Tipo de empresa (1 CNPJ, outro CPF/CAEPF)", MapaRiscos))
+    ''' <summary>Runs a risk-map generator with the company of the medical exams, the period, the company type and the generator's own question typed; not when one is cancelled.</summary>
+    Private Function GeraMapa(ByVal pGerador As Action(Of String()), Optional ByVal pPergunta As String = Nothing) As Form
+        Dim textos As New List(Of String) From {"Empresa dos exames médicos", "Data inicial (dd/mm/aaaa)", "Data final (dd/mm/aaaa)", "Tipo de empresa (1 CNPJ, outro CPF/CAEPF)"}
+        If pPergunta IsNot Nothing Then textos.Add(pPergunta)
+        Dim r As String() = Perguntas(MapaRiscos, textos.ToArray())
+        If r IsNot Nothing Then pGerador(r)
         Return Nothing
     End Function
 
@@ -85,7 +108,7 @@ Partial Module PrivSoc30
         vCaminhoCertificado = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cfg("Certificado"))
         stCgrCodigo = cfg("CgrCodigo")
         CriaJanelaPrincipal()
-        If args.Length > 0 Then AbreTela(args(0))
+        If args.Length > 0 Then AbreTela(args(0), If(args.Length > 1, args(1), ""))
         Application.Run(FMDI)
     End Sub
 
@@ -126,16 +149,17 @@ Partial Module PrivSoc30
         Next
     End Sub
 
-    ''' <summary>Opens the screen whose class name or title is given, inside the main window.</summary>
-    Public Function AbreTela(ByVal pNome As String) As Form
+    ''' <summary>Opens the screen whose class name or title is given, inside the main window; a screen that takes one event (CR_IdEvento) opens on pIdEvento.</summary>
+    Public Function AbreTela(ByVal pNome As String, Optional ByVal pIdEvento As String = "") As Form
         Dim t As Tela = Telas.Find(Function(x) String.Equals(x.Nome, pNome, StringComparison.OrdinalIgnoreCase) OrElse x.Titulo = pNome)
         If t Is Nothing Then Return Nothing
-        Return Mostra(t)
+        Return Mostra(t, pIdEvento)
     End Function
 
-    Private Function Mostra(ByVal t As Tela) As Form
+    Private Function Mostra(ByVal t As Tela, Optional ByVal pIdEvento As String = "") As Form
         Dim f As Form = t.Abre()
         If f Is Nothing Then Return Nothing
+        If pIdEvento <> "" AndAlso f.GetType().GetProperty("CR_IdEvento") IsNot Nothing Then CallByName(f, "CR_IdEvento", CallType.Let, pIdEvento)
         f.MdiParent = FMDI
         f.Show()
         Return f

@@ -31,9 +31,18 @@ Friend Class frmEmite_Certificado_SS
     Private Sub cmdEmite_Click() Handles cmdEmite.Click
         ' The routine leaves stMsgErro as it was when it stops before the database work.
         stMsgErro = ""
-        Dim iRetorno As Integer = Rotina_Certificado_SS(Pergunta("Grupo", Titulo), Pergunta("Tipo de empresa", Titulo), Pergunta("Estabelecimento", Titulo), Pergunta("Mês de referência (aaaamm)", Titulo), Pergunta("Número da folha", Titulo), Pergunta("Código da folha", Titulo), Pergunta("Tipo de emissão (" & mdlRecisao.nRC_RecisaoComplementar & " rescisão complementar, outro normal)", Titulo))
+        ' Cancel in a box ends here; a typed number that is not one is 0, which names nothing.
+        Dim r As String() = Perguntas(Titulo, "Grupo", "Tipo de empresa", "Estabelecimento", "Mês de referência (aaaamm)", "Número da folha", "Código da folha", "Tipo de emissão (" & mdlRecisao.nRC_RecisaoComplementar & " rescisão complementar, outro normal)")
+        If r Is Nothing Then Exit Sub
+        Dim iRetorno As Integer = Rotina_Certificado_SS(Numero(r(0)), Numero(r(1)), Numero(r(2)), r(3), Numero(r(4)), r(5), Numero(r(6)))
         MsgBox6("Retorno: " & iRetorno & IIf(stMsgErro = "", "", vbNewLine & stMsgErro), MsgBoxStyle.Information, Titulo)
     End Sub
+
+    Private Shared Function Numero(ByVal pTexto As String) As Integer
+        Dim n As Integer
+        Integer.TryParse(pTexto, n)
+        Return n
+    End Function
 
     ''' <summary>The sort options as a control array; as a number, the chosen one: 1 the first, 2 the second.</summary>
     Friend Class Ordenacao

@@ -93,6 +93,7 @@ Friend MustInherit Class oTabelaBD
         On Error GoTo Erro_MontaSet
 
         mDset = fComando(pSql, pValores).Execute()
+        If mDset.EOF Then sLimpa(pSql)
         sMoveDados()
         Exit Sub
 
@@ -125,7 +126,7 @@ Erro_MontaSet:
             If f Is Nothing Then Continue For
             Dim v As Object = mDset.Fields(i).Value
             If IsDBNull(v) Then
-                f.SetValue(Me, If(f.FieldType Is GetType(String) OrElse f.FieldType Is GetType(Object), CObj(""), Activator.CreateInstance(f.FieldType)))
+                f.SetValue(Me, fVazio(f))
             ElseIf f.FieldType Is GetType(Object) Then
                 f.SetValue(Me, v)
             Else
@@ -133,6 +134,18 @@ Erro_MontaSet:
             End If
         Next
         mRetorno = 0
+    End Sub
+
+    Private Shared Function fVazio(ByVal f As FieldInfo) As Object
+        Return If(f.FieldType Is GetType(String) OrElse f.FieldType Is GetType(Object), CObj(""), Activator.CreateInstance(f.FieldType))
+    End Function
+
+    ''' <summary>A query that found nothing empties the fields of its columns, but for the ones it searched by.</summary>
+    Private Sub sLimpa(ByVal pSql As String)
+        For i As Integer = 0 To mDset.Fields.Count - 1
+            Dim f As FieldInfo = Me.GetType().GetField(mDset.Fields(i).Name, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+            If f IsNot Nothing AndAlso pSql.IndexOf(f.Name & " = ?", StringComparison.OrdinalIgnoreCase) < 0 Then f.SetValue(Me, fVazio(f))
+        Next
     End Sub
 
     ''' <summary>The full key's condition and its values.</summary>

@@ -1,9 +1,9 @@
 ' Stand-in for CRCadPes80, the maker's person register over the personnel tables: the program
 ' creates one CRCadastroDePessoal at its start and connects it to the database. CR_EEMCodEmpresa
-' and CR_EEMCodPessoa choose the person; CR_BuscaDadosPessoais reads PESSOA_PESS (CR_PES*) and
-' PESSOA_FISICA (CR_PFI*), CR_BuscaDadosFuncionais MATRICULA_EXTERNA (CR_EEM*), PESSOA_FIS_FUNC
-' (CR_PFF*) and PESSOA_FUNC (CR_PFU*): each field is the column of its table's prefix and name;
-' dates come as dd/mm/yyyy text.
+' and CR_EEMCodPessoa choose the person; CR_BuscaDadosPessoais reads PESSOA_PESS (CR_PES*),
+' PESSOA_FISICA (CR_PFI*) and the name (CR_EEMNomeExtenso), CR_BuscaDadosFuncionais
+' MATRICULA_EXTERNA (CR_EEM*), PESSOA_FIS_FUNC (CR_PFF*) and PESSOA_FUNC (CR_PFU*): each field is
+' the column of its table's prefix and name; dates come as dd/mm/yyyy text.
 Imports System.Reflection
 
 Namespace CRCadPes80
@@ -54,6 +54,9 @@ Namespace CRCadPes80
             CR_oRetorno = 0
             Carrega("PES", "PESSOA_PESS", "pesCodPessoa = ?", CR_EEMCodPessoa)
             Carrega("PFI", "PESSOA_FISICA", "pfiCodPessoa = ?", CR_EEMCodPessoa)
+            ' The name is personal data too: the person's name in the register.
+            Dim rs As ADODB.Recordset = Consulta("SELECT mteNomeExtenso FROM MATRICULA_EXTERNA WHERE mteCodPessoa = ?", CR_EEMCodPessoa)
+            CR_EEMNomeExtenso = If(rs.EOF OrElse IsDBNull(rs(0).Value), "", CStr(rs(0).Value))
         End Sub
 
         Public Sub CR_BuscaDadosFuncionais()
@@ -64,11 +67,7 @@ Namespace CRCadPes80
 
         ''' <summary>Fills the fields CR_&lt;prefix&gt;* from the table's row (column: the prefix in small letters and the rest of the name); NULL gives "" or 0.</summary>
         Private Sub Carrega(ByVal pPrefixo As String, ByVal pTabela As String, ByVal pFiltro As String, ByVal ParamArray pValores() As Object)
-            Dim cmd As New ADODB.Command With {.ActiveConnection = CR_BDConexao, .CommandText = "SELECT * FROM " & pTabela & " WHERE " & pFiltro}
-            For Each v As Object In pValores
-                cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, v))
-            Next
-            Dim rs As ADODB.Recordset = cmd.Execute()
+            Dim rs As ADODB.Recordset = Consulta("SELECT * FROM " & pTabela & " WHERE " & pFiltro, pValores)
             If rs.EOF Then CR_oRetorno = 1
             Dim coluna As String = If(pPrefixo = "EEM", "mte", pPrefixo.ToLower())
             For Each f As FieldInfo In GetType(CRCadastroDePessoal).GetFields()
@@ -81,6 +80,14 @@ Namespace CRCadPes80
                 End If
             Next
         End Sub
+
+        Private Function Consulta(ByVal pSql As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
+            Dim cmd As New ADODB.Command With {.ActiveConnection = CR_BDConexao, .CommandText = pSql}
+            For Each v As Object In pValores
+                cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, v))
+            Next
+            Return cmd.Execute()
+        End Function
     End Class
 
 End Namespace

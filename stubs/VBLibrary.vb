@@ -354,6 +354,16 @@ Namespace VBLibrary
         Public BackStyle As VB6BackStyleConstants
         Public Appearance As VB6AppearanceConstants
 
+        ''' <summary>Top in twips, as the VB6 code sets it.</summary>
+        Public Shadows Property Top As Integer
+            Get
+                Return MyBase.Top * 15
+            End Get
+            Set(value As Integer)
+                MyBase.Top = value \ 15
+            End Set
+        End Property
+
         Public Property Caption As String
             Get
                 Return Text
@@ -504,11 +514,13 @@ Namespace VBLibrary
             End Set
         End Property
 
+        ''' <summary>As in VB6, setting it in code raises Click, also when the entry was already selected.</summary>
         Public Property ListIndex As Integer
             Get
                 Return SelectedIndex
             End Get
             Set(ByVal value As Integer)
+                If value = SelectedIndex AndAlso value >= 0 Then RaiseEvent Click()
                 SelectedIndex = value
             End Set
         End Property
@@ -598,6 +610,25 @@ Namespace VBLibrary
         Inherits ListBox
 
         Public Shadows Event Click()
+
+        ''' <summary>Top and Height in twips, as the VB6 code sets them.</summary>
+        Public Shadows Property Top As Integer
+            Get
+                Return MyBase.Top * 15
+            End Get
+            Set(value As Integer)
+                MyBase.Top = value \ 15
+            End Set
+        End Property
+
+        Public Shadows Property Height As Integer
+            Get
+                Return MyBase.Height * 15
+            End Get
+            Set(value As Integer)
+                MyBase.Height = value \ 15
+            End Set
+        End Property
 
         Protected Overrides Sub OnSelectedIndexChanged(ByVal e As EventArgs)
             MyBase.OnSelectedIndexChanged(e)
@@ -1026,9 +1057,17 @@ Namespace VBLibrary
             Return Matriz.GetUpperBound(Dimensao - 1)
         End Function
 
-        ''' <summary>A new array of indices Inferior to Superior (empty when Superior is below Inferior).</summary>
+        ''' <summary>A new array of indices Inferior to Superior (empty when Superior is below Inferior); as in VB6, elements of a user-defined type (a class here) come initialised.</summary>
         Public Sub Redim6(Of T)(ByRef Matriz As T(), ByVal Inferior As Integer, ByVal Superior As Integer)
             Matriz = New T(Superior) {}
+            Inicializa(Matriz)
+        End Sub
+
+        Private Sub Inicializa(Of T)(ByVal Matriz As T())
+            If GetType(T).IsValueType OrElse GetType(T) Is GetType(Object) OrElse GetType(T).GetConstructor(Type.EmptyTypes) Is Nothing Then Return
+            For i As Integer = 0 To Matriz.Length - 1
+                If Matriz(i) Is Nothing Then Matriz(i) = Activator.CreateInstance(Of T)()
+            Next
         End Sub
 
         ''' <summary>A new array of the bounds given as {lower, upper}.</summary>
@@ -1039,6 +1078,7 @@ Namespace VBLibrary
         ''' <summary>The array resized to Superior, keeping its elements.</summary>
         Public Sub RedimPreserve6(Of T)(ByRef Matriz As T(), ByVal Inferior As Integer, ByVal Superior As Integer)
             ReDim Preserve Matriz(Superior)
+            Inicializa(Matriz)
         End Sub
     End Module
 

@@ -22,7 +22,8 @@ Public Class CertificadoTests
     Private Function Emite(ByVal novo As Boolean, ByVal ordem As Integer, ByVal estabelecimento As String, ByVal tipo As String) As String
         Dim respostas As New Queue(Of String)({"1", "1", estabelecimento, "202403", "5", "FP", tipo})
         PrivSoc30.Pergunta = Function(texto, titulo) respostas.Dequeue()
-        Dim f As frmEmite_Certificado_SS = CType(Abre("Certificado da Seguridade Social"), frmEmite_Certificado_SS)
+        Abre("Certificado da Seguridade Social")
+        Dim f As frmEmite_Certificado_SS = CR77LibView.FMDI.MdiChildren.OfType(Of frmEmite_Certificado_SS)().Single()
         f.chk_modelo_novo.Checked = novo
         f.option_ordenacao(ordem).Checked = True
         f.cmdEmite.PerformClick()
@@ -75,9 +76,25 @@ Public Class CertificadoTests
     End Sub
 
     <Fact>
-    Public Sub EstablishmentMissing_Returns1()
+    Public Sub EstablishmentMissing_Returns1_AsOneThatIsNotANumber_AndCancelRunsNothing()
         Assert.Equal("Retorno: 1", Emite(False, 0, "30", "1"))
         Assert.Equal(1, Conta("PROCESSO"))
         Assert.False(File.Exists(Antigo))
+        Assert.Equal("Retorno: 1", Emite(False, 0, "", "1"))
+        Assert.Equal(2, Conta("PROCESSO"))
+        Emite(False, 0, Nothing, "1")
+        Assert.Equal(2, Mensagens.Count)
+        Assert.Equal(2, Conta("PROCESSO"))
+    End Sub
+
+    <Fact>
+    Public Sub Partial13th_TickedOnTheRaisScreen_RegistersTheKind6Processes()
+        Sql("INSERT INTO TIPO_PROCESSO VALUES (3, 0, 6, 'SRelatorio', 101, 'CertSS13'), (4, 0, 6, 'SRelatorio', 102, 'CertSS13_Cursor')")
+        Sql("INSERT INTO CAD_Folha VALUES (5, '2024-03-31')")
+        Dim rais As frmEmite_RAIS_SS = CType(Abre("Emissão RAIS/Seguridade Social - Parcela do 13º"), frmEmite_RAIS_SS)
+        rais.optCertSS_Parc_13.Checked = True
+        Assert.Equal("Retorno: 0", Emite(False, 0, "10", "1"))
+        rais.Close() ' the screen is the program's one instance: closed, the next opens with the option off
+        Assert.Equal("3,4", Sql("SELECT group_concat(TpP_CodTpProcesso) AS c FROM PROCESSO")("c").Value.ToString())
     End Sub
 End Class

@@ -77,19 +77,22 @@ Public Class MapaRiscosTests
     End Sub
 
     <Fact>
-    Public Sub ESocial30_WritesOnlyTheCombinationsOfTheListedCollaborators()
+    Public Sub ESocial30_WritesOnlyTheCombinationsOfTheListedCollaborators_AndAPlaceWithoutGpsTakesNoOtherRegistration()
+        Sql("INSERT INTO SAU_MAPA_RISCO (CodEmpresa, NroFilial, CodLotacao, CodCargo, CodGrupoRisco, CodRisco, DataRegistro, codAgente, GerCodGpsVinculada, GerLocalAmbiente, GerNomeAmbiente) VALUES ('1', 2, '0102', '20', 'G2', 'R4', '2024-01-20', '02.01.003', '9', 2, 'Pátio')")
         Gera("Mapa de Riscos Detalhado - eSocial 3.0", "7", "01/01/2024", "31/01/2024", "1", "15,27")
-        Assert.Equal({"00010101_10 R1 1 12345678000195 ", "00020102_20 R1 1 12345678000276 ", "00020102_20 R2 1 11222333000181 "}, Ambientes())
+        Assert.Equal({"00010101_10 R1 1 12345678000195 ", "00020102_20 R1 1 12345678000276 ", "00020102_20 R2 1 11222333000181 ", "00020102_20 R4 0  "}, Ambientes())
         Gera("Mapa de Riscos Detalhado - eSocial 3.0", "7", "01/01/2024", "31/01/2024", "1", "")
-        Assert.Equal(4, Conta("ESO_SAU_LOT_CRG_RISCO"))
+        Assert.Equal(5, Conta("ESO_SAU_LOT_CRG_RISCO"))
     End Sub
 
     <Fact>
-    Public Sub Detalhado_UsesRegistrationRuleB_TheTomadorOfAThirdPartyPlace()
+    Public Sub Detalhado_UsesRegistrationRuleB_TheTomadorOfAThirdPartyPlace_AndCancelKeepsTheMap()
         Gera("Mapa de Riscos Detalhado - Detalhado", "7", "01/01/2024", "31/01/2024", "1")
         Assert.Equal(10, Conta("ESO_SAU_LOT_CRG_RISCO"))
         Assert.Equal("11222333000181", Sql("SELECT NrInscr FROM ESO_SAU_LOT_CRG_RISCO WHERE CodRisco = 'R2'")("NrInscr").Value)
         Assert.Equal("12345678000195", Sql("SELECT NrInscr FROM ESO_SAU_LOT_CRG_RISCO WHERE CodAmbiente = '000101_10'")("NrInscr").Value)
+        Gera("Mapa de Riscos Detalhado - Detalhado", "7", "01/01/2024", "31/01/2024", Nothing)
+        Assert.Equal(10, Conta("ESO_SAU_LOT_CRG_RISCO"))
     End Sub
 
     <Fact>

@@ -24,8 +24,9 @@ Public Class ProcessoTests
 
     <Fact>
     Public Sub NewJudicialProcess_IsSavedWithItsDecisionsAndVara()
+        Sql("INSERT INTO ESO_PARAMETRO_EMPRESA VALUES ('1', 1, '1')") ' the responsible branch, first of the list: the combo is locked on it
         Dim f As f77ProcessoCadastroEdita = Novo()
-        f.cbFilial.ListIndex = 0
+        Assert.False(f.cbFilial.Enabled)
         f.opTpProcesso(1).Value = True
         Assert.Equal(20, f.txNrProcesso.MaxLength)
         Assert.Equal(12, f.cbIndDecisao.ListCount)

@@ -69,6 +69,7 @@ Public Class S2200Tests
     <Fact>
     Public Sub CargaInicial_TakesEveryoneAdmittedUpToTheReferenceDate_AsInitialLoad()
         Dim f As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
+        Assert.InRange(f.lstLista.Bounds.Bottom, f.lblTitLista.Bounds.Bottom, 610) ' the list of generations below its title, within the window as designed (610 pixels high)
         f.SSTab1.Tab = 1
         f.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
         f.cmdAtualizacao.PerformClick()
@@ -155,8 +156,8 @@ Public Class S2200Tests
     End Sub
 
     <Fact>
-    Public Sub Dependentes_ShowsTheWorkersDependantsOfTheBatch()
-        Sql("INSERT INTO DEPENDENTE (CodPessoa, NroDepend, ESTpDepESocial, NomeDepend, DataNascDep, CPFNumeroDigito, SexoDepend, ValidoIRRF, IdadeLimiteIRRF, ValidoSalFam, IdadeLimiteSF, ESIncapFisicaMental) VALUES (10, 1, '03', 'Lia Souza', '2015-04-02', '39053344705', '1', 1, 21, 1, 14, 0)")
+    Public Sub Dependentes_ShowsTheWorkersDependantsOfTheBatch_AndTheXmlCarriesThem()
+        Sql("INSERT INTO DEPENDENTE (CodPessoa, NroDepend, ESTpDepESocial, NomeDepend, DataNascDep, CPFNumeroDigito, SexoDepend, ValidoIRRF, IdadeLimiteIRRF, ValidoSalFam, IdadeLimiteSF, ESIncapFisicaMental) VALUES (10, 1, '03', 'Lia Souza', '2015-04-02', '39053344705', '1', 1, 21, 1, 14, 0), (10, 2, '03', 'Rui Souza', '2017-06-09', '', '0', 1, 21, 1, 14, 0)")
         Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões")
         Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR_DEP", "nomeDep = 'Lia Souza'"))
         f.SSTab1.Tab = 0
@@ -164,6 +165,16 @@ Public Class S2200Tests
         Clica(f.GridHeader, 1)
         Dim dependentes As f77ESOS2100CadInicialVincDep = Modal(Of f77ESOS2100CadInicialVincDep)(AddressOf f.cmdDependentes.PerformClick)
         Assert.Equal("Lia Souza", dependentes.lvDependentes.Items(0).SubItems(2).Text)
+
+        ' The XML carries one group per dependant.
+        CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
+        f.cmdExportacao.PerformClick()
+        Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
+        Dim xml As New XmlDocument()
+        xml.Load(PastaXml & "S2200_" & CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value) & ".xml")
+        Dim ns As New XmlNamespaceManager(xml.NameTable)
+        ns.AddNamespace("e", xml.DocumentElement.NamespaceURI)
+        Assert.Equal({"Lia Souza", "Rui Souza"}, xml.SelectNodes("//e:dependente/e:nmDep", ns).Cast(Of XmlNode)().Select(Function(n) n.InnerText).ToArray())
     End Sub
 
     <Fact>
@@ -183,9 +194,7 @@ Public Class S2200Tests
     Public Sub F4WritesTheGrid_ACallerOpensItsEvent_AndADoubleClickOpensThePanel()
         Gera("S-2200 - Admissões").Close()
         Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value)
-        Dim f As f77ESOS2100CadInicialVinc = CType(PrivSoc30.AbreVinculo(2), f77ESOS2100CadInicialVinc)
-        f.CR_IdEvento = idEvento
-        Mostra(f)
+        Dim f As f77ESOS2100CadInicialVinc = CType(PrivSoc30.AbreTela("S-2200 - Admissões", idEvento), f77ESOS2100CadInicialVinc) ' as the start with its two arguments
         CType(f, Form).Activate()
         Application.DoEvents()
         Assert.Equal("52998224725", f.GridHeader.TextMatrix(1, 6))

@@ -168,9 +168,7 @@ Public Class S2205Tests
 
         Gera().Close()
         Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2205'")("idEvento").Value)
-        Dim g As New f77ESOS2205AltCadVinc
-        g.CR_IdEvento = idEvento
-        Mostra(g)
+        Dim g As f77ESOS2205AltCadVinc = CType(PrivSoc30.AbreTela("f77ESOS2205AltCadVinc", idEvento), f77ESOS2205AltCadVinc)
         CType(g, Form).Activate()
         Application.DoEvents()
         Assert.Equal("Ana Souza Lima", g.GridHeader.TextMatrix(1, 29))

@@ -32,6 +32,7 @@ Public Class S2410Tests
         Assert.Equal(1, Conta("ESO_S2410_BENEF_PREVID"))
         Dim rs As ADODB.Recordset = Sql("SELECT * FROM ESO_S2410_BENEF_PREVID")
         Assert.Equal("1234567890", rs("nrBenef").Value)
+        Assert.Equal("Ana Souza", rs("nomeTrab").Value)
         f.SSTab1.Tab = 0
         f.txeCompet.Text = Format(Today, "yyyyMM")
         f.lstLista.SelectedIndex = 0
@@ -45,9 +46,7 @@ Public Class S2410Tests
         assinatura.LoadXml(CType(xml.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
         Assert.True(assinatura.CheckSignature())
 
-        Dim g As New f77EsoS2410BeneficiosPrevid
-        g.CR_IdEvento = idEvento
-        Mostra(g)
+        Dim g As f77EsoS2410BeneficiosPrevid = CType(PrivSoc30.AbreTela("f77EsoS2410BeneficiosPrevid", idEvento), f77EsoS2410BeneficiosPrevid)
         CType(g, Form).Activate()
         Application.DoEvents()
         Assert.Equal("1234567890", g.GridHeader.TextMatrix(1, 30))
