@@ -65,6 +65,12 @@ Partial Class f77ESORegPrelimS2190
             Exit Sub
         End If
 
+        ' The output folder is checked before any row is generated or marked.
+        If gCaminhoGeraXMLeSocial = "" Then
+            MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation)
+            Exit Sub
+        End If
+
         ReDim Preserve iFolhasAux(0)
 
         iSalva = 0

@@ -87,6 +87,12 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 		
 		oRegEvento = HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , 0)
 		
+		' The output folder is checked before any row is marked exported.
+		If gCaminhoGeraXMLeSocial = "" Then
+			VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+			Exit Sub
+		End If
+		
 		If Not oRegEvento.EOF Then
 			
 			
@@ -155,11 +161,6 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 				oXML.evtReativBen.infoReativ.dtEfeito = If(IsDBNull(oRegEvento("dtEfeito").Value), VBLibrary.VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Data(oRegEvento("dtEfeito").Value))
 				
 				' -- Informaçoes para Geração de XML
-				
-				If gCaminhoGeraXMLeSocial = "" Then
-					VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
-					Exit Sub
-				End If
 				
 				If VBLibrary.VB6Methods.Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then
 					MkDir(gCaminhoGeraXMLeSocial)

@@ -68,6 +68,11 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
             iRetFun = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: " & "MontaSet", 0)
             Exit Sub
         End If
+        ' The output folder is checked before any row is marked exported.
+        If gCaminhoGeraXMLeSocial = "" Then
+            MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
+            Exit Sub
+        End If
         If Not rstDados.EOF Then
             lbGeraEvento = True
             j = 0
@@ -115,12 +120,6 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                 oESOCIAL.evtCdBenTerm.infoBenTermino.dtTermBeneficio = If(IsDBNull(rstDados.Fields("dtBenef").Value), VBLibrary.VB6VariantMethods.Empty6, ESO_Valida_Data(rstDados.Fields("dtBenef").Value))
                 oESOCIAL.evtCdBenTerm.infoBenTermino.mtvTermino = If(IsDBNull(rstDados.Fields("mtvTermino").Value), "", rstDados.Fields("mtvTermino").Value)
 
-                ' An empty path ends the whole run here, after the current record has already been
-                ' flagged.
-                If gCaminhoGeraXMLeSocial = "" Then
-                    MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
-                    Exit Sub
-                End If
                 If Dir6(gCaminhoGeraXMLeSocial, vbDirectory) = "" Then
                     MkDir(gCaminhoGeraXMLeSocial)
                 End If

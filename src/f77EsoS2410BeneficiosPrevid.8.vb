@@ -76,6 +76,11 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 			Exit Sub
 		End If
 
+		' The output folder is checked before any row is marked exported.
+		If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
+			VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
+			Exit Sub
+		End If
 
 		If rsrc.EOF = False Then
 			' This starts True only when rows exist, so an empty batch ends in the "no files
@@ -175,16 +180,9 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 					xES.evtCdBenIn.infoBenInicio.infoBenTermino = Nothing
 				End If
 
-				' This check runs per record. Leaving here happens after the current record has
-				' already been marked exported.
-				If CR77LibWS_eSocial.gCaminhoGeraXMLeSocial = "" Then
-					VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information, Nothing)
-					Exit Sub
-				Else
-					Dim sCaminho As String = VBLibrary.VB6Methods.Dir6(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial, FileAttribute.Directory)
-					If sCaminho = "" Then
-						MkDir(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial)
-					End If
+				Dim sCaminho As String = VBLibrary.VB6Methods.Dir6(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial, FileAttribute.Directory)
+				If sCaminho = "" Then
+					MkDir(CR77LibWS_eSocial.gCaminhoGeraXMLeSocial)
 				End If
 
 				oGeraXML.CaminhoArquivo = CR77LibWS_eSocial.gCaminhoGeraXMLeSocial

@@ -73,6 +73,12 @@ Partial Class f77EsoS2410BeneficiosPrevid
             Exit Sub
         End If
 
+        ' The output folder is checked before any row is marked exported.
+        If gCaminhoGeraXMLeSocial = "" Then
+            VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+
         If Not rsAux.EOF Then
             ' bOK becomes True only when the batch has rows. An empty batch ends with the failure
             ' message and no control update.
@@ -136,12 +142,6 @@ Partial Class f77EsoS2410BeneficiosPrevid
                     tTipoEvento.evtCdBenAlt.infoBenAlteracao.dadosBeneficio.suspensao.dscSuspensao = If(IsDBNull(rsAux.Fields("dscSuspensao").Value), "", rsAux.Fields("dscSuspensao").Value)
                 Else
                     tTipoEvento.evtCdBenAlt.infoBenAlteracao.dadosBeneficio.suspensao = Nothing
-                End If
-
-                ' This check runs after the current row has already been marked exported.
-                If gCaminhoGeraXMLeSocial = "" Then
-                    VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
-                    Exit Sub
                 End If
 
                 If VB6Methods.Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then

@@ -300,8 +300,11 @@ Erro_Exclui:
         On Error GoTo Erro_ExcluiVinc
 
         Dim lsPessoa As String = Strings.Left(chvIdentificacao, InStr(chvIdentificacao & "_", "_"))
-        fComando("DELETE FROM ESO_CAD_TRABALHADOR WHERE CodEmpresa = ? AND Evento = ? AND tpAmb = ? AND substr(chvIdentificacao, 1, ?) = ? AND (Exportado IS NULL OR Exportado NOT IN ('S', 'E'))", _
-            CodEmpresa, Evento, tpAmb, Len(lsPessoa), lsPessoa).Execute()
+        Dim lsFiltro As String = " WHERE CodEmpresa = ? AND Evento = ? AND tpAmb = ? AND substr(chvIdentificacao, 1, ?) = ? AND (Exportado IS NULL OR Exportado NOT IN ('S', 'E'))"
+        ' The replaced events' dependants go with them.
+        fComando("DELETE FROM ESO_CAD_TRABALHADOR_DEP WHERE (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao) IN" & _
+            " (SELECT DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao FROM ESO_CAD_TRABALHADOR" & lsFiltro & ")", CodEmpresa, Evento, tpAmb, Len(lsPessoa), lsPessoa).Execute()
+        fComando("DELETE FROM ESO_CAD_TRABALHADOR" & lsFiltro, CodEmpresa, Evento, tpAmb, Len(lsPessoa), lsPessoa).Execute()
         mRetorno = 0
         Exit Sub
 
@@ -333,17 +336,17 @@ Erro_BuscaRetificacao:
     End Function
 
     ''' <summary>
-    ''' Loads the worker's (chvIdentificacao "&lt;pCodPessoa&gt;_...") last stored pEvento, or when there is
-    ''' none the initial S-2200 or S-2300, into the H properties (dates as dd/mm/yyyy text, like the
-    ''' person register's); Retorno 1 when the worker has none.
+    ''' Loads the worker's (chvIdentificacao "&lt;pCodPessoa&gt;_...") last sent pEvento (a pending one is
+    ''' replaced by the run: ExcluiVinc), or when there is none the initial S-2200 or S-2300, into the H
+    ''' properties (dates as dd/mm/yyyy text, like the person register's); Retorno 1 when the worker has none.
     ''' </summary>
     Public Sub sBuscaHistorico(ByVal pCodEmpresa As String, ByVal pNroFilial As Short, ByVal pCodPessoa As Integer, ByVal pEvento As String)
 
         On Error GoTo Erro_sBuscaHistorico
 
         Dim lsPessoa As String = pCodPessoa & "_"
-        Dim Rst As ADODB.Recordset = fComando("SELECT * FROM ESO_CAD_TRABALHADOR WHERE CodEmpresa = ? AND substr(chvIdentificacao, 1, ?) = ? AND Evento IN (?, 'S-2200', 'S-2300')" & _
-            " ORDER BY Evento = ? DESC, DataGeracao DESC, HoraGeracao DESC", pCodEmpresa, Len(lsPessoa), lsPessoa, pEvento, pEvento).Execute()
+        Dim Rst As ADODB.Recordset = fComando("SELECT * FROM ESO_CAD_TRABALHADOR WHERE CodEmpresa = ? AND substr(chvIdentificacao, 1, ?) = ? AND Evento IN (?, 'S-2200', 'S-2300') AND (Evento <> ? OR Exportado IN ('S', 'E'))" & _
+            " ORDER BY Evento = ? DESC, DataGeracao DESC, HoraGeracao DESC", pCodEmpresa, Len(lsPessoa), lsPessoa, pEvento, pEvento, pEvento).Execute()
         If Rst.EOF Then
             mRetorno = 1
             Exit Sub

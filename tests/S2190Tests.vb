@@ -152,6 +152,12 @@ Public Class S2190Tests
         Assert.Equal("Não há registros selecionados para envio ao eSocial!", Mensagens.Last())
 
         Clica(f.grRegPrelim, 1)
+        Sql("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpNroSequencial = 4")
+        f.cmdEnviaEvento.PerformClick()
+        Assert.Equal("Informe o parâmetro de empresa nº 4", Mensagens.Last())
+        Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR"))
+        Assert.Equal(0L, Linha(1)("Gerado").Value)
+        Sql("INSERT INTO ESO_PARAMETRO_EMPRESA VALUES ('1', 4, '" & PastaXml & "')")
         f.cmdEnviaEvento.PerformClick()
         Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
         Assert.Equal(1L, Linha(1)("Gerado").Value)

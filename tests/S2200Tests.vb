@@ -158,7 +158,9 @@ Public Class S2200Tests
     <Fact>
     Public Sub Dependentes_ShowsTheWorkersDependantsOfTheBatch_AndTheXmlCarriesThem()
         Sql("INSERT INTO DEPENDENTE (CodPessoa, NroDepend, ESTpDepESocial, NomeDepend, DataNascDep, CPFNumeroDigito, SexoDepend, ValidoIRRF, IdadeLimiteIRRF, ValidoSalFam, IdadeLimiteSF, ESIncapFisicaMental) VALUES (10, 1, '03', 'Lia Souza', '2015-04-02', '39053344705', '1', 1, 21, 1, 14, 0), (10, 2, '03', 'Rui Souza', '2017-06-09', '', '0', 1, 21, 1, 14, 0)")
-        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões")
+        Gera("S-2200 - Admissões").Close()
+        Threading.Thread.Sleep(1100)
+        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões") ' a rerun replaces the event with its dependants
         Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR_DEP", "nomeDep = 'Lia Souza'"))
         f.SSTab1.Tab = 0
         f.lstLista.SelectedIndex = 0

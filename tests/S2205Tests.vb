@@ -30,12 +30,16 @@ Public Class S2205Tests
     End Function
 
     <Fact>
-    Public Sub Geracao_WritesAnS2205ForTheWorkerWhoseDataChanged()
+    Public Sub Geracao_WritesAnS2205ForTheWorkerWhoseDataChanged_AndARerunKeepsIt()
         Dim f As f77ESOS2205AltCadVinc = Gera()
         Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2205'"))
         Dim rs As ADODB.Recordset = Sql("SELECT * FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2205'")
         Assert.Equal("Ana Souza Lima", rs("nomeTrab").Value)
         Assert.Contains("1", CStr(rs("ChaveAlteracao").Value))
+        f.Close()
+        Threading.Thread.Sleep(1100)
+        Gera()
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2205'"))
     End Sub
 
     <Fact>

@@ -67,10 +67,16 @@ Public Class S2410Tests
 
         f.SSTab1.Tab = 0
         f.txeCompet.Text = Format(Today, "yyyyMM")
-        For Each evento As Integer In {1, 2, 3}
+        Dim enviados As Func(Of Integer) = Function() {"2410", "2416", "2418", "2420"}.Sum(Function(e) Conta("ESO_S" & e & "_BENEF_PREVID", "Exportado = 'S'"))
+        For Each evento As Integer In {0, 1, 2, 3}
             f.opAlter(evento).Value = True
             Assert.Equal(1, f.lstLista.ListCount)
             f.lstLista.SelectedIndex = 0
+            Sql("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpNroSequencial = 4")
+            f.cmdExportacao.PerformClick()
+            Assert.Equal("Informe o parâmetro de empresa nº 4", Mensagens.Last())
+            Assert.Equal(evento, enviados()) ' nothing marked
+            Sql("INSERT INTO ESO_PARAMETRO_EMPRESA VALUES ('1', 4, '" & PastaXml & "')")
             f.cmdExportacao.PerformClick()
             Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
         Next
