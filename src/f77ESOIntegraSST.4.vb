@@ -195,6 +195,8 @@ Partial Class f77ESOIntegraSST
             If Not evCAT.evtCAT.cat.localAcidente.ideLocalAcid Is Nothing Then
                 .tpInscLocal = evCAT.evtCAT.cat.localAcidente.ideLocalAcid.tpInsc
                 .nrInscLocal = evCAT.evtCAT.cat.localAcidente.ideLocalAcid.nrInsc
+            Else
+                .tpInscLocal = "" : .nrInscLocal = ""
             End If
         End With
         '
@@ -259,6 +261,14 @@ Partial Class f77ESOIntegraSST
                 .nrCRM = evCAT.evtCAT.cat.atestado.emitente.nrOC
                 .ufCRM = CR77Lib.CR_f77GetUFeSocial(evCAT.evtCAT.cat.atestado.emitente.ufOC)
             End With
+        Else
+            ' A CAT without a medical certificate keeps none of the previous file's.
+            With oEsoS2210
+                .dtAtendimento = "" : .hrAtendimento = "" : .indInternacao = "" : .durTratamento = "" : .indAfastamento = ""
+                .dscLesao = "" : .descLesao1 = "" : .diagProvavel1 = "" : .codCID = ""
+                .Observacao1 = "" : .Observacao2 = "" : .Observacao3 = "" : .Observacao4 = ""
+                .nomeMedico = "" : .ideOC = "" : .nrCRM = "" : .ufCRM = ""
+            End With
         End If
         '
         '
@@ -268,6 +278,8 @@ Partial Class f77ESOIntegraSST
             With oEsoS2210
                 .nrCatOrigem = evCAT.evtCAT.cat.catOrigem.nrRecCatOrig
             End With
+        Else
+            oEsoS2210.nrCatOrigem = ""
         End If
         '
         With oEsoS2210

@@ -199,6 +199,7 @@ Partial Friend Class f77ESOIntegraSST
                 .observacaoAf2 = ""
                 .observacaoAf3 = ""
                 .observacaoAf4 = ""
+                .dtRetorno = ""
                 .TpOcrAfast = 1
                 .CodMotivo = .codMotAfastamento
 

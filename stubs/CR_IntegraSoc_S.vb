@@ -123,6 +123,7 @@ Namespace CR_IntegraSoc_S
         Public Class TCat
             Public dtAcid, tpAcid, hrAcid, hrsTrabAntesAcid, tpCat, indCatObito, indComunPolicia, codSitGeradora, iniciatCAT, obsCAT As String
             <XmlElement(DataType:="date")> Public dtObito As Date
+            <XmlIgnore> Public dtObitoSpecified As Boolean
             Public localAcidente As New TLocalAcidente
             Public parteAtingida As New TParteAtingida
             Public agenteCausador As New TAgenteCausador
@@ -286,13 +287,28 @@ Namespace CR_IntegraSoc_S
         End Class
 
         Public Class TEpcEpi
-            Public utilizEPC, eficEpc, utilizEPI As String
-            <XmlElement("epi")> Public epi As TEpi()
-            Public epiCompl As New TEpiCompl
+            <XmlElement(Order:=1)> Public utilizEPC As String
+            <XmlElement(Order:=2)> Public eficEpc As String
+            <XmlElement(Order:=3)> Public utilizEPI As String
+            <XmlElement(Order:=4)> Public eficEpi As String
+            Private mEpi As TEpi()
+            <XmlElement(Order:=6)> Public epiCompl As New TEpiCompl
+
+            ''' <summary>The EPIs, each carrying the group's efficacy (eficEpi), which the import reads per EPI.</summary>
+            <XmlElement("epi", Order:=5)> Public Property epi As TEpi()
+                Get
+                    If mEpi IsNot Nothing Then Array.ForEach(mEpi, Sub(e) e.eficEpi = eficEpi)
+                    Return mEpi
+                End Get
+                Set(ByVal value As TEpi())
+                    mEpi = value
+                End Set
+            End Property
         End Class
 
         Public Class TEpi
-            Public docAval, dscEPI, eficEpi As String
+            Public docAval, dscEPI As String
+            <XmlIgnore> Public eficEpi As String
         End Class
 
         Public Class TEpiCompl

@@ -29,7 +29,7 @@ Public Class IntegraSSTTests
         "<exame><dtExm>2026-11-10</dtExm><procRealizado>0693</procRealizado><ordExame>1</ordExame></exame><medico><nmMed>Dra. Sol</nmMed><nrCRM>999</nrCRM><ufCRM>SP</ufCRM></medico></aso><respMonit><cpfResp>11144477735</cpfResp><nmResp>Dra. Sol</nmResp><nrCRM>999</nrCRM><ufCRM>SP</ufCRM></respMonit></exMedOcup>"
     Private Const Afast As String = "<infoAfastamento><iniAfastamento><dtIniAfast>2026-11-20</dtIniAfast><codMotAfast>01</codMotAfast><perAquis><dtInicio>2025-01-01</dtInicio><dtFim>2025-12-31</dtFim></perAquis></iniAfastamento></infoAfastamento>"
     Private Const Risco As String = "<infoExpRisco><dtIniCondicao>2026-10-01</dtIniCondicao><infoAmb><localAmb>1</localAmb><dscSetor>Usinagem</dscSetor><tpInsc>1</tpInsc><nrInsc>12345678000195</nrInsc></infoAmb><infoAtiv><dscAtivDes>Opera o torno</dscAtivDes></infoAtiv>" &
-        "<agNoc><codAgNoc>01.01.001</codAgNoc><tpAval>1</tpAval><intConc>85</intConc><unMed>1</unMed><epcEpi><utilizEPC>2</utilizEPC><utilizEPI>2</utilizEPI><epi><docAval>12345</docAval><eficEpi>S</eficEpi></epi><epi><docAval>67890</docAval></epi><epiCompl><medProtecao>S</medProtecao></epiCompl></epcEpi></agNoc>" &
+        "<agNoc><codAgNoc>01.01.001</codAgNoc><tpAval>1</tpAval><intConc>85</intConc><unMed>1</unMed><epcEpi><utilizEPC>2</utilizEPC><utilizEPI>2</utilizEPI><eficEpi>S</eficEpi><epi><docAval>12345</docAval></epi><epi><docAval>67890</docAval></epi><epiCompl><medProtecao>S</medProtecao></epiCompl></epcEpi></agNoc>" &
         "<agNoc><codAgNoc>09.01.001</codAgNoc><epcEpi><utilizEPC>0</utilizEPC><utilizEPI>0</utilizEPI></epcEpi></agNoc><respReg><cpfResp>11144477735</cpfResp><ideOC>1</ideOC><nrOC>4321</nrOC><ufOC>SP</ufOC></respReg></infoExpRisco>"
 
     ''' <summary>Opens the screen and lets its timer count the files.</summary>
@@ -86,13 +86,19 @@ Public Class IntegraSSTTests
         rs = Sql("SELECT * FROM ESO_AF_TEMPORARIO")
         Assert.Equal({"1", "01"}, {rs("TpOcrAfast").Value.ToString(), rs("codMotAfastamento").Value})
         Assert.Equal("0001" & "01_10", Sql("SELECT CodAmbiente FROM ESO_CN_AM_TR_ATIV")("CodAmbiente").Value)
-        Assert.Equal({2, 2, 1, 1}, {Conta("ESO_CN_AM_TR_RISCO"), Conta("ESO_CN_AM_TR_EPI", "codAgente = '01.01.001'"), Conta("ESO_CN_AM_TR_RESP"), Conta("ESO_CN_AM_TR")})
+        Assert.Equal({2, 2, 1, 1}, {Conta("ESO_CN_AM_TR_RISCO"), Conta("ESO_CN_AM_TR_EPI", "codAgente = '01.01.001' AND eficaciaEPI = 'S'"), Conta("ESO_CN_AM_TR_RESP"), Conta("ESO_CN_AM_TR")})
 
         Dim linhas As List(Of String) = Enumerable.Range(0, f.lstProcessamento.ListCount).Select(Function(i) f.lstProcessamento.List(i)).ToList()
         Assert.Contains(linhas, Function(l) l.EndsWith("*** ARQUIVO FORA DE PADRÃO *** Evento não identificado!"))
         Assert.Contains(linhas, Function(l) l.EndsWith("*** ERRO NA IMPORTAÇÃO DO ARQUIVO *** (XML em desconformidade com o eSocial)"))
         Assert.Equal(linhas.Count, Conta("ESO_INTEGRA_SST_LOG"))
         Assert.Equal("5", f.txCampo(10).Text)
+
+        Arquivo("cat2.xml", "evtCAT", "11144477735", Cat.Remove(Cat.IndexOf("<atestado>"), Cat.IndexOf("</cat>") - Cat.IndexOf("<atestado>")))
+        f.Timer1_Timer()
+        f.cmdImportar.PerformClick()
+        rs = Sql("SELECT * FROM ESO_ACID_TRAB WHERE cpfTrab = '11144477735'")
+        Assert.Equal({"", "", ""}, {rs("codCID").Value & "", rs("nomeMedico").Value & "", rs("dtAtendimento").Value & ""}) ' no certificate: none of the previous CAT's
     End Sub
 
     <Fact>
@@ -100,12 +106,43 @@ Public Class IntegraSSTTests
         Sql("INSERT INTO ESO_PARAMETRO_EMPRESA VALUES ('1', 11, 'S')")
         Directory.CreateDirectory(Pasta & "xml")
         Arquivo("risco.xml", "evtExpRisco", "52998224725", Risco)
+        Arquivo("cat.xml", "evtCAT", "52998224725", Cat)
+        Arquivo("monit.xml", "evtMonit", "52998224725", Monit)
+        Arquivo("afast.xml", "evtAfastTemp", "52998224725", Afast)
+        Arquivo("fim.xml", "evtAfastTemp", "11144477735", "<infoAfastamento><fimAfastamento><dtTermAfast>2026-12-01</dtTermAfast></fimAfastamento></infoAfastamento>")
         Dim f As f77ESOIntegraSST = AbreImportacao()
         Assert.True(f.optAuto.Value)
         f.cmdImportar.PerformClick()
-        Dim xml As String = File.ReadAllText(Directory.GetFiles(Pasta & "xml", "S2240_*.xml").Single())
-        Assert.Contains("<dtIniCondicao>2026-10-01</dtIniCondicao>", xml)
-        Assert.Contains("<cpfTrab>52998224725</cpfTrab>", xml)
+
+        ' Each file carries what was stored, in the event's groups, and reads back with the import's reader.
+        Dim leitor As New CR_IntegraSoc_S.ns_Desserializador.Desserializador
+        Dim lidoRisco As New CR_IntegraSoc_S.ns_evtExpRisco.eSocial
+        Assert.False(leitor.Desserializar(Directory.GetFiles(Pasta & "xml", "S2240_*.xml").Single(), lidoRisco))
+        With lidoRisco.evtExpRisco.infoExpRisco
+            Assert.Equal({"2026-10-01", "52998224725", "Usinagem", "Opera o torno", "4321"}, {.dtIniCondicao, lidoRisco.evtExpRisco.ideVinculo.cpfTrab, .infoAmb.dscSetor, .infoAtiv.dscAtivDes, .respReg(0).nrOC})
+            Assert.Equal({"01.01.001", "09.01.001"}, .agNoc.Select(Function(a) a.codAgNoc).ToArray())
+            Assert.Equal({"12345", "67890"}, .agNoc(0).epcEpi.epi.Select(Function(e) e.docAval).ToArray())
+            Assert.Equal({"S", "S", "S"}, {.agNoc(0).epcEpi.eficEpi, .agNoc(0).epcEpi.epi(1).eficEpi, .agNoc(0).epcEpi.epiCompl.medProtecao})
+        End With
+        Dim lidoCat As New CR_IntegraSoc_S.ns_evtCAT.eSocial
+        Assert.False(leitor.Desserializar(Directory.GetFiles(Pasta & "xml", "S2210_*.xml").Single(), lidoCat))
+        With lidoCat.evtCAT.cat
+            Assert.Equal({"2026-11-03", "Rua A", "753030000", "302010200", "S610", "Dr. Luz"}, {.dtAcid, .localAcidente.dscLograd, .parteAtingida.codParteAting, .agenteCausador.codAgntCausador, .atestado.codCID, .atestado.emitente.nmEmit})
+        End With
+        Dim lidoMonit As New CR_IntegraSoc_S.ns_evtMonit.eSocial
+        Assert.False(leitor.Desserializar(Directory.GetFiles(Pasta & "xml", "S2220_*.xml").Single(), lidoMonit))
+        Assert.Equal({"0295", "0693"}, lidoMonit.evtMonit.exMedOcup.aso.exame.Select(Function(e) e.procRealizado).ToArray())
+        Assert.Equal("Dra. Sol", lidoMonit.evtMonit.exMedOcup.respMonit.nmResp)
+        Dim afastamentos As New Dictionary(Of String, String)
+        For Each arquivo As String In Directory.GetFiles(Pasta & "xml", "S2230_*.xml")
+            Dim afast As New CR_IntegraSoc_S.ns_evtAfastTemp.eSocial
+            Assert.False(leitor.Desserializar(arquivo, afast))
+            afastamentos(afast.evtAfastTemp.ideVinculo.cpfTrab) = File.ReadAllText(arquivo)
+            If afast.evtAfastTemp.ideVinculo.cpfTrab = "52998224725" Then Assert.Equal({"2026-11-20", "01", "2025-12-31"}, {Format(afast.evtAfastTemp.infoAfastamento.iniAfastamento.dtIniAfast, "yyyy-MM-dd"), afast.evtAfastTemp.infoAfastamento.iniAfastamento.codMotAfast, Format(afast.evtAfastTemp.infoAfastamento.iniAfastamento.perAquis.dtFim, "yyyy-MM-dd")})
+        Next
+        Assert.DoesNotContain("fimAfastamento", afastamentos("52998224725"))
+        Assert.DoesNotContain("iniAfastamento", afastamentos("11144477735"))
+        Assert.Contains("<dtTermAfast>2026-12-01</dtTermAfast>", afastamentos("11144477735"))
 
         File.Delete(Pasta & "importado/risco.xml")
         Arquivo("risco.xml", "evtExpRisco", "52998224725", Risco)
@@ -130,6 +167,10 @@ Public Class IntegraSSTTests
         Assert.Contains(linhas, Function(l) l.EndsWith("*** ATENÇÃO *** (Colaborador não identificado) Os dados não foram importados!"))
         Assert.Contains(linhas, Function(l) l.EndsWith("*** ARQUIVO NÃO IMPORTADO *** cat.xml"))
         Assert.Equal(2, Directory.GetFiles(Pasta & "importa").Length)
+        Arquivo("inicio.xml", "evtAfastTemp", "11144477735", Afast)
+        f.Timer1_Timer()
+        f.cmdImportar.PerformClick()
+        Assert.True(IsDBNull(Sql("SELECT dtRetorno FROM ESO_AF_TEMPORARIO WHERE TpOcrAfast = 1")("dtRetorno").Value)) ' not the end of leave read before
 
         Sql("DELETE FROM ESO_PARAMETRO_FILIAL WHERE FilNroSequencial = 630")
         f.cmdImportar.PerformClick()
@@ -137,7 +178,7 @@ Public Class IntegraSSTTests
         Sql("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpNroSequencial = 1")
         f.cmdImportar.PerformClick()
         Assert.Equal("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", Mensagens.Last())
-        Assert.Equal(1, Conta("ESO_INTEGRA_SST"))
+        Assert.Equal(2, Conta("ESO_INTEGRA_SST"))
     End Sub
 
     <Fact>
