@@ -122,7 +122,7 @@ Erro_MontaSet:
             Exit Sub
         End If
         For i As Integer = 0 To mDset.Fields.Count - 1
-            Dim f As FieldInfo = Me.GetType().GetField(mDset.Fields(i).Name, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+            Dim f As FieldInfo = fCampo(mDset.Fields(i).Name)
             If f Is Nothing Then Continue For
             Dim v As Object = mDset.Fields(i).Value
             If IsDBNull(v) Then
@@ -136,6 +136,11 @@ Erro_MontaSet:
         mRetorno = 0
     End Sub
 
+    ''' <summary>The public field of the column's name, whatever its case; Nothing when there is none.</summary>
+    Private Function fCampo(ByVal pColuna As String) As FieldInfo
+        Return Me.GetType().GetField(pColuna, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+    End Function
+
     Private Shared Function fVazio(ByVal f As FieldInfo) As Object
         Return If(f.FieldType Is GetType(String) OrElse f.FieldType Is GetType(Object), CObj(""), Activator.CreateInstance(f.FieldType))
     End Function
@@ -143,7 +148,7 @@ Erro_MontaSet:
     ''' <summary>A query that found nothing empties the fields of its columns, but for the ones it searched by.</summary>
     Private Sub sLimpa(ByVal pSql As String)
         For i As Integer = 0 To mDset.Fields.Count - 1
-            Dim f As FieldInfo = Me.GetType().GetField(mDset.Fields(i).Name, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+            Dim f As FieldInfo = fCampo(mDset.Fields(i).Name)
             If f IsNot Nothing AndAlso pSql.IndexOf(f.Name & " = ?", StringComparison.OrdinalIgnoreCase) < 0 Then f.SetValue(Me, fVazio(f))
         Next
     End Sub

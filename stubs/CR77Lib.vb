@@ -174,7 +174,12 @@ Namespace CR77Lib
 
         ''' <summary>Runs one statement with ? parameters on the session's database.</summary>
         Friend Function Consulta(ByVal pSql As String, ByVal ParamArray pValores As Object()) As ADODB.Recordset
-            Dim cmd As New ADODB.Command With {.ActiveConnection = HSIS.BDConexao, .CommandText = pSql}
+            Return Consulta(HSIS.BDConexao, pSql, pValores)
+        End Function
+
+        ''' <summary>Runs one statement with ? parameters on the connection given.</summary>
+        Friend Function Consulta(ByVal pCnx As ADODB.Connection, ByVal pSql As String, ByVal ParamArray pValores As Object()) As ADODB.Recordset
+            Dim cmd As New ADODB.Command With {.ActiveConnection = pCnx, .CommandText = pSql}
             For Each v As Object In pValores
                 cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, v))
             Next

@@ -173,23 +173,23 @@ Public Module CR77LibWS_eSocial
     End Sub
 
     ''' <summary>Each row of the run in the event's table (the same recordset, moved on).</summary>
-    Private Iterator Function Linhas(ByVal pTabela As String, ByVal pData As Date, ByVal pHora As String) As IEnumerable(Of ADODB.Recordset)
-        Dim rs As ADODB.Recordset = CR77Lib.Consulta("SELECT * FROM " & pTabela & " WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ?", pData, pHora, HSIS.CodEmpresa)
-        Do While Not rs.EOF
-            Yield rs
-            rs.MoveNext()
-        Loop
+    Private Function Linhas(ByVal pTabela As String, ByVal pData As Date, ByVal pHora As String) As IEnumerable(Of ADODB.Recordset)
+        Return Percorre(CR77Lib.Consulta("SELECT * FROM " & pTabela & " WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ?", pData, pHora, HSIS.CodEmpresa))
     End Function
 
     ''' <summary>The rows of a detail table of the event's row r, in pOrdem; pChave adds "column=column of r" conditions.</summary>
-    Private Iterator Function Detalhes(ByVal pTabela As String, ByVal r As ADODB.Recordset, ByVal pOrdem As String, ByVal ParamArray pChave() As String) As IEnumerable(Of ADODB.Recordset)
+    Private Function Detalhes(ByVal pTabela As String, ByVal r As ADODB.Recordset, ByVal pOrdem As String, ByVal ParamArray pChave() As String) As IEnumerable(Of ADODB.Recordset)
         Dim lsSql As String = "SELECT rowid, * FROM " & pTabela & " WHERE DataGeracao = ? AND HoraGeracao = ? AND CodEmpresa = ? AND NroFilial = ? AND chvIdentificacao = ?"
         Dim valores As New List(Of Object) From {r("DataGeracao").Value, r("HoraGeracao").Value, r("CodEmpresa").Value, r("NroFilial").Value, r("chvIdentificacao").Value}
         For Each c As String In pChave
             lsSql &= " AND " & c.Split("="c)(0) & " = ?"
             valores.Add(r(c.Split("="c)(1)).Value)
         Next
-        Dim rs As ADODB.Recordset = CR77Lib.Consulta(lsSql & " ORDER BY " & pOrdem, valores.ToArray())
+        Return Percorre(CR77Lib.Consulta(lsSql & " ORDER BY " & pOrdem, valores.ToArray()))
+    End Function
+
+    ''' <summary>The recordset on each of its rows in turn.</summary>
+    Private Iterator Function Percorre(ByVal rs As ADODB.Recordset) As IEnumerable(Of ADODB.Recordset)
         Do While Not rs.EOF
             Yield rs
             rs.MoveNext()

@@ -55,7 +55,7 @@ Namespace CRCadPes80
             Carrega("PES", "PESSOA_PESS", "pesCodPessoa = ?", CR_EEMCodPessoa)
             Carrega("PFI", "PESSOA_FISICA", "pfiCodPessoa = ?", CR_EEMCodPessoa)
             ' The name is personal data too: the person's name in the register.
-            Dim rs As ADODB.Recordset = Consulta("SELECT mteNomeExtenso FROM MATRICULA_EXTERNA WHERE mteCodPessoa = ?", CR_EEMCodPessoa)
+            Dim rs As ADODB.Recordset = CR77Lib.Consulta(CR_BDConexao, "SELECT mteNomeExtenso FROM MATRICULA_EXTERNA WHERE mteCodPessoa = ?", CR_EEMCodPessoa)
             CR_EEMNomeExtenso = If(rs.EOF OrElse IsDBNull(rs(0).Value), "", CStr(rs(0).Value))
         End Sub
 
@@ -67,7 +67,7 @@ Namespace CRCadPes80
 
         ''' <summary>Fills the fields CR_&lt;prefix&gt;* from the table's row (column: the prefix in small letters and the rest of the name); NULL gives "" or 0.</summary>
         Private Sub Carrega(ByVal pPrefixo As String, ByVal pTabela As String, ByVal pFiltro As String, ByVal ParamArray pValores() As Object)
-            Dim rs As ADODB.Recordset = Consulta("SELECT * FROM " & pTabela & " WHERE " & pFiltro, pValores)
+            Dim rs As ADODB.Recordset = CR77Lib.Consulta(CR_BDConexao, "SELECT * FROM " & pTabela & " WHERE " & pFiltro, pValores)
             If rs.EOF Then CR_oRetorno = 1
             Dim coluna As String = If(pPrefixo = "EEM", "mte", pPrefixo.ToLower())
             For Each f As FieldInfo In GetType(CRCadastroDePessoal).GetFields()
@@ -80,14 +80,6 @@ Namespace CRCadPes80
                 End If
             Next
         End Sub
-
-        Private Function Consulta(ByVal pSql As String, ByVal ParamArray pValores() As Object) As ADODB.Recordset
-            Dim cmd As New ADODB.Command With {.ActiveConnection = CR_BDConexao, .CommandText = pSql}
-            For Each v As Object In pValores
-                cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, v))
-            Next
-            Return cmd.Execute()
-        End Function
     End Class
 
 End Namespace

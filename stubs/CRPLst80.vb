@@ -53,9 +53,7 @@ Namespace CRPLst80
                 If Tipo = crEnumTipoPickList.crTipoPLDesc Then
                     rs = DBConexao.Execute("SELECT " & Campo1 & ", " & Campo2 & If(Campo3 = "", "", ", " & Campo3) & " FROM " & Sql & " " & If(SqlOrdCod <> "", SqlOrdCod, SqlOrdAlfa))
                 Else
-                    Dim cmd As New ADODB.Command With {.ActiveConnection = DBConexao, .CommandText = "SELECT carCodigo, carDescricao FROM CAD_CARACTERISTICA WHERE carTabela = ? ORDER BY carCodigo"}
-                    cmd.Parameters.Append(cmd.CreateParameter("", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, Sql))
-                    rs = cmd.Execute()
+                    rs = CR77Lib.Consulta(DBConexao, "SELECT carCodigo, carDescricao FROM CAD_CARACTERISTICA WHERE carTabela = ? ORDER BY carCodigo", Sql)
                 End If
                 Do While Not rs.EOF
                     Dim linha(rs.Fields.Count - 1) As String
