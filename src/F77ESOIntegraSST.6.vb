@@ -355,13 +355,14 @@ Partial Friend Class f77ESOIntegraSST
                         .nrOcRegAmb = vArray1(vIdx1).nrOC
                         .ufOcRegAmb = vArray1(vIdx1).UfOC
 
-                        ' obs is optional in the file; when absent the observation fields are not
-                        ' assigned here.
+                        ' obs is optional in the file; when absent no remark is stored.
                         If Not eSocial2240.evtExpRisco.infoExpRisco.obs Is Nothing Then
                             .observacao1 = Mid(eSocial2240.evtExpRisco.infoExpRisco.obs.obsCompl, 1, 250)
                             .observacao2 = Mid(eSocial2240.evtExpRisco.infoExpRisco.obs.obsCompl, 251, 250)
                             .observacao3 = Mid(eSocial2240.evtExpRisco.infoExpRisco.obs.obsCompl, 501, 250)
                             .Observacao4 = Mid(eSocial2240.evtExpRisco.infoExpRisco.obs.obsCompl, 751, 250)
+                        Else
+                            .observacao1 = "" : .observacao2 = "" : .observacao3 = "" : .Observacao4 = ""
                         End If
 
                         If .BuscaChave = False Then

@@ -33,7 +33,7 @@ Partial Module PrivSoc30
         New Tela With {.Titulo = "S-2240 - Condições Ambientais Importadas", .Nome = "f77ESOCondAmbFatRisco", .Abre = Function() My.Forms.f77ESOCondAmbFatRisco},
         New Tela With {.Titulo = "Certificado da Seguridade Social", .Nome = "frmEmite_Certificado_SS", .Abre = Function() My.Forms.frmEmite_Certificado_SS},
         New Tela With {.Titulo = "Processo eSocial - Novo", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(0, 0, "")},
-        New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = Function() AbreProcesso(1, NumeroFilial(Pergunta("Filial", "Processo eSocial")), Pergunta("Número do processo", "Processo eSocial"))},
+        New Tela With {.Titulo = "Processo eSocial - Abrir", .Nome = "f77ProcessoCadastroEdita", .Abre = AddressOf AbreProcessoPerguntado},
         New Tela With {.Titulo = "Mapa de Riscos Detalhado - NDE 01/2018 V2", .Nome = "CR_sGeraMapaRiscosNDE012018V2Detalhado", .Abre = Function() GeraMapa(Sub(r) F_LEGAIS.CR_sGeraMapaRiscosNDE012018V2Detalhado(r(0), r(1), r(2), r(3), r(4)), PerguntaEvento)},
         New Tela With {.Titulo = "Mapa de Riscos Detalhado - eSocial 2.5", .Nome = "CR_sGeraMapaRiscos_eSocial_25Detalhado", .Abre = Function() GeraMapa(Sub(r) F_LEGAIS.CR_sGeraMapaRiscos_eSocial_25Detalhado(r(0), r(1), r(2), r(3), r(4)), PerguntaEvento)},
         New Tela With {.Titulo = "Mapa de Riscos Detalhado - eSocial 3.0", .Nome = "CR_sGeraMapaRiscos_eSocial_30Detalhado", .Abre = Function() GeraMapa(Sub(r) F_LEGAIS.CR_sGeraMapaRiscos_eSocial_30Detalhado(r(0), r(1), r(2), r(3), r(4)), "Pessoas (códigos separados por vírgula; vazio: todas)")},
@@ -100,6 +100,13 @@ Partial Module PrivSoc30
         Return New f77ProcessoCadastroEdita
     End Function
 
+    ''' <summary>The process of the branch and number asked; no screen when either question is cancelled.</summary>
+    Private Function AbreProcessoPerguntado() As Form
+        Dim r As String() = Perguntas("Processo eSocial", "Filial", "Número do processo")
+        If r Is Nothing Then Return Nothing
+        Return AbreProcesso(1, NumeroFilial(r(0)), r(1))
+    End Function
+
     <STAThread()>
     Public Sub Main(ByVal args() As String)
         Application.EnableVisualStyles()
@@ -159,7 +166,11 @@ Partial Module PrivSoc30
     Private Function Mostra(ByVal t As Tela, Optional ByVal pIdEvento As String = "") As Form
         Dim f As Form = t.Abre()
         If f Is Nothing Then Return Nothing
-        If pIdEvento <> "" AndAlso f.GetType().GetProperty("CR_IdEvento") IsNot Nothing Then CallByName(f, "CR_IdEvento", CallType.Let, pIdEvento)
+        If pIdEvento <> "" AndAlso f.GetType().GetProperty("CR_IdEvento") IsNot Nothing Then
+            ' As the caller that opens a screen on one event, the one-event filter is switched on too.
+            CR77LibWS_eSocial.gAbrirSomenteEvento = True
+            CallByName(f, "CR_IdEvento", CallType.Let, pIdEvento)
+        End If
         f.MdiParent = FMDI
         f.Show()
         Return f

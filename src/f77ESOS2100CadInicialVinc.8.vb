@@ -256,14 +256,12 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                     vARP.evtTSVInicio.trabalhador.dependente = aTrabDep
                 End If
 
-                'Opcional: Verificar se todos os campos estão preenchidos para gerar todos os dad
+                'Opcional: o contato vai quando algum dos campos está preenchido
                 If Not IsDBNull(oRs("fonePrincipalContato").Value) AndAlso oRs("fonePrincipalContato").Value <> "" _
-                    AndAlso Not IsDBNull(oRs("foneAlternativoContato").Value) AndAlso oRs("foneAlternativoContato").Value <> "" _
-                    AndAlso Not IsDBNull(oRs("emaiPrincipalContato").Value) AndAlso oRs("emaiPrincipalContato").Value <> "" _
-                    AndAlso Not IsDBNull(oRs("emaiAlternativoContato").Value) AndAlso oRs("emaiAlternativoContato").Value <> "" Then
-                    ' The contact group is sent only when all four contact fields are filled, but
-                    ' only the main phone and main e-mail are written. The alternative fields only
-                    ' gate it.
+                    OrElse Not IsDBNull(oRs("foneAlternativoContato").Value) AndAlso oRs("foneAlternativoContato").Value <> "" _
+                    OrElse Not IsDBNull(oRs("emaiPrincipalContato").Value) AndAlso oRs("emaiPrincipalContato").Value <> "" _
+                    OrElse Not IsDBNull(oRs("emaiAlternativoContato").Value) AndAlso oRs("emaiAlternativoContato").Value <> "" Then
+                    ' Only the main phone and main e-mail are written.
                     vARP.evtTSVInicio.trabalhador.contato.fonePrinc = If(IsDBNull(oRs("fonePrincipalContato").Value), Empty6, If(oRs("fonePrincipalContato").Value = "", Empty6, ESO_Valida_Fone("" & oRs("fonePrincipalContato").Value)))
                     vARP.evtTSVInicio.trabalhador.contato.emailPrinc = If(IsDBNull(oRs("emaiPrincipalContato").Value), Empty6, If(oRs("emaiPrincipalContato").Value = "", Empty6, oRs("emaiPrincipalContato").Value))
                 Else

@@ -286,7 +286,7 @@ Partial Class f77ESOS2205AltCadVinc
 
                 ' FIEL DA BALANÇA - CONTATOS ####################################
 248000:
-255000:         If Not IsDBNull(RS.Fields("fonePrincipalContato").Value) AndAlso RS.Fields("fonePrincipalContato").Value <> "" AndAlso Not IsDBNull(RS.Fields("foneAlternativoContato").Value) AndAlso RS.Fields("foneAlternativoContato").Value <> "" AndAlso Not IsDBNull(RS.Fields("emaiPrincipalContato").Value) AndAlso RS.Fields("emaiPrincipalContato").Value <> "" AndAlso Not IsDBNull(RS.Fields("emaiAlternativoContato").Value) AndAlso RS.Fields("emaiAlternativoContato").Value <> "" Then
+255000:         If Not IsDBNull(RS.Fields("fonePrincipalContato").Value) AndAlso RS.Fields("fonePrincipalContato").Value <> "" OrElse Not IsDBNull(RS.Fields("foneAlternativoContato").Value) AndAlso RS.Fields("foneAlternativoContato").Value <> "" OrElse Not IsDBNull(RS.Fields("emaiPrincipalContato").Value) AndAlso RS.Fields("emaiPrincipalContato").Value <> "" OrElse Not IsDBNull(RS.Fields("emaiAlternativoContato").Value) AndAlso RS.Fields("emaiAlternativoContato").Value <> "" Then
 256000:             ens_S2205.evtAltCadastral.alteracao.dadosTrabalhador.contato.fonePrinc = If(IsDBNull(RS.Fields("fonePrincipalContato").Value), VB6VariantMethods.Empty6, If(RS.Fields("fonePrincipalContato").Value = "", VB6VariantMethods.Empty6, CR77Lib.ESO_Valida_Fone("" & RS.Fields("fonePrincipalContato").Value)))
 257000:             ens_S2205.evtAltCadastral.alteracao.dadosTrabalhador.contato.emailPrinc = If(IsDBNull(RS.Fields("emaiPrincipalContato").Value), VB6VariantMethods.Empty6, If(RS.Fields("emaiPrincipalContato").Value = "", VB6VariantMethods.Empty6, RS.Fields("emaiPrincipalContato").Value))
 259000:         Else

@@ -47,12 +47,14 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 
 		' When no row matches, the list keeps its previous contents and nothing is selected.
 		If Not mRst.EOF Then
+			' The event's month, whatever the field showed (its change reloads the month's list).
+			Me.txeCompet.Text = mRst.Fields("Competencia").Value
 			Me.lstLista.Clear()
 			' Same line format as in sCarregaLista; the branch is padded to four digits, so 7
 			' gives "0007".
 			Me.lstLista.AddItem(mRst.Fields("DataGeracao").Value & " - " & mRst.Fields("HoraGeracao").Value & " - " & VB6Methods.Format6(mRst.Fields("NroFilial").Value, "000#"))
+			' Selecting the entry runs its Click, which loads the generation (once: the one-event switch is spent by it).
 			Me.lstLista.Selected(0) = True
-			Call CmdBusca_Click()
 		End If
 
 	End Sub

@@ -166,11 +166,11 @@ Friend Class o77ESOCadTrabalhador
             lsSql = lsSql & " AND chvIdentificacao = ?"
             valores.Add(chvIdentificacao)
         End If
-        ' gAbrirSomenteEvento, set by a caller that opens one event, limits the set to idEvento once.
+        ' gAbrirSomenteEvento, set by a caller that opens one event, limits the set to idEvento until
+        ' the screen, after its last MontaSet, clears it.
         If CR77LibWS_eSocial.gAbrirSomenteEvento And idEvento & "" <> "" Then
             lsSql = lsSql & " AND idEvento = ?"
             valores.Add(idEvento)
-            CR77LibWS_eSocial.gAbrirSomenteEvento = False
         End If
         sMontaSet(lsSql & " ORDER BY nomeTrab", valores.ToArray())
     End Sub

@@ -157,6 +157,7 @@ Public Module CR77LibWS_eSocial
                             .przValid = V(q, "prazoValidade"), .periodicTroca = V(q, "periodicTroca"), .higienizacao = V(q, "higienizacao")}
                     Next
                     If epis.Count > 0 Then a.epcEpi.epi = epis.ToArray()
+                    If epis.Count = 0 AndAlso V(d, "utilizacaoEPC", "eficaciaEpc", "utilizacaoEPI") Is Nothing Then a.epcEpi = Nothing
                     agentes.Add(a)
                 Next
                 .agNoc = agentes.ToArray()

@@ -35,6 +35,13 @@ Public Class InicioTests
         f = CType(Abre("Processo eSocial - Abrir"), f77ProcessoCadastroEdita)
         Assert.Equal(0, respostas.Count)
         Assert.Equal("", f.txNrProcesso.Text)
+        f.Close()
+
+        respostas = New Queue(Of String)({Nothing, "2", Nothing}) ' Cancel on the branch, then on the number
+        Assert.Null(PrivSoc30.AbreTela("Processo eSocial - Abrir"))
+        Assert.Equal(2, respostas.Count)
+        Assert.Null(PrivSoc30.AbreTela("Processo eSocial - Abrir"))
+        Assert.Equal(0, respostas.Count)
     End Sub
 
     <Fact>

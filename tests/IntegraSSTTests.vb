@@ -105,7 +105,7 @@ Public Class IntegraSSTTests
     Public Sub Importacao_InAutoModeWritesTheOutgoingXml_AndTheSameFileAgainIsADuplicateKeptInTheFolder()
         Sql("INSERT INTO ESO_PARAMETRO_EMPRESA VALUES ('1', 11, 'S')")
         Directory.CreateDirectory(Pasta & "xml")
-        Arquivo("risco.xml", "evtExpRisco", "52998224725", Risco)
+        Arquivo("risco.xml", "evtExpRisco", "52998224725", Risco.Replace("</infoExpRisco>", "<obs><obsCompl>PPRA 2026</obsCompl></obs></infoExpRisco>"))
         Arquivo("cat.xml", "evtCAT", "52998224725", Cat)
         Arquivo("monit.xml", "evtMonit", "52998224725", Monit)
         Arquivo("afast.xml", "evtAfastTemp", "52998224725", Afast)
@@ -122,7 +122,7 @@ Public Class IntegraSSTTests
             Assert.Equal({"2026-10-01", "52998224725", "Usinagem", "Opera o torno", "4321"}, {.dtIniCondicao, lidoRisco.evtExpRisco.ideVinculo.cpfTrab, .infoAmb.dscSetor, .infoAtiv.dscAtivDes, .respReg(0).nrOC})
             Assert.Equal({"01.01.001", "09.01.001"}, .agNoc.Select(Function(a) a.codAgNoc).ToArray())
             Assert.Equal({"12345", "67890"}, .agNoc(0).epcEpi.epi.Select(Function(e) e.docAval).ToArray())
-            Assert.Equal({"S", "S", "S"}, {.agNoc(0).epcEpi.eficEpi, .agNoc(0).epcEpi.epi(1).eficEpi, .agNoc(0).epcEpi.epiCompl.medProtecao})
+            Assert.Equal({"S", "S", "S", "PPRA 2026"}, {.agNoc(0).epcEpi.eficEpi, .agNoc(0).epcEpi.epi(1).eficEpi, .agNoc(0).epcEpi.epiCompl.medProtecao, .obs.obsCompl})
         End With
         Dim lidoCat As New CR_IntegraSoc_S.ns_evtCAT.eSocial
         Assert.False(leitor.Desserializar(Directory.GetFiles(Pasta & "xml", "S2210_*.xml").Single(), lidoCat))
@@ -151,6 +151,15 @@ Public Class IntegraSSTTests
         Assert.Contains("*** ATENÇÃO *** (Chave duplicada) Os dados não foram importados!", f.lstProcessamento.List(f.lstProcessamento.ListCount - 4))
         Assert.True(File.Exists(Pasta & "importa/risco.xml"))
         Assert.Equal(1, Conta("ESO_CN_AM_TR"))
+
+        ' Another worker's file without remark, its agent 09.01.001 without EPC/EPI group, in the next run.
+        Arquivo("risco2.xml", "evtExpRisco", "11144477735", Risco.Replace("<epcEpi><utilizEPC>0</utilizEPC><utilizEPI>0</utilizEPI></epcEpi>", ""))
+        f.Timer1_Timer()
+        f.cmdImportar.PerformClick()
+        Assert.Equal("", Sql("SELECT observacao1 FROM ESO_CN_AM_TR_RESP WHERE cpfTrab = '11144477735'")("observacao1").Value & "")
+        Dim escrito As String = Directory.GetFiles(Pasta & "xml", "S2240_*.xml").Select(Function(a) File.ReadAllText(a)).Single(Function(x) x.Contains("<cpfTrab>11144477735</cpfTrab>"))
+        Assert.DoesNotContain("<obs>", escrito)
+        Assert.Equal(1, Text.RegularExpressions.Regex.Matches(escrito, "<epcEpi").Count) ' the first agent's alone
     End Sub
 
     <Fact>

@@ -84,7 +84,7 @@ Public Class S2200Tests
     Public Sub TrabalhadorSemVinculo_GeneratesS2300ForTheInterns_AndItsSignedXml()
         CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
         Sql("INSERT INTO MATRICULA_EXTERNA (mteCodPessoa, mteCodEmpresa, mteNroFilial, mteNomeExtenso, mteNroMatrExterno, mteCandidato, mteUltSituacao) VALUES (30, '1', 1, 'Caio Reis', 503, 0, '1')")
-        Sql("INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesESResidExterior) VALUES (30, '5', 0); INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiDataNascimento, pfiSexo) VALUES (30, '39053344705', '2004-02-03', '1')")
+        Sql("INSERT INTO PESSOA_PESS (pesCodPessoa, pesTipoPessoa, pesESResidExterior, pesTelefone, pesEmail) VALUES (30, '5', 0, '(19) 99999-0000', 'caio@x.com'); INSERT INTO PESSOA_FISICA (pfiCodPessoa, pfiCPFNumeroDigito, pfiDataNascimento, pfiSexo) VALUES (30, '39053344705', '2004-02-03', '1')")
         Sql("INSERT INTO PESSOA_FIS_FUNC (pffCodPessoa, pffCodCargo, pffESMatrESocialTx, pffValorSalario, pffCodHorario, pffESESNatEstagio, pffESESNivEstagio) VALUES (30, '10', 'ES-503', 900, 'H1', 1, '1')")
         Sql("INSERT INTO PESSOA_FUNC (pfuCodPessoa, pfuCodLotacao, pfuDtInicioContrato, pfuTipoContrato, pfuESCodCateg, pfuCodGRPS, pfuTipoSalario) VALUES (30, '01', '" & Mes & "-07', '1', '901', 1, '5')")
         Dim f As f77ESOS2100CadInicialVinc = Gera("S-2300 - Trabalhador Sem Vínculo - Início")
@@ -94,7 +94,7 @@ Public Class S2200Tests
         f.cmdExportacao.PerformClick()
         Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
         Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value)
-        Assert.True(File.Exists(PastaXml & "S2300_" & idEvento & ".xml"))
+        Assert.Contains("<emailPrinc>caio@x.com</emailPrinc>", File.ReadAllText(PastaXml & "S2300_" & idEvento & ".xml")) ' the contact, without the alternative ones
 
         Sql("DELETE FROM ESO_PARAMETRO_EMPRESA WHERE EmpNroSequencial = 4; UPDATE ESO_CAD_TRABALHADOR SET Exportado = NULL")
         f.cmdExportacao.PerformClick()
@@ -194,17 +194,21 @@ Public Class S2200Tests
 
     <Fact>
     Public Sub F4WritesTheGrid_ACallerOpensItsEvent_AndADoubleClickOpensThePanel()
-        Gera("S-2200 - Admissões").Close()
-        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value)
-        Dim f As f77ESOS2100CadInicialVinc = CType(PrivSoc30.AbreTela("S-2200 - Admissões", idEvento), f77ESOS2100CadInicialVinc) ' as the start with its two arguments
+        Dim carga As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
+        carga.SSTab1.Tab = 1
+        carga.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
+        carga.cmdAtualizacao.PerformClick()
+        carga.Close()
+        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE cpfTrab = '11144477735'")("idEvento").Value)
+        Dim f As f77ESOS2100CadInicialVinc = CType(PrivSoc30.AbreTela("S-2200 - Carga Inicial", idEvento), f77ESOS2100CadInicialVinc) ' as the start with its two arguments
         CType(f, Form).Activate()
         Application.DoEvents()
-        Assert.Equal("52998224725", f.GridHeader.TextMatrix(1, 6))
+        Assert.Equal({"11144477735", ""}, {f.GridHeader.TextMatrix(1, 6), f.GridHeader.TextMatrix(2, 6)}) ' that event alone of its batch of two
 
         f.GridHeader.Row = 1
         f.GridHeader.Col = 2
         Tecla(f, Keys.F4)
-        Assert.Contains("52998224725", File.ReadAllText(CR77LibLogin.HSIS.DiretorioTemp & "S2200.csv"))
+        Assert.Contains("11144477735", File.ReadAllText(CR77LibLogin.HSIS.DiretorioTemp & "S2200.csv"))
 
         Clica(f.GridHeader, 1, True)
         Application.DoEvents()

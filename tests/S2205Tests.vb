@@ -62,6 +62,7 @@ Public Class S2205Tests
         Dim ns As New XmlNamespaceManager(xml.NameTable)
         ns.AddNamespace("e", xml.DocumentElement.NamespaceURI)
         Assert.Equal("Ana Souza Lima", xml.SelectSingleNode("//e:dadosTrabalhador/e:nmTrab", ns).InnerText)
+        Assert.Equal("ana@x.com", xml.SelectSingleNode("//e:dadosTrabalhador/e:contato/e:emailPrinc", ns).InnerText)
         Dim assinatura As New SignedXml(xml)
         assinatura.LoadXml(CType(xml.GetElementsByTagName("Signature", SignedXml.XmlDsigNamespaceUrl)(0), XmlElement))
         Assert.True(assinatura.CheckSignature())
@@ -170,11 +171,26 @@ Public Class S2205Tests
         Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2205'"))
         f.Close()
 
+        Sql("INSERT INTO DEPENDENTE (CodPessoa, NroDepend, ESTpDepESocial, NomeDepend, DataNascDep, CPFNumeroDigito, SexoDepend, ValidoIRRF, IdadeLimiteIRRF, ValidoSalFam, IdadeLimiteSF, ESIncapFisicaMental) VALUES (20, 1, '03', 'Rui Lima', '2016-04-02', '', '0', 1, 21, 1, 14, 0)")
         Gera().Close()
-        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2205'")("idEvento").Value)
+        Assert.Equal(2, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2205'")) ' Ana and Bruno in one batch
+        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2205' AND cpfTrab = '52998224725'")("idEvento").Value)
         Dim g As f77ESOS2205AltCadVinc = CType(PrivSoc30.AbreTela("f77ESOS2205AltCadVinc", idEvento), f77ESOS2205AltCadVinc)
         CType(g, Form).Activate()
         Application.DoEvents()
-        Assert.Equal("Ana Souza Lima", g.GridHeader.TextMatrix(1, 29))
+        Assert.Equal({"Ana Souza Lima", ""}, {g.GridHeader.TextMatrix(1, 29), g.GridHeader.TextMatrix(2, 29)}) ' that event alone
+    End Sub
+
+    <Fact>
+    Public Sub ADependantAddedAlone_KeepsTheSameS2205WithItsFlagOnEveryRerun()
+        Sql("INSERT INTO DEPENDENTE (CodPessoa, NroDepend, ESTpDepESocial, NomeDepend, DataNascDep, CPFNumeroDigito, SexoDepend, ValidoIRRF, IdadeLimiteIRRF, ValidoSalFam, IdadeLimiteSF, ESIncapFisicaMental) VALUES (20, 1, '03', 'Rui Lima', '2016-04-02', '', '0', 1, 21, 1, 14, 0)")
+        For execucao As Integer = 1 To 3
+            Gera().Close()
+            Dim rs As ADODB.Recordset = Sql("SELECT * FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2205' AND cpfTrab = '11144477735'")
+            Assert.False(rs.EOF, "run " & execucao)
+            Assert.Equal("1", Mid(CStr(rs("ChaveAlteracao").Value), 194, 1)) ' dependants changed
+            Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR_DEP", "CodPessoa = 20 AND HoraGeracao = '" & CStr(rs("HoraGeracao").Value) & "'"))
+            Threading.Thread.Sleep(1100)
+        Next
     End Sub
 End Class

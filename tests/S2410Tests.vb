@@ -94,6 +94,26 @@ Public Class S2410Tests
         Assert.Equal("Competência inválida.", Mensagens.Last())
     End Sub
 
+    <Fact>
+    Public Sub ACallerOpensOneEventOfAnEarlierMonth_AndTheScreenShowsItAlone()
+        Dim anterior As String = Format(Today.AddMonths(-1), "yyyy-MM")
+        Sql("INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpNroBenef, cbpTipoBenef, cbpDataInicio, cbpTpPlanRP, cbpIndSitBenef, cbpTpPenMorte, cbpVlrBenef) VALUES " &
+            "(20, 1, '5555555555', '0101', '" & anterior & "-03', 0, 1, 0, 2000), (10, 2, '6666666666', '0101', '" & anterior & "-04', 0, 1, 0, 1000)")
+        Dim f As f77EsoS2410BeneficiosPrevid = CType(Abre(Titulo), f77EsoS2410BeneficiosPrevid)
+        f.SSTab1.Tab = 1
+        f.txeCompetFiltro.Text = Replace(anterior, "-", "")
+        f.cmdAtualizacao.PerformClick()
+        f.Close()
+        Assert.Equal(2, Conta("ESO_S2410_BENEF_PREVID"))
+
+        Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_S2410_BENEF_PREVID WHERE nrBenef = '6666666666'")("idEvento").Value)
+        Dim g As f77EsoS2410BeneficiosPrevid = CType(PrivSoc30.AbreTela("f77EsoS2410BeneficiosPrevid", idEvento), f77EsoS2410BeneficiosPrevid)
+        CType(g, Form).Activate()
+        Application.DoEvents()
+        Assert.Equal({"6666666666", ""}, {g.GridHeader.TextMatrix(1, 30), g.GridHeader.TextMatrix(2, 30)})
+        Assert.True(g.cmdExportacao.Enabled)
+    End Sub
+
     Private Function Coluna(ByVal tabela As String, ByVal campo As String) As List(Of String)
         Dim r As New List(Of String)
         Dim rs As ADODB.Recordset = Sql("SELECT " & campo & " FROM " & tabela & " ORDER BY " & campo)
