@@ -156,8 +156,11 @@ Public Module CR77LibWS_eSocial
                         a.epcEpi.epiCompl = New ns_evtExpRisco.TEpiCompl With {.medProtecao = V(q, "medProtecao"), .condFuncto = V(q, "condFuncionamento"), .usoInint = V(q, "usoIninterrupto"),
                             .przValid = V(q, "prazoValidade"), .periodicTroca = V(q, "periodicTroca"), .higienizacao = V(q, "higienizacao")}
                     Next
-                    If epis.Count > 0 Then a.epcEpi.epi = epis.ToArray()
-                    If epis.Count = 0 AndAlso V(d, "utilizacaoEPC", "eficaciaEpc", "utilizacaoEPI") Is Nothing Then a.epcEpi = Nothing
+                    If epis.Count > 0 Then
+                        a.epcEpi.epi = epis.ToArray()
+                    ElseIf V(d, "utilizacaoEPC", "eficaciaEpc", "utilizacaoEPI") Is Nothing Then
+                        a.epcEpi = Nothing
+                    End If
                     agentes.Add(a)
                 Next
                 .agNoc = agentes.ToArray()
