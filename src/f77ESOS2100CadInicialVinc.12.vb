@@ -174,6 +174,7 @@ TrataErro:
         Dim sSql As String
         Dim ssEvento As ADODB.Recordset
         Dim ssTrab As ADODB.Recordset
+        Dim liLinha As Integer
 
         'carrega com dados do evento
         sSql = ""
@@ -196,10 +197,11 @@ TrataErro:
                     Do While Not ssTrab.EOF
                         ' The branch is padded to four digits, so 7 shows as "0007".
                         lstLista.AddItem(ssTrab.Fields("DataGeracao").Value & " - " & ssTrab.Fields("HoraGeracao").Value & " - " & VB6.Format6(ssTrab.Fields("NroFilial").Value, "000#", 0, 0), -1)
+                        If ssTrab.Fields("NroFilial").Value = ssEvento.Fields("NroFilial").Value Then liLinha = lstLista.ListCount - 1
                         ssTrab.MoveNext()
                     Loop
-                    ' The first batch is always preselected.
-                    lstLista.Selected(0) = True
+                    ' The event's own branch is preselected.
+                    lstLista.Selected(liLinha) = True
                 End With
             End If
         End If

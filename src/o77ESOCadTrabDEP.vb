@@ -29,16 +29,16 @@ Friend Class o77ESOCadTrabDEP
 
     '------------------------------------------------------------------------------------
     'MontaSetAnt: lê a versão anterior do dependente (mesma empresa, pessoa e número), do último
-    'evento enviado ou do S-2200/S-2300 (não do S-2205 pendente que a geração substitui)
+    'S-2205 enviado ou do S-2200/S-2300 (nunca de um evento pendente)
     '------------------------------------------------------------------------------------
     Public Sub MontaSetAnt()
 
         On Error GoTo Erro_MontaSetAnt
 
         Dim Rst As ADODB.Recordset = fComando("SELECT d.* FROM ESO_CAD_TRABALHADOR_DEP d JOIN ESO_CAD_TRABALHADOR t USING (DataGeracao, HoraGeracao, CodEmpresa, NroFilial, chvIdentificacao)" & _
-            " WHERE d.CodEmpresa = ? AND d.CodPessoa = ? AND NroDependente = ? AND (t.Evento <> ? OR t.Exportado IN ('S', 'E'))" & _
+            " WHERE d.CodEmpresa = ? AND d.CodPessoa = ? AND NroDependente = ? AND t.Evento IN (?, 'S-2200', 'S-2300') AND (t.Evento <> ? OR t.Exportado IN ('S', 'E'))" & _
             " AND (DataGeracao < ? OR (DataGeracao = ? AND HoraGeracao < ?)) ORDER BY DataGeracao DESC, HoraGeracao DESC", _
-            CodEmpresa, CodPessoa, NroDependente, "S-2205", CDate(DataGeracao), CDate(DataGeracao), HoraGeracao).Execute()
+            CodEmpresa, CodPessoa, NroDependente, "S-2205", "S-2205", CDate(DataGeracao), CDate(DataGeracao), HoraGeracao).Execute()
         If Rst.EOF Then
             mRetorno = 1
             Exit Sub

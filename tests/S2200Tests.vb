@@ -219,6 +219,21 @@ Public Class S2200Tests
     End Sub
 
     <Fact>
+    Public Sub ACallerOpensAnEventOfTheSecondBranch_AndTheScreenSelectsThatBranchsLine()
+        Sql("INSERT INTO FILIAL VALUES ('1', 2, 'Filial', 0, '12345678000276', '', ''); UPDATE MATRICULA_EXTERNA SET mteNroFilial = 2 WHERE mteCodPessoa = 10")
+        Dim carga As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
+        carga.SSTab1.Tab = 1
+        carga.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
+        carga.cmdAtualizacao.PerformClick()
+        carga.Close()
+        Dim f As f77ESOS2100CadInicialVinc = CType(PrivSoc30.AbreTela("S-2200 - Carga Inicial", CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE NroFilial = 2")("idEvento").Value)), f77ESOS2100CadInicialVinc)
+        CType(f, Form).Activate()
+        Application.DoEvents()
+        Assert.Equal({"2", "1"}, {CStr(f.lstLista.ListCount), CStr(f.lstLista.SelectedIndex)}) ' both branches listed, the event's own selected
+        Assert.Equal({"52998224725", ""}, {f.GridHeader.TextMatrix(1, 6), f.GridHeader.TextMatrix(2, 6)})
+    End Sub
+
+    <Fact>
     Public Sub CargaInicialTSV_AndThePersonSelector_LimitWhoIsGenerated()
         Dim f As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
         f.cmdTodDes(2).PerformClick()

@@ -182,10 +182,12 @@ Public Class S2205Tests
     End Sub
 
     <Fact>
-    Public Sub ADependantAddedAlone_KeepsTheSameS2205WithItsFlagOnEveryRerun()
+    Public Sub ADependantAddedBesideAnS2206_KeepsTheSameS2205WithItsFlagOnEveryRerun()
         Sql("INSERT INTO DEPENDENTE (CodPessoa, NroDepend, ESTpDepESocial, NomeDepend, DataNascDep, CPFNumeroDigito, SexoDepend, ValidoIRRF, IdadeLimiteIRRF, ValidoSalFam, IdadeLimiteSF, ESIncapFisicaMental) VALUES (20, 1, '03', 'Rui Lima', '2016-04-02', '', '0', 1, 21, 1, 14, 0)")
+        Sql("UPDATE PESSOA_FIS_FUNC SET pffValorSalario = 1900 WHERE pffCodPessoa = 20")
         For execucao As Integer = 1 To 3
             Gera().Close()
+            Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2206' AND cpfTrab = '11144477735'"))
             Dim rs As ADODB.Recordset = Sql("SELECT * FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2205' AND cpfTrab = '11144477735'")
             Assert.False(rs.EOF, "run " & execucao)
             Assert.Equal("1", Mid(CStr(rs("ChaveAlteracao").Value), 194, 1)) ' dependants changed
