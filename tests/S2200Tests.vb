@@ -17,6 +17,15 @@ Public Class S2200Tests
         Return CType(Abre(titulo), f77ESOS2100CadInicialVinc)
     End Function
 
+    ''' <summary>The initial load generated up to today from its screen, which is closed again.</summary>
+    Private Sub GeraCargaInicial()
+        Dim carga As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
+        carga.SSTab1.Tab = 1
+        carga.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
+        carga.cmdAtualizacao.PerformClick()
+        carga.Close()
+    End Sub
+
     <Fact>
     Public Sub Admissoes_GeneratesOneRowPerWorkerAdmittedInThePeriod()
         Dim f As f77ESOS2100CadInicialVinc = Tela("S-2200 - Admissões")
@@ -194,11 +203,7 @@ Public Class S2200Tests
 
     <Fact>
     Public Sub F4WritesTheGrid_ACallerOpensItsEvent_AndADoubleClickOpensThePanel()
-        Dim carga As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
-        carga.SSTab1.Tab = 1
-        carga.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
-        carga.cmdAtualizacao.PerformClick()
-        carga.Close()
+        GeraCargaInicial()
         Dim idEvento As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE cpfTrab = '11144477735'")("idEvento").Value)
         Dim f As f77ESOS2100CadInicialVinc = CType(PrivSoc30.AbreTela("S-2200 - Carga Inicial", idEvento), f77ESOS2100CadInicialVinc) ' as the start with its two arguments
         CType(f, Form).Activate()
@@ -221,11 +226,7 @@ Public Class S2200Tests
     <Fact>
     Public Sub ACallerOpensAnEventOfTheSecondBranch_AndTheScreenSelectsThatBranchsLine()
         Sql("INSERT INTO FILIAL VALUES ('1', 2, 'Filial', 0, '12345678000276', '', ''); UPDATE MATRICULA_EXTERNA SET mteNroFilial = 2 WHERE mteCodPessoa = 10")
-        Dim carga As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
-        carga.SSTab1.Tab = 1
-        carga.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
-        carga.cmdAtualizacao.PerformClick()
-        carga.Close()
+        GeraCargaInicial()
         Dim f As f77ESOS2100CadInicialVinc = CType(PrivSoc30.AbreTela("S-2200 - Carga Inicial", CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE NroFilial = 2")("idEvento").Value)), f77ESOS2100CadInicialVinc)
         CType(f, Form).Activate()
         Application.DoEvents()
