@@ -117,7 +117,7 @@ Partial Module PrivSoc30
             End If
             ' Only this emission type passes a pension value to the formula. All other types pass
             ' Nothing.
-            xout_PensaoEnv = "?"
+            xout_PensaoEnv = out_PensaoEnv
         End If
 
 
@@ -223,7 +223,7 @@ Partial Module PrivSoc30
         If sDt_Limite = "" Then sDt_Limite = Nothing
 
         ' Any other value keeps the previous stFormFile.
-        Select Case frmEmite_Certificado_SS.option_ordenacao
+        Select Case IIf(frmEmite_Certificado_SS.option_ordenacao.Item(0).Checked = True, 1, IIf(frmEmite_Certificado_SS.option_ordenacao.Item(1).Checked = True, 2, 0))
             Case 1
                 stFormFile = "2{GR_CodigoGR.GR_Nome}={?Pm-Sel.GR_CodigoGR}"
             Case 2

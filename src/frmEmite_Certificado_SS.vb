@@ -10,7 +10,7 @@ Friend Class frmEmite_Certificado_SS
 
     Private Const Titulo As String = "Certificado da Seguridade Social"
     Friend chk_modelo_novo As New VBLibrary.VB6CheckBox With {.Text = "Modelo novo", .Location = New Point(12, 12), .AutoSize = True}
-    Friend option_ordenacao As Ordenacao
+    Friend option_ordenacao As VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)
     Friend WithEvents cmdEmite As New VBLibrary.VB6CommandButton With {.Text = "Emitir", .Location = New Point(12, 100)}
 
     Public Sub New()
@@ -19,7 +19,7 @@ Friend Class frmEmite_Certificado_SS
         Dim opcoes As VBLibrary.VB6OptionButton() = {
             New VBLibrary.VB6OptionButton With {.Name = "option_ordenacao_000", .Text = "Por grupo", .Location = New Point(12, 40), .AutoSize = True, .Checked = True},
             New VBLibrary.VB6OptionButton With {.Name = "option_ordenacao_001", .Text = "Por estabelecimento e nome", .Location = New Point(12, 66), .AutoSize = True}}
-        option_ordenacao = New Ordenacao(opcoes)
+        option_ordenacao = New VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)(opcoes)
         Controls.AddRange(opcoes)
         Controls.Add(chk_modelo_novo)
         Controls.Add(cmdEmite)
@@ -43,23 +43,6 @@ Friend Class frmEmite_Certificado_SS
         Integer.TryParse(pTexto, n)
         Return n
     End Function
-
-    ''' <summary>The sort options as a control array; as a number, the chosen one: 1 the first, 2 the second.</summary>
-    Friend Class Ordenacao
-        Inherits VBLibrary.VB6ControlArray(Of VBLibrary.VB6OptionButton)
-
-        Public Sub New(ByVal Controles As VBLibrary.VB6OptionButton())
-            MyBase.New(Controles)
-        End Sub
-
-        Public Shared Operator =(ByVal o As Ordenacao, ByVal n As Integer) As Boolean
-            Return If(o(0).Checked, 1, 2) = n
-        End Operator
-
-        Public Shared Operator <>(ByVal o As Ordenacao, ByVal n As Integer) As Boolean
-            Return Not o = n
-        End Operator
-    End Class
 
     Friend Class Ponteiro
         Public Tela As Form

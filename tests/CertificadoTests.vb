@@ -63,7 +63,7 @@ Public Class CertificadoTests
         Sql("INSERT INTO DOC_RESCISORIO VALUES (5, 10, 'S', '2024-03-15', 'Sem justa causa')")
         Assert.Equal("Retorno: 0", Emite(True, 0, "20", "2"))
         Assert.Equal({"Relatório: W82904", "Parâmetro 1: 2", "Parâmetro 2: 2024-03-15", "Parâmetro 3: Sem justa causa",
-                      "Fórmula: 10, ordem 1, folha 5, pensão ?, data limite , programa CertSS_Cursor"}, File.ReadAllLines(Novo))
+                      "Fórmula: 10, ordem 1, folha 5, pensão S, data limite , programa CertSS_Cursor"}, File.ReadAllLines(Novo))
     End Sub
 
     <Fact>
