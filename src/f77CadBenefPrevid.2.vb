@@ -572,11 +572,12 @@ TrataErro:
 
                 If Not CR_f76ChecaUsrPriv(L_LIB.P_Priv.PagDiver, CRSegMgr80.crEnumPrivilegios.PRIV_REMOVE, 0) Then Exit Sub
 
-                ' The delete button is disabled before confirmation and stays disabled if the user
+                ' The delete button is disabled before confirmation and enabled again if the user
                 ' declines.
                 Call CRTBAR1.CR_SetBotao(CRToolBar80.crEnumTBBotoes.tbbDELETE, CRToolBar80.crEnumTBBotaoStatus.tbbNotAvailable)
 
                 If oErr.CR_Msg(12, 292, "Confirmação") <> vbYes Then
+                    Call CRTBAR1.CR_SetBotao(CRToolBar80.crEnumTBBotoes.tbbDELETE, CRToolBar80.crEnumTBBotaoStatus.tbbEnabled)
                     Exit Sub
                 End If
 
@@ -596,11 +597,10 @@ TrataErro:
                         Call oAudit.CR_Registra("Cad.Benefícios Previdenciários/Individual/Exclui/Matr:" & lCodPessoaVal & " Nro.Seql.Benef./TipoBenef.: " & txNroSeq.Text & "/" & txTipoBenef.Text)
                         Call o_CarregaMatriculas()
                         Call sLimpaTela()
+                        ' Runs only when Exclui succeeded.
+                        oModObj.CR_f77CtrGerEventoAlt("S-2400")
                     End If
                 End With
-
-                ' Runs whether or not Exclui succeeded.
-                oModObj.CR_f77CtrGerEventoAlt("S-2400")
 
                 Me.MousePointer = VBRUN.MousePointerConstants.vbDefault
 

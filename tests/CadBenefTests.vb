@@ -137,8 +137,6 @@ Public Class CadBenefTests
         f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbDELETE)
         Assert.Equal(1, Conta("CAD_BENEF_PREVIDENCIA", "cbpCodPessoa = 20"))
 
-        f.LWMatr.SelectedNode = No(f, "P10@1")
-        f.LWMatr.SelectedNode = No(f, "P20@1")
         Resposta = MsgBoxResult.Yes
         f.CRTBAR1.CR_ClicaBotao(CRToolBar80.crEnumTBBotoes.tbbDELETE)
         Assert.Equal("Confirma a exclusão?", Mensagens.Last())
