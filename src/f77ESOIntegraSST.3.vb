@@ -126,8 +126,8 @@ Partial Friend Class f77ESOIntegraSST
 
                   If vImporta_S2220 = True Then
                      If optAuto.Value = True Then
-                        ListLog("O Arquivo XML do evento S-2220 foi gerado automaticamente em " & CR77LibWS_eSocial.gCaminhoGeraXMLeSocial)
                         CR77LibWS_eSocial.pGeraXML2220S10(DataChave, HoraChave, False)
+                        ListLog("O Arquivo XML do evento S-2220 foi gerado automaticamente em " & CR77LibWS_eSocial.gCaminhoGeraXMLeSocial)
                      End If
                   Else
                      GoTo proximo
@@ -304,7 +304,8 @@ proximo:
             .CR_Formato = CRResMgr80.crEnumRESNomeArquivo.crNomeAuto
             ' The name is built as year_month_day_time. Month 3 becomes "03" via Right("0" & "3",
             ' 2), and time 14:30:12 becomes "143012".
-            .CR_NomeArquivo = "IntegraSST_" & Year(Now) & "_" & VB.Right("0" & CStr(Month(Now)), 2) & "_" & VB.Right("0" & CStr(VB.Day(Now)), 2) & "_" & Replace(CStr(TimeOfDay), ":", "")
+            Dim vNomeResumo As String = "IntegraSST_" & Year(Now) & "_" & VB.Right("0" & CStr(Month(Now)), 2) & "_" & VB.Right("0" & CStr(VB.Day(Now)), 2) & "_" & Replace(CStr(TimeOfDay), ":", "")
+            .CR_NomeArquivo = vNomeResumo
             .CR_NroEstacao = CR77LibLogin.HSIS.NroEstacao
             .CR_Titulo = "Log de importação dos eventos de SST"
 
@@ -312,9 +313,8 @@ proximo:
                .CR_GravaTexto(lstProcessamento.List(j))
             Next j
             .CR_GravaTexto("------------------------------------------------------------------------------------------------------------------------------" & "Fim")
-            ' The file name is rebuilt from Now and TimeOfDay here rather than reused from
-            ' CR_NomeArquivo.
-            .CR_GravaTexto("Arquivo: " & CR77LibLogin.HSIS.DiretorioTemp & "IntegraSST_" & Year(Now) & "_" & VB.Right("0" & CStr(Month(Now)), 2) & "_" & VB.Right("0" & CStr(VB.Day(Now)), 2) & "_" & Replace(CStr(TimeOfDay), ":", "") & ".txt")
+            ' The file name is reused from the value given to CR_NomeArquivo.
+            .CR_GravaTexto("Arquivo: " & CR77LibLogin.HSIS.DiretorioTemp & vNomeResumo & ".txt")
 
             .CR_ExibeResumo(True)
          End With
