@@ -142,6 +142,7 @@ TrataErro:
         ' Prefixing "0" keeps Val at 0 when the count is null and leaves real counts unchanged, so
         ' "12" becomes "012", which is 12.
         vTotReg = Val(0 & R_Pessoa.Fields("TotReg").Value)
+        R_Pessoa.Close()
 
         If vTotReg = 0 Then
             'Não existe o CPF no Sistema de RH, retorna 0
