@@ -16,6 +16,7 @@ Partial Friend Class f77ESOS1070TabProcessos
 
 		' Every history field is cleared before the query, so each early exit (no row, an E or A
 		' operation, an error) leaves blanks and zeros rather than values from an earlier process.
+		bHistAnterior = False
 		HdtIniValidade = ""
 		HdtFimValidade = ""
 		HtpProcesso = ""
