@@ -138,6 +138,9 @@ Partial Class f77ESOS1070TabProcessos
 
 ' Both the normal and the error path end here, so the mouse pointer is always reset.
 Saida:
+        If Not rRecordset Is Nothing Then
+            If rRecordset.State = ADODB.ObjectStateEnum.adStateOpen Then rRecordset.Close()
+        End If
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 

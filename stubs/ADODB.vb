@@ -32,6 +32,11 @@ Namespace ADODB
         adLockReadOnly = 1
     End Enum
 
+    Public Enum ObjectStateEnum
+        adStateClosed = 0
+        adStateOpen = 1
+    End Enum
+
     Public Class Connection
         Private mCon As SqliteConnection
 
@@ -96,6 +101,9 @@ Namespace ADODB
         Private mPos As Integer
         Private mFields As New Fields
 
+        ''' <summary>Open once a query has filled it, closed when new or after Close.</summary>
+        Public State As ObjectStateEnum
+
         Friend Shared Function Carrega(ByVal cmd As SqliteCommand, ByRef RecordsAffected As Object) As Recordset
             Dim rs As New Recordset
             Using dr As SqliteDataReader = cmd.ExecuteReader()
@@ -110,6 +118,7 @@ Namespace ADODB
                 RecordsAffected = dr.RecordsAffected
             End Using
             rs.Posiciona(0)
+            rs.State = ObjectStateEnum.adStateOpen
             Return rs
         End Function
 
@@ -143,6 +152,7 @@ Namespace ADODB
         Public Sub Close()
             mLinhas.Clear()
             Posiciona(0)
+            State = ObjectStateEnum.adStateClosed
         End Sub
     End Class
 
