@@ -49,9 +49,9 @@ Partial Friend Class f77ESOS1070TabProcessos
 
             Call .MontaSet()
 
-            ' When no record is found, this skips the S-1000 check and leaves cmdExportacao as it
-            ' was.
+            ' When no record is found, this skips the S-1000 check and disables cmdExportacao.
             If .Retorno Then
+                Me.cmdExportacao.Enabled = False
                 GoTo L0
             End If
 
