@@ -198,6 +198,7 @@ Partial Friend Class f77ESOS1070TabProcessos
             Call sCarregaLista()
             Call sLimpaCampos()
         End If
+        RESSQL.Close()
     End Function
 
     Private Sub Me_Shown(sender As Object, e As EventArgs) Handles Me.Shown
