@@ -147,6 +147,7 @@ Partial Friend Class f77ESOS1070TabProcessos
                 lstLista.Selected(0) = True
             End With
         End If
+        rs.Close()
 
 
     End Sub
