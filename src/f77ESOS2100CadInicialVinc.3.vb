@@ -112,9 +112,17 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
             Loop
 
+            Rc.Close()
+            Rc = Nothing
+
         Next i
 
 ExitSub:
+
+        If Not Rc Is Nothing Then
+            Rc.Close()
+        End If
+        Rc = Nothing
 
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
@@ -217,6 +225,11 @@ TrataErro:
         End If
 
 ExitSub:
+
+        If Not Rc Is Nothing Then
+            Rc.Close()
+        End If
+        Rc = Nothing
 
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
@@ -414,6 +427,11 @@ TrataErro:
 
 ExitSub:
 
+        If Not Rc Is Nothing Then
+            Rc.Close()
+        End If
+        Rc = Nothing
+
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
@@ -466,6 +484,11 @@ TrataErro:
         End If
 
 ExitSub:
+
+        If Not Rc Is Nothing Then
+            Rc.Close()
+        End If
+        Rc = Nothing
 
         MousePointer = VBRUN.MousePointerConstants.vbDefault
         Exit Sub
