@@ -259,8 +259,9 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         End If
 
         If Trim(BuscaReciboInfPrelim) <> "" Then
-            Exit Function
+            GoTo LerChave1
         End If
+        RSt.Close()
         ' Verifica se já existe para este CPF
         SQL = "SELECT * FROM ESO_CAD_TRABALHADOR"
         SQL = SQL & " WHERE "
@@ -302,6 +303,9 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 
 
 LerChave1:
+        If Not RSt Is Nothing Then
+            If RSt.State = ADODB.ObjectStateEnum.adStateOpen Then RSt.Close()
+        End If
         RSt = Nothing
         Exit Function
 
