@@ -23,7 +23,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
         Dim lsHora As String
         lsHora = ""
         Do
-        Loop While VB6.Timer6() <= timer1 + 1
+        Loop While VB6.Timer6() >= timer1 AndAlso VB6.Timer6() <= timer1 + 1
         Dim mContador As Short
         Dim lGerou As Boolean = False
         ' Every exclusion written by one press shares this date and time, which makes them a
