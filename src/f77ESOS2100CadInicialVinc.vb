@@ -130,6 +130,10 @@ Partial Friend Class f77ESOS2100CadInicialVinc
 			End If
 		End If
 LR_Fim: 
+		If Not rs Is Nothing Then
+			If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+			rs = Nothing
+		End If
 		MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 		Exit Sub 
 L1: 
