@@ -42,15 +42,17 @@ Partial Friend Class f77ESOS2205AltCadVinc
     sSQL = sSQL & " AND mteCodPessoa = codPessoa"
     sSQL = sSQL & " AND codMotivo = cadCodDetAssunto"
 
-    ' Only type 0 is matched on the current salary value from oCadPes; every other type is joined
-    ' to the bonus value table and limited to changes up to the search period.
+    ' Only type 0 is matched on the current salary value from oCadPes; every other type is limited
+    ' to changes up to the search period, and type 1 is also joined to the bonus value table.
     If pTipoHist = 0 Then
       sSQL = sSQL & " AND ValorSalario = " & oLib.CR_DesformatVlr(CStr(oCadPes.CR_PFFValorSalario))
     Else
-      sSQL = sSQL & " AND CodEmpresaGratificacao = gvlCodEmpresa"
-      sSQL = sSQL & " AND CodTabela = gvlCodTabela"
-      sSQL = sSQL & " AND DataVigencia = gvlDataVigencia"
-      sSQL = sSQL & " AND CodGratificacao = gvlCodGratificacao"
+      If pTipoHist = 1 Then
+        sSQL = sSQL & " AND CodEmpresaGratificacao = gvlCodEmpresa"
+        sSQL = sSQL & " AND CodTabela = gvlCodTabela"
+        sSQL = sSQL & " AND DataVigencia = gvlDataVigencia"
+        sSQL = sSQL & " AND CodGratificacao = gvlCodGratificacao"
+      End If
       sSQL = sSQL & " AND mteCodPessoa = codPessoa"
       sSQL = sSQL & " AND DataAlteracao <= " & oLib.CR_FormatData(CStr(pPeriodoBusca), HSIS.BDClasse)
     End If
@@ -180,9 +182,13 @@ ErrorHandler:
           rs.MoveNext()
         Loop
       End If
+      rs.Close()
     Next
 
 ExitHandler:
+    If Not rs Is Nothing Then
+      If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+    End If
     MousePointer = VBRUN.MousePointerConstants.vbDefault
 
     Exit Sub
