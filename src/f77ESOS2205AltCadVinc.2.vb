@@ -98,6 +98,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
         Loop
 ' Every exit, normal or after an error, restores the default pointer here.
 TrataFim:
+        If Not rs Is Nothing Then rs.Close()
 
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
@@ -186,6 +187,7 @@ TrataErro:
 
         Loop
 TrataFim:
+        If Not rs Is Nothing Then rs.Close()
 
         MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 
