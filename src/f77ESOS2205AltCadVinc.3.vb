@@ -233,7 +233,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 		
 		If iFilialResp = 0 Then
 			MsgBox6("Defina a filial matriz/empregador em Parâmetros de Empresa eSocial (parâmetro nro. 1)!", MsgBoxStyle.Critical + MsgBoxStyle.OKOnly, "Crítica")
-			Exit Sub
+			GoTo Sai_Sub
 		End If
 		
 		' The button is disabled to block a second click during the run; Sai_Sub re-enables it.
@@ -330,8 +330,9 @@ Partial Friend Class f77ESOS2205AltCadVinc
 			' This waits until more than one second has passed. The time key taken below then
 			' differs from the previous pass, so the three event types never share a
 			' DataChave/HoraChave pair.
-			dTimer = Timer6()
-			Do Until Timer6() > (dTimer + 1)
+			dTimer = DateTime.Now.ToOADate()
+			Do Until DateTime.Now.ToOADate() > (dTimer + 1 / 86400)
+				System.Threading.Thread.Sleep(50)
 			Loop
 			DataChave = Format6(Today, "dd/mm/yyyy", 0, 0)
 			HoraChave = Format6(TimeOfDay, "hh:mm:ss", 0, 0)
@@ -1953,6 +1954,7 @@ Proximo_Funcionario:
 				End While
 				
 Proxima_Filial: 
+				Rst_Func.Close()
 				iContProcess = iContProcess + 1
 				oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oFilial.NroFilial
 				If mTipoAlteracao = 1 Then
@@ -2034,14 +2036,16 @@ Sai_Sub:
 	'
 Trata_Erro: 
 	
-	' The message names the pass held in mTipoAlteracao. An error before the first pass reports
-	' whatever value is left there, and a value outside 1 to 3 shows no message.
+	' The message names the pass held in mTipoAlteracao. An error before the first pass is shown
+	' under the list type chosen on the screen, or under a general title when none is (0).
 	If mTipoAlteracao = 1 Then
     Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Alteração de Dados Cadastrais do Trabalhador (S-2205)...", 0)
     ElseIf mTipoAlteracao = 2 Then
         Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Alteração de Contrato de Trabalho (S-2206)...", 0)
     ElseIf mTipoAlteracao = 3 Then
         Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Trabalhador Sem Vínculo - Alteração Contratual (S-2306)...", 0)
+    Else
+        Call CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "Alterações Cadastrais/Contratuais", 0)
     End If
 
     ' On error, control continues with the cleanup at Sai_Sub instead of returning to the failing
