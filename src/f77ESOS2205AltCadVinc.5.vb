@@ -277,6 +277,8 @@ Inherits VBLibrary.VB6Form
 		GridHeader.Redraw = True
 		GoTo FIM
 TrataErro: 
+		GridHeader.Redraw = True
+		oProgresso.CR_Termina()
 		X = oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "CmdBusca_Click", 0)
 		Resume FIM
 		Resume
