@@ -113,7 +113,7 @@ Partial Class f77ESOS2205AltCadVinc
                                                 CRErro80.crErrAviso, _
                                                 "Método: " & "MontaSet", _
                                                 crOpUsuario)
-55000:              Exit Sub
+55000:              GoTo Fim
 56000:          End If
 
 59000:          Dim oEvtTSVAltContr As New HGeraXML_S.ns_evtTSVAltContr.eSocial
@@ -222,7 +222,7 @@ Partial Class f77ESOS2205AltCadVinc
                     'infoTSVAlteracao / infoComplementares / infoEstagiario
                     If Not IsDBNull(r.Fields("codCateg").Value) AndAlso r.Fields("codCateg").Value = "901" Then
 112000:                 .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.natEstagio = If(IsDBNull(r.Fields("natEstagioTSVES").Value), "", r.Fields("natEstagioTSVES").Value)
-113000:                 .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.nivEstagio = Val(r.Fields("nivEstagioTSVES").Value)
+113000:                 .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.nivEstagio = If(IsDBNull(r.Fields("nivEstagioTSVES").Value), 0, Val(r.Fields("nivEstagioTSVES").Value))
 114000:                 .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.areaAtuacao = If(IsDBNull(r.Fields("areaAtuacaoTSVES").Value), VB6VariantMethods.Empty6, If(r.Fields("areaAtuacaoTSVES").Value = "", VB6VariantMethods.Empty6, r.Fields("areaAtuacaoTSVES").Value))
 115000:                 .evtTSVAltContr.infoTSVAlteracao.infoComplementares.infoEstagiario.nrApol = If(IsDBNull(r.Fields("nrApoliceTSVES").Value), VB6VariantMethods.Empty6, If(r.Fields("nrApoliceTSVES").Value = "", VB6VariantMethods.Empty6, r.Fields("nrApoliceTSVES").Value))
                         ' A null date stays Empty6; any other value goes through ESO_Valida_Data.
@@ -281,7 +281,7 @@ Partial Class f77ESOS2205AltCadVinc
                 'ASSINA E GERA O XML
 171000:         If gCaminhoGeraXMLeSocial = "" Then
 172000:             VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", vbInformation, Nothing)
-173000:             Exit Sub
+173000:             GoTo Fim
                 End If
                 '
                 'Se diretório não existir, cria
@@ -354,9 +354,12 @@ Partial Class f77ESOS2205AltCadVinc
 208000: End If
 
 
-' Normal end and error path meet here; the earlier Exit Sub calls skip it.
+' Normal end and error path meet here; the Exit Sub calls before the recordset is opened skip it.
 Fim:
         ' Releases the recordset on both the normal and the error path.
+        If Not r Is Nothing Then
+            If r.State = ADODB.ObjectStateEnum.adStateOpen Then r.Close()
+        End If
         r = Nothing
         Exit Sub
 
@@ -365,7 +368,8 @@ Fim:
 Trata_Erro:
         ' The message includes Erl, so the numeric label shows which step failed.
         erro = oErr.CR_ExibeErros(Err.Number, Err.Description, CRErro80.crErrAviso, "Exportação XML ambiente eSocial Lin.: " & Erl, crOpUsuario)
-        ' Goes to Fim, so no summary message is shown and CR_Termina is not called on this path.
+        oProgresso.CR_Termina()
+        ' Goes to Fim, so no summary message is shown on this path.
         Resume Fim
 
     End Sub
