@@ -4,9 +4,9 @@ Partial Friend Class f77ESOS2205AltCadVinc
     ''' <summary>
     ''' Exports every S-2206 row of the batch picked in lstLista. Characters 1–10 of the list
     ''' text are matched to DataGeracao and characters 14–21 to HoraGeracao, together with the
-    ''' logged-in company. Each row is flagged Exportado = 'S' before its XML is built. The flag
-    ''' therefore stays set when generation or signing fails for that row, or when the run stops
-    ''' at the empty-folder check. The signer is handed gCaminhoGeraXMLeSocial &amp; "S2206_"
+    ''' logged-in company. Each row is flagged Exportado = 'S' only after its XML is generated and
+    ''' signed, so the flag stays unset when generation or signing fails for that row, or when the
+    ''' run stops at the empty-folder check. The signer is handed gCaminhoGeraXMLeSocial &amp; "S2206_"
     ''' &amp; idEvento &amp; ".xml" with no separator added, so that folder setting has to end
     ''' with one. Returns silently when the user lacks the access privilege.
     ''' </summary>
@@ -116,21 +116,6 @@ Partial Friend Class f77ESOS2205AltCadVinc
 37000:          vidxRepete = 0
 
 39000:          While Not rsData.EOF
-
-41000:              sSQL = ""
-42000:              sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-43000:              sSQL = sSQL & " Exportado = $[S] "
-44000:              sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-45000:              sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-46000:              sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-47000:              sSQL = sSQL & " AND Evento = $[S-2206]"
-48000:              sSQL = sSQL & " AND idEvento = $[" & rsData.Fields("idEvento").Value & "]"
-50000:              If oSQL.CR_Traduz(sSQL, False) Then
-51000:                  CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-52000:              Else
-53000:                  iResp = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, CRErro80.crTipoMsgOp.crErro, "Método: MontaSet", 0)
-54000:                  Exit Sub
-55000:              End If
 
 58000:              eSocial = New HGeraXML_S.ns_evtAltContratual.eSocial()
 
@@ -424,6 +409,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 
 343000:             If gCaminhoGeraXMLeSocial = "" Then
 344000:                 VBLibrary.VB6Methods.MsgBox6("Informe o parâmetro de empresa nº 4", MsgBoxStyle.Information)
+                    rsData.Close()
 345000:                 Exit Sub
 346000:             Else
 347000:                 If VBLibrary.VB6Methods.Dir6(gCaminhoGeraXMLeSocial, FileAttribute.Directory) = "" Then MkDir(gCaminhoGeraXMLeSocial)
@@ -442,6 +428,22 @@ Partial Friend Class f77ESOS2205AltCadVinc
 360000:             ElseIf itoProgresso2 <> 0 Then
 361000:                 gerado = False
 362000:                 sIDEvento = sIDEvento & " " & rsData.Fields("idEvento").Value & " - HASSINA " & itoProgresso2
+                Else
+41000:                  sSQL = ""
+42000:                  sSQL = sSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+43000:                  sSQL = sSQL & " Exportado = $[S] "
+44000:                  sSQL = sSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+45000:                  sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+46000:                  sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+47000:                  sSQL = sSQL & " AND Evento = $[S-2206]"
+48000:                  sSQL = sSQL & " AND idEvento = $[" & rsData.Fields("idEvento").Value & "]"
+50000:                  If oSQL.CR_Traduz(sSQL, False) Then
+51000:                      CR77LibLogin.HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+52000:                  Else
+53000:                      iResp = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, CRErro80.crTipoMsgOp.crErro, "Método: MontaSet", 0)
+                        rsData.Close()
+54000:                      Exit Sub
+55000:                  End If
 363000:             End If
 
 365000:             rsData.MoveNext()
@@ -461,6 +463,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 379000:         VBLibrary.VB6Methods.MsgBox6("ATENÇÃO - Não houve geração de arquivos XML!" & sIDEvento, MsgBoxStyle.Exclamation)
 380000:     End If
 
+        rsData.Close()
 382000:     rsData = Nothing
 383000:
 385000:     Exit Sub
@@ -469,6 +472,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
 ' oProgresso.CR_Termina is not called and no summary message appears.
 ERRO:
         iResp = oErr.CR_ExibeErros(Err.Number, Err.Description, CRErro80.crTipoMsgOp.crErro, "Exportação XML ambiente eSocial Lin.: " & Erl(), 0)
+        If Not rsData Is Nothing AndAlso rsData.State <> ADODB.ObjectStateEnum.adStateClosed Then rsData.Close()
         Exit Sub
         Resume
 

@@ -43,7 +43,7 @@ Public Class S2205Tests
     End Sub
 
     <Fact>
-    Public Sub EachEventListsItsGenerations_AndEnvioWritesSignedS2205AndS2206Xml()
+    Public Sub EachEventListsItsGenerations_AndEnvioWritesSignedS2205AndS2206Xml_MarkingOnlySignedRows()
         CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
         Sql("UPDATE PESSOA_FIS_FUNC SET pffValorSalario = 1900 WHERE pffCodPessoa = 20")
         Dim f As f77ESOS2205AltCadVinc = Gera()
@@ -70,6 +70,12 @@ Public Class S2205Tests
         f.opAlter(1).Value = True
         Assert.Equal(1, f.lstLista.ListCount)
         f.lstLista.SelectedIndex = 0
+        Dim caminho As String = CR77LibWS_eSocial.vCaminhoCertificado
+        CR77LibWS_eSocial.vCaminhoCertificado = caminho & ".ausente"
+        f.cmdExportacao.PerformClick()
+        Assert.EndsWith("HASSINA 2", Mensagens.Last())
+        Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2206' AND IFNULL(Exportado, '') <> 'S'"))
+        CR77LibWS_eSocial.vCaminhoCertificado = caminho
         f.cmdExportacao.PerformClick()
         Dim id2206 As String = CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR WHERE Evento = 'S-2206'")("idEvento").Value)
         xml.Load(PastaXml & "S2206_" & id2206 & ".xml")
