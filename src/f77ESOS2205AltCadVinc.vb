@@ -58,12 +58,13 @@ Friend Partial Class f77ESOS2205AltCadVinc
 	End Property
 	
 	''' <summary>
-	''' Activate fires each time the form regains focus. Because midEvento is not cleared here, the
-	''' stored event is reloaded and reselected on every activation.
+	''' Activate fires each time the form regains focus. midEvento is cleared after loading, so the
+	''' stored event is loaded and selected only once.
 	''' </summary>
 	Private Sub Form_Activate() Handles Me.Activate
 		If midEvento <> "" Then
 			Call sCarregaTelaId
+			midEvento = ""
 		End If
 		
 	End Sub
@@ -187,6 +188,9 @@ Friend Partial Class f77ESOS2205AltCadVinc
 		End If
 		
 Sai_Form: 
+		If Not db Is Nothing Then
+			If db.State = ADODB.ObjectStateEnum.adStateOpen Then db.Close()
+		End If
 		MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
 Exit Sub
 		
