@@ -73,15 +73,13 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
    Private Sub cmdGeraExclEvento_Click() Handles cmdGeraExclEvento.Click
       Dim I As Short
       Dim ContEvtExclu As Short
-      Dim dInicio As Double = Timer6()
       Dim sData As Date
       Dim sHora As String = ""
       Dim bBandGravExcl As Boolean = False
 
-      ' Spin until more than one second has passed, so this run's hh:mm:ss stamp cannot equal the
-      ' stamp taken by a previous click.
-      Do
-      Loop Until Timer6() > dInicio + 1
+      ' Waits one second, so this run's hh:mm:ss stamp cannot equal the stamp taken by a previous
+      ' click.
+      System.Threading.Thread.Sleep(1000)
       ' sData is a Date, so CStr(sData) below follows the current culture's short date format, not
       ' the dd/mm/yyyy text used here.
       sData = CDate(Format6(Today, "dd/mm/yyyy"))
