@@ -206,8 +206,8 @@ Partial Friend Class f77ProcessoCadastroEdita
                 chkIndDeposito16.Value = CheckBoxConstants.vbUnchecked
                 cbFilial.Enabled = False
                 txNrProcesso.Enabled = False
-                CRTBAR1.CR_SetBotao(crEnumTBBotoes.crEnumTBBotaoSalvar, crEnumTBBotaoStatus.crTBPermitido)
-                CRTBAR1.CR_SetBotao(crEnumTBBotoes.crEnumTBBotaoExcluir, crEnumTBBotaoStatus.crTBPermitido)
+                CRTBAR1.CR_SetBotao(crEnumTBBotoes.crEnumTBBotaoSalvar, crEnumTBBotaoStatus.crTBNaoPermitido)
+                CRTBAR1.CR_SetBotao(crEnumTBBotoes.crEnumTBBotaoExcluir, crEnumTBBotaoStatus.crTBNaoPermitido)
                 ' lfLoading is reset here because this path returns before the shared reset at the
                 ' end.
                 lfModoEdicao = 0
