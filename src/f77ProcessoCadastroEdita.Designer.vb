@@ -366,7 +366,7 @@ Partial Class f77ProcessoCadastroEdita
         '
         Me.txUFVaraProcJud.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txUFVaraProcJud.Location = New System.Drawing.Point(12, 28)
-        Me.txUFVaraProcJud.MaxLength = 40
+        Me.txUFVaraProcJud.MaxLength = 2
         Me.txUFVaraProcJud.Name = "txUFVaraProcJud"
         Me.txUFVaraProcJud.Size = New System.Drawing.Size(37, 20)
         Me.txUFVaraProcJud.TabIndex = 10
@@ -389,7 +389,7 @@ Partial Class f77ProcessoCadastroEdita
         '
         Me.txIdVaraProcJud.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txIdVaraProcJud.Location = New System.Drawing.Point(200, 28)
-        Me.txIdVaraProcJud.MaxLength = 2
+        Me.txIdVaraProcJud.MaxLength = 40
         Me.txIdVaraProcJud.Name = "txIdVaraProcJud"
         Me.txIdVaraProcJud.Size = New System.Drawing.Size(97, 20)
         Me.txIdVaraProcJud.TabIndex = 12
