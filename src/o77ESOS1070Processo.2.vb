@@ -718,10 +718,14 @@ Partial Friend Class o77ESOS1070Processo
             Else
                 HmIndDeposito20 = rstChave.Fields("indDeposito20").Value
             End If
+            BuscaChaveHistorico = True
         End If
 Sair:
         ' Sair is reached after a normal load, after a translation failure and from the error
-        ' handler. The recordset reference is released on every one of these paths.
+        ' handler. The recordset is closed and its reference released on every one of these paths.
+        If Not rstChave Is Nothing Then
+            If rstChave.State = ADODB.ObjectStateEnum.adStateOpen Then rstChave.Close()
+        End If
         rstChave = Nothing
         '
         Exit Function
