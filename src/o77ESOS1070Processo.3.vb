@@ -617,6 +617,7 @@ L1:
 			' translator's error and the SQL it produced, and nothing is executed.
 			If Not .CR_Traduz(vSQL, False) Then
 				oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+				mRetorno = 2
 				Exit Sub
 			End If
 			
