@@ -411,7 +411,7 @@ Partial Friend Class o77ESOS1070Processo
         End Get
         Set(value As Object)
             mdtIniValidade = Value
-            If mdtIniValidade.Trim = "-" Then
+            If TypeOf mdtIniValidade Is String AndAlso CStr(mdtIniValidade).Trim = "-" Then
                 mdtIniValidade = ""
             End If
         End Set
@@ -1101,7 +1101,7 @@ Partial Friend Class o77ESOS1070Processo
         End Get
         Set(value As Object)
             mdtIniNovaValidadeAlt = Value
-            If mdtIniNovaValidadeAlt.Trim = "-" Then
+            If TypeOf mdtIniNovaValidadeAlt Is String AndAlso CStr(mdtIniNovaValidadeAlt).Trim = "-" Then
                 mdtIniNovaValidadeAlt = ""
             End If
         End Set
@@ -1411,6 +1411,7 @@ MontaSet_Err:
         mBuscaChave = True
 
 Fim:
+        If lRec IsNot Nothing AndAlso lRec.State <> ADODB.ObjectStateEnum.adStateClosed Then lRec.Close()
         lRec = Nothing
 
         Exit Function
