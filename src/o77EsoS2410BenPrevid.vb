@@ -605,8 +605,9 @@ Friend Class o77EsoS2410BenPrevid
          Exit Sub
       End If
 
-      ' The previous recordset is dropped before the new query, so a failed translation leaves
-      ' nothing of the earlier result to step through.
+      ' The previous recordset is closed and dropped before the new query, so a failed translation
+      ' leaves nothing of the earlier result to step through.
+      If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
       mDset = Nothing
       mDset = New ADODB.Recordset
 
@@ -800,6 +801,7 @@ GerErro:
       mBuscaChave = True
 
 sai:
+      If Not pSet Is Nothing AndAlso pSet.State = ADODB.ObjectStateEnum.adStateOpen Then pSet.Close()
       pSet = Nothing
 
       Exit Function
@@ -1105,6 +1107,7 @@ MontaSQL:
             mCnx.Execute(.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
          Else
             oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: Salva", 0)
+            mRetorno = 2
             Exit Sub
          End If
       End With
@@ -1603,7 +1606,8 @@ GerErro:
             mCnx.Execute(.CR_SQLGerado, , 0)
          Else
             oErr.CR_ExibeErros(1019, .CR_MsgErro & vbNewLine & .CR_SQLGerado, 16, "Método: ExcluiVinc", 0)
-            GoTo Sai
+            mRetorno = 2
+            Exit Sub
          End If
       End With
 
@@ -1647,12 +1651,14 @@ GerErro:
 
    End Sub
    ''' <summary>
-   ''' Drops the references only. The connection belongs to the caller and stays open.
+   ''' Closes the open recordset and drops the references. The connection belongs to the caller and
+   ''' stays open.
    ''' </summary>
    Private Sub Class_Terminate_VB6()
 
       On Error Resume Next
 
+      If Not mDset Is Nothing AndAlso mDset.State = ADODB.ObjectStateEnum.adStateOpen Then mDset.Close()
       mDset = Nothing
       mCnx = Nothing
    End Sub
