@@ -124,7 +124,7 @@ Partial Class f77ESORegPrelimS2190
 
         Do
 
-            If Timer6() > ProgrInicio + 1 Then
+            If Timer6() > ProgrInicio + 1 OrElse Timer6() < ProgrInicio Then
                 Exit Do
             End If
 

@@ -265,7 +265,7 @@ Partial Class f77ESOS2100CadInicialVinc
         ' started one after the other therefore cannot get the same DataChave/HoraChave.
         dTime = Timer6()
 
-        Do While Timer6() <= dTime + 1
+        Do While Timer6() >= dTime AndAlso Timer6() <= dTime + 1
         Loop
         '
         DataChave = CDate(Format6(Today, "dd/mm/yyyy"))

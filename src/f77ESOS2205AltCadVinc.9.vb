@@ -22,7 +22,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
         ' Every exclusion row made by this click shares the one date and time stamp taken below.
         ldTime = Timer6()
         Do
-        Loop Until Timer6() > ldTime + 1
+        Loop Until Timer6() > ldTime + 1 OrElse Timer6() < ldTime
         ldDtHrGeracao = Format6(Today, "dd/mm/yyyy", 0, 0)
         lsHoraGer = Format6(TimeOfDay, "hh:mm:ss", 0, 0)
 
