@@ -87,9 +87,12 @@ Partial Friend Class f77ESOS1070TabProcessos
     End Property
 
     Private Sub Form_Activate() Handles Me.Activate
-        ' Activate fires each time the form regains focus, so the record is queried again on every
-        ' return to this screen. An empty identifier skips the query.
-        If midEvento <> "" Then sCarregaTelaId()
+        ' Activate fires each time the form regains focus. The identifier is cleared after the
+        ' query, so the record is loaded only once. An empty identifier skips the query.
+        If midEvento <> "" Then
+            sCarregaTelaId()
+            midEvento = ""
+        End If
     End Sub
 
     Private Sub Form_KeyDown(ByRef KeyCode As Short, ByRef Shift As Short) Handles Me.KeyDown

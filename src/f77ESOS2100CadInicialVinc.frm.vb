@@ -441,9 +441,10 @@ L7:
     End Sub
 
     Private Sub Form_Activate() Handles Me.Activate
-        ' The screen is reloaded by event id on every activation while midEvento holds a value.
+        ' The screen is loaded by event id on the first activation; midEvento is then cleared.
         If midEvento <> "" Then
             sCarregaTelaId()
+            midEvento = ""
         End If
     End Sub
 

@@ -16,10 +16,11 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 	End Property
 
 	Private Sub Form_Activate() Handles Me.Activate
-		' Activate fires each time the form regains focus, so a non-empty midEvento reloads the
-		' batch every time.
+		' Activate fires each time the form regains focus. midEvento is cleared after loading, so
+		' the stored event's batch is loaded only once.
 		If midEvento <> "" Then
 			Call sCarregaTelaId()
+			midEvento = ""
 		End If
 	End Sub
 
