@@ -424,7 +424,7 @@ Partial Friend Class o77ESOS1070Processo
         End Get
         Set(value As Object)
             mdtFimValidade = Value
-            If mdtFimValidade.Trim = "-" Then
+            If TypeOf mdtFimValidade Is String AndAlso CStr(mdtFimValidade).Trim = "-" Then
                 mdtFimValidade = ""
             End If
         End Set
@@ -1114,7 +1114,7 @@ Partial Friend Class o77ESOS1070Processo
         End Get
         Set(value As Object)
             mdtFimNovaValidadeAlt = Value
-            If mdtFimNovaValidadeAlt.Trim = "-" Then
+            If TypeOf mdtFimNovaValidadeAlt Is String AndAlso CStr(mdtFimNovaValidadeAlt).Trim = "-" Then
                 mdtFimNovaValidadeAlt = ""
             End If
         End Set
