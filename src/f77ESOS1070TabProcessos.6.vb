@@ -106,28 +106,6 @@ Partial Class f77ESOS1070TabProcessos
             iCont = 0
             While Not rsTab.EOF
 
-                ' The row is marked 'S' before its XML is built or signed, so a row whose
-                ' generation or signing fails below still stays marked, and under the progress
-                ' filter it will not be selected again.
-                sSQL = ""
-                sSQL = sSQL & " UPDATE ESO_S1070_TAB_PROCESSO SET "
-                sSQL = sSQL & " Exportado = $[S] "
-
-                sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                ' idEvento picks the current row within the batch. Every row sharing that idEvento
-                ' in the batch is marked.
-                sSQL = sSQL & " AND idEvento = $[" & rsTab.Fields("idEvento").Value & "]"
-                ' A failed translation here stops the export midway. Rows handled before this one
-                ' keep their mark and their files.
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
                 ' A new event object per row keeps fields from the previous row out of this row's
                 ' XML.
                 I = New HGeraXML_S.ns_evtTabProcesso.eSocial()
@@ -554,6 +532,27 @@ Partial Class f77ESOS1070TabProcessos
                     bExportado = False
 
                     sErro = sErro & " " & rsTab.Fields("idEvento").Value & " - HASSINA " & iRetAss
+                Else
+                    ' The row is marked 'S' only once its XML is built and signed, so a row whose
+                    ' generation or signing fails stays unmarked and is selected again.
+                    sSQL = ""
+                    sSQL = sSQL & " UPDATE ESO_S1070_TAB_PROCESSO SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    ' idEvento picks the current row within the batch. Every row sharing that idEvento
+                    ' in the batch is marked.
+                    sSQL = sSQL & " AND idEvento = $[" & rsTab.Fields("idEvento").Value & "]"
+                    ' A failed translation here stops the export midway. Rows handled before this one
+                    ' keep their mark and their files.
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        iRet = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rsTab.MoveNext()

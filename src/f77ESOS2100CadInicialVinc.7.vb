@@ -151,30 +151,6 @@ Repete2:
         ' While this is True, the error handler adds the current row's CodPessoa to its message.
         ' It is cleared at Fim2 so errors after the loop do not read oRs1.
         iFluxoRodouI = True
-        'Zera o Conteúdo da SQL 
-        sSQLBase = ""
-        ' The record is marked Exportado = 'S' before its XML is built or signed. A record that
-        ' later fails generation or signing, or raises an error, still stays marked. With the
-        ' filter flag at "1" it is then left out of the next run. The WHERE repeats the batch keys
-        ' plus idEvento, so every row of this batch that shares the idEvento is marked.
-        sSQLBase = sSQLBase & " UPDATE ESO_CAD_TRABALHADOR SET "
-        sSQLBase = sSQLBase & " Exportado = $[S] "
-        sSQLBase = sSQLBase & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-        sSQLBase = sSQLBase & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-        sSQLBase = sSQLBase & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-        sSQLBase = sSQLBase & " AND Evento = $[S-2200]"
-
-        sSQLBase = sSQLBase & " AND idEvento = $[" & oRs1.Fields("idEvento").Value & "]"
-
-        'Traduzir a SQL básica para o DBMS
-        If CR77Lib.oSQL.CR_Traduz(sSQLBase, False) Then
-            CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , -1)
-        Else
-            iRetGeraXML = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-            'O retorno da função foi inválido.
-            'Interrompe a rotina
-            Exit Sub
-        End If
 
 
         ' A fresh event per record, so groups set to Nothing for the previous worker do not carry
@@ -800,6 +776,31 @@ Repete2:
         ElseIf iRetAssinaXML <> 0 Then
             bGerouIndividual = False
             sMsg1Final = sMsg1Final & " " & oRs1.Fields("idEvento").Value & " - HASSINA " & iRetAssinaXML
+        Else
+            'Zera o Conteúdo da SQL 
+            sSQLBase = ""
+            ' The record is marked Exportado = 'S' only once its XML is built and signed. A record
+            ' that fails generation or signing, or raises an error, stays unmarked, so the next run
+            ' takes it again. The WHERE repeats the batch keys plus idEvento, so every row of this
+            ' batch that shares the idEvento is marked.
+            sSQLBase = sSQLBase & " UPDATE ESO_CAD_TRABALHADOR SET "
+            sSQLBase = sSQLBase & " Exportado = $[S] "
+            sSQLBase = sSQLBase & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+            sSQLBase = sSQLBase & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+            sSQLBase = sSQLBase & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+            sSQLBase = sSQLBase & " AND Evento = $[S-2200]"
+
+            sSQLBase = sSQLBase & " AND idEvento = $[" & oRs1.Fields("idEvento").Value & "]"
+
+            'Traduzir a SQL básica para o DBMS
+            If CR77Lib.oSQL.CR_Traduz(sSQLBase, False) Then
+                CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , -1)
+            Else
+                iRetGeraXML = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                'O retorno da função foi inválido.
+                'Interrompe a rotina
+                Exit Sub
+            End If
         End If
 
 ' Proximo2 is where the error handler resumes after a "Yes" answer, so the failing row is skipped

@@ -102,27 +102,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             Do While Not oRs.EOF
 
                 '********************************************************
-                'Atualizar o registro para exportado
-                vSQL = ""
-                ' The row is flagged as exported before its XML is built or signed. If generation
-                ' or signing fails, the row stays flagged, and when parameter 630 is "1" a later
-                ' run will not select it again.
-                vSQL = vSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-                vSQL = vSQL & " Exportado = $[S] "
-                vSQL = vSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-                vSQL = vSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                vSQL = vSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                vSQL = vSQL & " AND Evento = $[S-2300]"
-                vSQL = vSQL & " AND idEvento = $[" & oRs("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(vSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    vErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
-                '********************************************************
                 'Preencher cabeçalho do Arquivo XML - Todas opções
                 vARP = New eSocial()
                 vContValid = vContValid + 1
@@ -472,6 +451,27 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                 ElseIf vErroAss <> 0 Then
                     vMarGrvOK = False
                     vMsgErro = vMsgErro & " " & oRs("idEvento").Value & " - HASSINA " & vErroAss
+                Else
+                    '********************************************************
+                    'Atualizar o registro para exportado
+                    vSQL = ""
+                    ' The row is flagged as exported only once its XML is built and signed. If
+                    ' generation or signing fails, the row stays unflagged, so a later run selects it
+                    ' again.
+                    vSQL = vSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+                    vSQL = vSQL & " Exportado = $[S] "
+                    vSQL = vSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+                    vSQL = vSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    vSQL = vSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    vSQL = vSQL & " AND Evento = $[S-2300]"
+                    vSQL = vSQL & " AND idEvento = $[" & oRs("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(vSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        vErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 oRs.MoveNext()

@@ -96,26 +96,6 @@ Partial Friend Class f77ESOS2100CadInicialVinc
             iCont = 0
             Do While Not lSet.EOF
 
-                SQL = ""
-                ' The row is marked exported before its file is built or signed, so a row whose
-                ' generation or signing fails still ends with Exportado = S. When parameter 630 is
-                ' "1", the next run will then skip it.
-                SQL = SQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-                SQL = SQL & " Exportado = $[S] "
-                SQL = SQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
-                SQL = SQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                SQL = SQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                SQL = SQL & " AND Evento = $[S-2190]"
-                SQL = SQL & " AND idEvento = $[" & lSet.Fields("idEvento").Value & "]"
-
-
-                If oSQL.CR_Traduz(SQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
-
 
                 x = New HGeraXML_S.ns_evtAdmPrelim.eSocial
 
@@ -212,6 +192,26 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                 ElseIf lhResultadoAssinatura <> 0 Then
                     iStatus = False
                     sMsgErroTotal = sMsgErroTotal & " " & lSet.Fields("idEvento").Value & " - HASSINA " & lhResultadoAssinatura
+                Else
+                    SQL = ""
+                    ' The row is marked exported only once its file is built and signed, so a row
+                    ' whose generation or signing fails keeps its Exportado and the next run takes it
+                    ' again.
+                    SQL = SQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+                    SQL = SQL & " Exportado = $[S] "
+                    SQL = SQL & " WHERE DataGeracao = @" & VB.Left(lstLista.Text, 10)
+                    SQL = SQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    SQL = SQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    SQL = SQL & " AND Evento = $[S-2190]"
+                    SQL = SQL & " AND idEvento = $[" & lSet.Fields("idEvento").Value & "]"
+
+
+                    If oSQL.CR_Traduz(SQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
+                    Else
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 lSet.MoveNext()

@@ -5,10 +5,9 @@ Partial Class f77ESOS2205AltCadVinc
 
 #Region "eSocial Gerar XML Evento S2306"
     ''' <summary>
-    ''' For each S-2306 row in the batch picked in lstLista, this marks the row Exportado = 'S',
-    ''' builds the event, writes its XML file and signs it. The row is marked before the file is
-    ''' written, so a row whose generation or signing fails stays marked. When parameter 630 is "1",
-    ''' such a row is not selected again.
+    ''' For each S-2306 row in the batch picked in lstLista, this builds the event, writes its XML
+    ''' file, signs it and then marks the row Exportado = 'S'. A row whose generation or signing
+    ''' fails stays unmarked, so it is selected again when parameter 630 is "1".
     ''' </summary>
     Private Sub pGeraXML2305()
 
@@ -95,26 +94,6 @@ Partial Class f77ESOS2205AltCadVinc
 38000:      Dim nContLinha As Short = 0
 
 40000:      Do While Not r.EOF
-
-42000:          gSQL = ""
-43000:          gSQL = gSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-44000:          gSQL = gSQL & " Exportado = $[S] "
-45000:          gSQL = gSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-46000:          gSQL = gSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-47000:          gSQL = gSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-48000:          gSQL = gSQL & " AND Evento = $[S-2306]"
-49000:          gSQL = gSQL & " AND idEvento = $[" & r.Fields("idEvento").Value & "]"
-51000:          If oSQL.CR_Traduz(gSQL, False) Then
-52000:              HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , adCmdText Or adExecuteNoRecords)
-53000:          Else
-54000:              erro = oErr.CR_ExibeErros(CRErro80.crErrSQLTraduz, _
-                                                oSQL.CR_MsgErro & vbCrLf & _
-                                                oSQL.CR_SQLGerado, _
-                                                CRErro80.crErrAviso, _
-                                                "Método: " & "MontaSet", _
-                                                crOpUsuario)
-55000:              GoTo Fim
-56000:          End If
 
 59000:          Dim oEvtTSVAltContr As New HGeraXML_S.ns_evtTSVAltContr.eSocial
 
@@ -286,8 +265,8 @@ Partial Class f77ESOS2205AltCadVinc
                 '
                 'Se diretório não existir, cria
 175000:         If VB6Methods.Dir6(gCaminhoGeraXMLeSocial, vbDirectory) = "" Then
-                    ' The folder check runs for each row; rows before an exit here are already
-                    ' marked exported.
+                    ' The folder check runs for each row; rows generated before an exit here are
+                    ' already marked exported.
                     MkDir((gCaminhoGeraXMLeSocial)) ' Cria a pasta no caminho especificado
                 End If
 
@@ -327,6 +306,26 @@ Partial Class f77ESOS2205AltCadVinc
 189000:             bGerouXML = False
 190000:             sMSGRetorno = sMSGRetorno & " " & r.Fields("idEvento").Value & " -" & " HASSINA " & nRetAss
 
+                Else
+42000:              gSQL = ""
+43000:              gSQL = gSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+44000:              gSQL = gSQL & " Exportado = $[S] "
+45000:              gSQL = gSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+46000:              gSQL = gSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+47000:              gSQL = gSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+48000:              gSQL = gSQL & " AND Evento = $[S-2306]"
+49000:              gSQL = gSQL & " AND idEvento = $[" & r.Fields("idEvento").Value & "]"
+51000:              If oSQL.CR_Traduz(gSQL, False) Then
+52000:                  HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , adCmdText Or adExecuteNoRecords)
+53000:              Else
+54000:                  erro = oErr.CR_ExibeErros(CRErro80.crErrSQLTraduz, _
+                                                    oSQL.CR_MsgErro & vbCrLf & _
+                                                    oSQL.CR_SQLGerado, _
+                                                    CRErro80.crErrAviso, _
+                                                    "Método: " & "MontaSet", _
+                                                    crOpUsuario)
+55000:                  GoTo Fim
+56000:              End If
 191000:         End If
                 '
                 'Proximo registro                
@@ -364,7 +363,7 @@ Fim:
         Exit Sub
 
 ' Any runtime error ends the whole batch. Rows not yet read are left unmarked, while rows already
-' handled keep their mark.
+' exported keep their mark.
 Trata_Erro:
         ' The message includes Erl, so the numeric label shows which step failed.
         erro = oErr.CR_ExibeErros(Err.Number, Err.Description, CRErro80.crErrAviso, "Exportação XML ambiente eSocial Lin.: " & Erl, crOpUsuario)

@@ -111,23 +111,6 @@ Partial Class f77ESOS2205AltCadVinc
 37000:      intCont_S2205 = 0
 
 39000:      Do Until RS.EOF
-                ' ATUALIZAÇÃO DA TABELA ESO_CAD_TRABALHADOR PARA "EXPORTAÇÃO"
-41000:          vSQL = ""
-
-42000:          vSQL = vSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
-43000:          vSQL = vSQL & " Exportado = $[S] "
-44000:          vSQL = vSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-45000:          vSQL = vSQL & " AND HoraGeracao = $[" & Microsoft.VisualBasic.Mid(lstLista.Text, 14, 8) & "]"
-46000:          vSQL = vSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-47000:          vSQL = vSQL & " AND Evento = $[S-2205]"
-48000:          vSQL &= " AND idEvento = $[" & RS.Fields("idEvento").Value & "]"
-
-50000:          If oSQL.CR_Traduz(vSQL, False) Then
-51000:              HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-52000:          Else
-53000:              intErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
-54000:              Exit Sub
-55000:          End If
 
 58000:          ens_S2205 = New HGeraXML_S.ns_evtAltCadastral.eSocial
 
@@ -334,6 +317,24 @@ Partial Class f77ESOS2205AltCadVinc
                     ' ERRO ASSINATURA  XML EVENTO
 282000:             bMsgOK = False
 283000:             lMsgErro &= " " & RS.Fields("idEvento").Value & " - HASSINA " & intErroAssinatura
+                Else
+                    ' ATUALIZAÇÃO DA TABELA ESO_CAD_TRABALHADOR PARA "EXPORTAÇÃO"
+41000:              vSQL = ""
+
+42000:              vSQL = vSQL & " UPDATE ESO_CAD_TRABALHADOR SET "
+43000:              vSQL = vSQL & " Exportado = $[S] "
+44000:              vSQL = vSQL & " WHERE DataGeracao = @" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+45000:              vSQL = vSQL & " AND HoraGeracao = $[" & Microsoft.VisualBasic.Mid(lstLista.Text, 14, 8) & "]"
+46000:              vSQL = vSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+47000:              vSQL = vSQL & " AND Evento = $[S-2205]"
+48000:              vSQL &= " AND idEvento = $[" & RS.Fields("idEvento").Value & "]"
+
+50000:              If oSQL.CR_Traduz(vSQL, False) Then
+51000:                  HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+52000:              Else
+53000:                  intErro = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, vbCritical, "Método: MontaSet", 0)
+54000:                  Exit Sub
+55000:              End If
 284000:         End If
 
 286000:         RS.MoveNext()

@@ -101,29 +101,6 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 			
 			Do While Not oRegEvento.EOF
 				
-				' -- Update de Exportado
-				
-				sTextoThread = vbNullString
-				sTextoThread = sTextoThread & " UPDATE ESO_S2418_BENEF_PREVID SET "
-				sTextoThread = sTextoThread & " Exportado = $[S] "
-				
-				sTextoThread = sTextoThread & " WHERE DataGeracao = " & "@" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
-				sTextoThread = sTextoThread & " AND HoraGeracao = " & "$[" & Mid(lstLista.Text, 14, 8) & "]"
-				
-				sTextoThread = sTextoThread & " AND CodEmpresa = " & "$[" & HSIS.CodEmpresa & "]"
-				sTextoThread = sTextoThread & " AND Evento = $[S-2418]"
-				
-				sTextoThread = sTextoThread & " AND idEvento = " & "$[" & oRegEvento("idEvento").Value & "]"
-				
-				If Not oSQL.CR_Traduz(sTextoThread, False) Then
-					
-					iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-					Exit Sub
-					
-				End If
-				
-				HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
-				
 				' A new object for each record keeps values from the previous record out of this
 				' one.
 				oXML = New HGeraXML_S.ns_evtReativBen.eSocial
@@ -189,6 +166,29 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 				ElseIf iAssinaXML <> 0 Then 
 					bGerou = False
 					sMensExists = sMensExists & " " & oRegEvento("idEvento").Value & " - HASSINA " & iAssinaXML
+				Else
+					' -- Update de Exportado
+				
+					sTextoThread = vbNullString
+					sTextoThread = sTextoThread & " UPDATE ESO_S2418_BENEF_PREVID SET "
+					sTextoThread = sTextoThread & " Exportado = $[S] "
+				
+					sTextoThread = sTextoThread & " WHERE DataGeracao = " & "@" & Microsoft.VisualBasic.Left(lstLista.Text, 10)
+					sTextoThread = sTextoThread & " AND HoraGeracao = " & "$[" & Mid(lstLista.Text, 14, 8) & "]"
+				
+					sTextoThread = sTextoThread & " AND CodEmpresa = " & "$[" & HSIS.CodEmpresa & "]"
+					sTextoThread = sTextoThread & " AND Evento = $[S-2418]"
+				
+					sTextoThread = sTextoThread & " AND idEvento = " & "$[" & oRegEvento("idEvento").Value & "]"
+				
+					If Not oSQL.CR_Traduz(sTextoThread, False) Then
+					
+						iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+						Exit Sub
+					
+					End If
+				
+					HSIS.BDConexao.Execute(oSQL.CR_SQLGerado)
 				End If
 				
 				

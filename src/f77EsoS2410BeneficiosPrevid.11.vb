@@ -78,23 +78,6 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
             j = 0
             Do While Not rstDados.EOF
 
-                ' The record is flagged as exported before its XML is built or signed, so it stays
-                ' flagged whatever the later generation or signing returns.
-                lsSQL = ""
-                lsSQL = lsSQL & " UPDATE ESO_S2420_BENEF_PREVID SET "
-                lsSQL = lsSQL & " Exportado = $[S] "
-                lsSQL = lsSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-                lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                lsSQL = lsSQL & " AND Evento = $[S-2420]"
-                lsSQL &= " AND idEvento = $[" & rstDados.Fields("idEvento").Value & "]"
-                If oSQL.CR_Traduz(lsSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRetFun = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: " & "MontaSet", 0)
-                    Exit Sub
-                End If
-
                 oESOCIAL = New HGeraXML_S.ns_evtCdBenTerm.eSocial
 
                 j = j + 1
@@ -150,6 +133,22 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                 ElseIf iRetAss <> 0 Then
                     lbGeraEvento = False
                     lsErro &= " " & rstDados.Fields("idEvento").Value & " - HASSINA " & iRetAss
+                Else
+                    ' The record is flagged as exported only once its XML is built and signed.
+                    lsSQL = ""
+                    lsSQL = lsSQL & " UPDATE ESO_S2420_BENEF_PREVID SET "
+                    lsSQL = lsSQL & " Exportado = $[S] "
+                    lsSQL = lsSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+                    lsSQL = lsSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    lsSQL = lsSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    lsSQL = lsSQL & " AND Evento = $[S-2420]"
+                    lsSQL &= " AND idEvento = $[" & rstDados.Fields("idEvento").Value & "]"
+                    If oSQL.CR_Traduz(lsSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    Else
+                        iRetFun = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbCrLf & oSQL.CR_SQLGerado, vbCritical, "Método: " & "MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rstDados.MoveNext()

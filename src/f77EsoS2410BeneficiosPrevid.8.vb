@@ -90,25 +90,6 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 			nCtde = 0
 			Do While Not rsrc.EOF
 
-				' The mark is written before the file is generated. A record whose generation or
-				' signing fails stays marked "S", and with parameter 630 = "1" it is left out of
-				' the next run.
-				sSQL = ""
-				sSQL = sSQL & " UPDATE ESO_S2410_BENEF_PREVID SET "
-				sSQL = sSQL & " Exportado = $[S] "
-				sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
-				sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-				sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
-				sSQL = sSQL & " AND Evento = $[S-2410]"
-				sSQL = sSQL & " AND idEvento = $[" & rsrc.Fields("idEvento").Value & "]"
-
-				If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
-					CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
-				Else
-					_HGERA = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-					Exit Sub
-				End If
-
 
 				' A new object is built for each record, so optional groups set to Nothing for one
 				' record do not carry over to the next.
@@ -206,6 +187,24 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 				ElseIf _HASSINA <> 0 Then
 					itemSucesso = False
 					lsMsgRejeicao = lsMsgRejeicao & " " & rsrc.Fields("idEvento").Value & " - HASSINA " & _HASSINA
+				Else
+					' The mark is written only once the file is generated and signed. A record whose
+					' generation or signing fails stays unmarked, so the next run takes it again.
+					sSQL = ""
+					sSQL = sSQL & " UPDATE ESO_S2410_BENEF_PREVID SET "
+					sSQL = sSQL & " Exportado = $[S] "
+					sSQL = sSQL & " WHERE DataGeracao = @" & Strings.Left(lstLista.Text, 10)
+					sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+					sSQL = sSQL & " AND CodEmpresa = $[" & CR77LibLogin.HSIS.CodEmpresa & "]"
+					sSQL = sSQL & " AND Evento = $[S-2410]"
+					sSQL = sSQL & " AND idEvento = $[" & rsrc.Fields("idEvento").Value & "]"
+
+					If CR77Lib.oSQL.CR_Traduz(sSQL, False) Then
+						CR77LibLogin.HSIS.BDConexao.Execute(CR77Lib.oSQL.CR_SQLGerado, , ADODB.ExecuteOptionEnum.adOptionUnspecified)
+					Else
+						_HGERA = CR77Lib.oErr.CR_ExibeErros(1019, CR77Lib.oSQL.CR_MsgErro & vbCrLf & CR77Lib.oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+						Exit Sub
+					End If
 				End If
 
 				rsrc.MoveNext()

@@ -85,25 +85,6 @@ Partial Class f77EsoS2410BeneficiosPrevid
             bOK = True : l_Incr = 0
 
             Do While Not rsAux.EOF
-                sSQL = ""
-                ' The row is marked exported before its XML is generated or signed, so a later
-                ' failure leaves it marked 'S'. When the parameter is "1", that row is skipped on
-                ' the next run.
-                sSQL = sSQL & " UPDATE ESO_S2416_BENEF_PREVID SET "
-                sSQL = sSQL & " Exportado = $[S] "
-                sSQL = sSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
-                sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
-                sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
-                sSQL = sSQL & " AND Evento = $[S-2416]"
-                ' idEvento narrows the update to the current row of the batch.
-                sSQL = sSQL & " AND idEvento = $[" & rsAux.Fields("idEvento").Value & "]"
-
-                If oSQL.CR_Traduz(sSQL, False) Then
-                    HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
-                Else
-                    iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
-                    Exit Sub
-                End If
 
                 tTipoEvento = New HGeraXML_S.ns_evtCdBenAlt.eSocial
 
@@ -172,6 +153,25 @@ Partial Class f77EsoS2410BeneficiosPrevid
                 ElseIf iRetAssinatura <> 0 Then
                     bOK = False
                     sMsgErr = sMsgErr & " " & rsAux.Fields("idEvento").Value & " - HASSINA " & iRetAssinatura
+                Else
+                    sSQL = ""
+                    ' The row is marked exported only once its XML is generated and signed, so a
+                    ' failure leaves it unmarked and the next run takes it again.
+                    sSQL = sSQL & " UPDATE ESO_S2416_BENEF_PREVID SET "
+                    sSQL = sSQL & " Exportado = $[S] "
+                    sSQL = sSQL & " WHERE DataGeracao = @" & Left(lstLista.Text, 10)
+                    sSQL = sSQL & " AND HoraGeracao = $[" & Mid(lstLista.Text, 14, 8) & "]"
+                    sSQL = sSQL & " AND CodEmpresa = $[" & HSIS.CodEmpresa & "]"
+                    sSQL = sSQL & " AND Evento = $[S-2416]"
+                    ' idEvento narrows the update to the current row of the batch.
+                    sSQL = sSQL & " AND idEvento = $[" & rsAux.Fields("idEvento").Value & "]"
+
+                    If oSQL.CR_Traduz(sSQL, False) Then
+                        HSIS.BDConexao.Execute(oSQL.CR_SQLGerado, , -1)
+                    Else
+                        iRetorno = oErr.CR_ExibeErros(1019, oSQL.CR_MsgErro & vbNewLine & oSQL.CR_SQLGerado, 16, "Método: MontaSet", 0)
+                        Exit Sub
+                    End If
                 End If
 
                 rsAux.MoveNext()
