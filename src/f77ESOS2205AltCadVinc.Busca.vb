@@ -328,7 +328,7 @@ FIM:
 			Call pGeraXML2206()
 		ElseIf opAlter(2).Value = True Then 
 			VBLibrary.VB6Methods.MsgBox6("Atenção - Serão gerados apenas os arquivos XML do Evento S-2306", MsgBoxStyle.Information, Nothing)
-			Call pGeraXML2305()
+			Call pGeraXML2306()
 		End If
 	End Sub
 

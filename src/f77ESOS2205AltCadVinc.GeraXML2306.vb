@@ -9,7 +9,7 @@ Partial Class f77ESOS2205AltCadVinc
     ''' file, signs it and then marks the row Exportado = 'S'. A row whose generation or signing
     ''' fails stays unmarked, so it is selected again when parameter 630 is "1".
     ''' </summary>
-    Private Sub pGeraXML2305()
+    Private Sub pGeraXML2306()
 
         ' The handler reports Erl, the last numeric label passed. Unlabeled lines report the label
         ' above them, so keep the labels if the error messages must still point to a step.
