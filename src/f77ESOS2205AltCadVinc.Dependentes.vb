@@ -221,7 +221,6 @@ Partial Friend Class f77ESOS2205AltCadVinc
                 vSql = vSql & " AND (sitDataFim >" & oLib.CR_FormatData(pDataI, HSIS.BDClasse)
                 vSql = vSql & " OR sitDataFim is Null)"
                 dset.Close()
-                dset = Nothing
                 dset = HSIS.BDConexao.Execute(vSql)
                 If Not dset.EOF Then
                     pDataAfastRetorno = dset.Fields("sitDatainicio").Value
