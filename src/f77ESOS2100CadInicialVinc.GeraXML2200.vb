@@ -404,7 +404,7 @@ Repete2:
                 eSocialInfoRegimeTrabInfoEstatutario.dtExercicio = If(IsDBNull(oRs1.Fields("dtExercicioEstat").Value), Empty6, CR77Lib.ESO_Valida_Data(oRs1.Fields("dtExercicioEstat").Value))
 
                 eSocialInfoRegimeTrabInfoEstatutario.tpPlanRP = If(IsDBNull(oRs1.Fields("tpPlanRP").Value), Empty6, If(oRs1.Fields("tpPlanRP").Value = 0, Empty6, oRs1.Fields("tpPlanRP").Value))
-                eSocialInfoRegimeTrabInfoEstatutario.indTetoRGPS = If(IsDBNull(oRs1.Fields("indTetoRGPS").Value), Empty6, If(oRs1.Fields("indTetoRGPS").Value = 0, Empty6, oRs1.Fields("indTetoRGPS").Value))
+                eSocialInfoRegimeTrabInfoEstatutario.indTetoRGPS = If(IsDBNull(oRs1.Fields("indTetoRGPS").Value), Empty6, If(oRs1.Fields("indTetoRGPS").Value = "", Empty6, oRs1.Fields("indTetoRGPS").Value))
                 ' indAbonoPerm is flagged only when filled. dtIniAbono below is flagged only when
                 ' it passes IsDate.
                 If (Not IsDBNull(oRs1.Fields("indAbonoPerm").Value)) AndAlso (oRs1.Fields("indAbonoPerm").Value <> "") Then
@@ -853,12 +853,13 @@ Trata_Erro:
 
         ' No is the default button. Any answer other than Yes closes the progress window and ends
         ' the routine. On Yes the failed row keeps its Exportado mark if the UPDATE had already
-        ' run for it.
+        ' run for it, and, like a row that fails generation, the run is not reported a success.
         If MsgBox6(sMsgAuxV, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Exportação XML") <> MsgBoxResult.Yes Then
             CR77Lib.oProgresso.CR_Termina()
             DoEvents6()
             Exit Sub
         Else
+            bGerouIndividual = False
             Resume Proximo2
             Resume
         End If

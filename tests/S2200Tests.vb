@@ -76,6 +76,24 @@ Public Class S2200Tests
     End Sub
 
     <Fact>
+    Public Sub Envio_WritesAStatutoryWorkersRegime_AndARowThatRaisesAnErrorIsNoSuccess()
+        CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
+        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões")
+        f.SSTab1.Tab = 0
+        f.lstLista.SelectedIndex = 0
+        Sql("UPDATE ESO_CAD_TRABALHADOR SET tpRegimeTrab = 2, tpPlanRP = 1, indTetoRGPS = 'S'")
+        f.cmdExportacao.PerformClick()
+        Assert.StartsWith("Arquivos XML gerados com sucesso em", Mensagens.Last())
+        Dim xml As New XmlDocument
+        xml.Load(PastaXml & "S2200_" & CStr(Sql("SELECT idEvento FROM ESO_CAD_TRABALHADOR")("idEvento").Value) & ".xml")
+        Assert.Equal("S", xml.GetElementsByTagName("indTetoRGPS")(0).InnerText)
+
+        Sql("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'N', defMotoraInfoDefic = NULL") ' a row whose generation raises an error, and the user goes on
+        f.cmdExportacao.PerformClick()
+        Assert.StartsWith("ATENÇÃO - Não houve geração de arquivos XML!", Mensagens.Last())
+    End Sub
+
+    <Fact>
     Public Sub CargaInicial_TakesEveryoneAdmittedUpToTheReferenceDate_AsInitialLoad()
         Dim f As f77ESOS2100CadInicialVinc = Tela("S-2200 - Carga Inicial")
         Assert.InRange(f.lstLista.Bounds.Bottom, f.lblTitLista.Bounds.Bottom, 610) ' the list of generations below its title, within the window as designed (610 pixels high)
