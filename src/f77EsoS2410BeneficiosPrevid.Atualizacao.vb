@@ -20,6 +20,7 @@ Partial Class f77EsoS2410BeneficiosPrevid
         Dim viTotSel As Short
         Dim viProgresso As Double
         Dim viTotReg2 As Integer
+        Dim viPessoaAnt As Integer
         Dim viCont As Integer
         Dim viTimer As Double
         Dim viFile As Short
@@ -386,7 +387,10 @@ Partial Class f77EsoS2410BeneficiosPrevid
                             vrRs = HSIS.BDConexao.Execute(vsSQL, , 0)
                             Do While vrRs.EOF = False
 
-                                viTotReg2 = viTotReg2 + 1
+                                ' Rows come grouped by person, so a person's first row counts
+                                ' them once, however many benefits they have.
+                                If vrRs.Fields("mteCodPessoa").Value <> viPessoaAnt Then viTotReg2 = viTotReg2 + 1
+                                viPessoaAnt = vrRs.Fields("mteCodPessoa").Value
 
                                 ' A person missing from the register shows a message for that row
                                 ' only and moves on to the next benefit.
@@ -819,8 +823,8 @@ Prox_Benef:
                             viCont = viCont + 1
                             oProgresso.CR_iTituloProcesso = "Processando ...Filial: " & oFilial.NroFilial
                             oProgresso.CR_SetProgresso("Cad. Benefícios Previdenciários...", viCont * viProgresso)
-                            ' With a person filter, the branch scan stops early once the running
-                            ' row count equals the number of persons picked. With no person filter
+                            ' With a person filter, the branch scan stops early once the persons
+                            ' read equal the number of persons picked. With no person filter
                             ' the bound is 0, and since viTotReg2 must be non-zero, every branch
                             ' is scanned.
                             If viTotReg2 <> 0 And viTotReg2 = UBound6(viPessoa, 1) Then

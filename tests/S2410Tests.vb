@@ -114,6 +114,22 @@ Public Class S2410Tests
         Assert.True(g.cmdExportacao.Enabled)
     End Sub
 
+    <Fact>
+    Public Sub Geracao_ForPersonsPicked_ReadsTheBranchesUntilEachPersonIsFound_HoweverManyBenefitsTheyHave()
+        Sql("INSERT INTO FILIAL VALUES ('1', 2, 'Filial', 0, '12345678000276', '', ''); UPDATE MATRICULA_EXTERNA SET mteNroFilial = 2 WHERE mteCodPessoa = 20")
+        Sql("INSERT INTO CAD_BENEF_PREVIDENCIA (cbpCodPessoa, cbpNroSeqlBenef, cbpNroBenef, cbpTipoBenef, cbpDataInicio, cbpTpPlanRP, cbpIndSitBenef, cbpTpPenMorte, cbpVlrBenef) VALUES " &
+            "(10, 2, '6666666666', '0101', '" & Mes & "-04', 0, 1, 0, 1000), (20, 1, '5555555555', '0101', '" & Mes & "-03', 0, 1, 0, 2000)")
+        Dim f As f77EsoS2410BeneficiosPrevid = CType(Abre(Titulo), f77EsoS2410BeneficiosPrevid)
+        For Each pessoa As String In {"10", "20"}
+            f.lstDados(3).AddItem(pessoa & Space(200) & Right(Space(10) & pessoa, 10))
+            f.lstDados(3).Selected(f.lstDados(3).ListCount - 1) = True
+        Next
+        f.SSTab1.Tab = 1
+        f.txeCompetFiltro.Text = Format(Today, "yyyyMM")
+        f.cmdAtualizacao.PerformClick()
+        Assert.Equal({"1234567890", "5555555555", "6666666666"}, Coluna("ESO_S2410_BENEF_PREVID", "nrBenef"))
+    End Sub
+
     Private Function Coluna(ByVal tabela As String, ByVal campo As String) As List(Of String)
         Dim r As New List(Of String)
         Dim rs As ADODB.Recordset = Sql("SELECT " & campo & " FROM " & tabela & " ORDER BY " & campo)
