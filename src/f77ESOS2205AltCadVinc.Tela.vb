@@ -87,7 +87,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                                     .Salva(1)
                                     ' Set only after an exclusion row has been saved. The closing
                                     ' message depends on it.
-                                    mOK = True
+                                    If .Retorno = 0 Then mOK = True
                                 End With
                             End If
                         End With
@@ -148,7 +148,7 @@ Partial Friend Class f77ESOS2205AltCadVinc
                                     MsgBox6("Foi gerado o evento de exclusão " & .idEvento & ", o procedimento de envio deve ser executado na tela do evento S-3000!", MsgBoxStyle.Information, Nothing)
                                     .nrReciboRetorno = ""
                                     .Salva(1)
-                                    mOK = True
+                                    If .Retorno = 0 Then mOK = True
                                 End With
                             End If
                         End With

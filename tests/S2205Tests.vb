@@ -101,13 +101,17 @@ Public Class S2205Tests
         Assert.Equal(1, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2205' AND nrReciboRetorno = '1.2.999'"))
         Assert.Equal(1, Conta("AUDITORIA", "audTexto LIKE '%S2205%'"))
 
-        Sql("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE Evento = 'S-2205'")
-        f.lstLista.SelectedIndex = -1
-        f.lstLista.SelectedIndex = 0
-        Clica(f.GridHeader, 1)
-        f.cmdExcluiEvento.PerformClick()
-        Clica(f.GridHeader, 1)
-        f.cmdGeraExclEvento.PerformClick()
+        For Each salvaExclusao As Boolean In {False, True}
+            Sql("UPDATE ESO_CAD_TRABALHADOR SET Exportado = 'S' WHERE Evento = 'S-2205'")
+            Sql(If(salvaExclusao, "DROP TRIGGER falha", "CREATE TRIGGER falha BEFORE INSERT ON ESO_EXCL_EVENTOS BEGIN SELECT RAISE(ABORT, 'disco cheio'); END"))
+            f.lstLista.SelectedIndex = -1
+            f.lstLista.SelectedIndex = 0
+            Clica(f.GridHeader, 1)
+            f.cmdExcluiEvento.PerformClick()
+            Clica(f.GridHeader, 1)
+            f.cmdGeraExclEvento.PerformClick()
+            Assert.Equal(salvaExclusao, Mensagens.Last().StartsWith("Foi gerado o evento de exclusão"))
+        Next
         Assert.Equal("1.2.999", Sql("SELECT nrReciboEvento FROM ESO_EXCL_EVENTOS")("nrReciboEvento").Value)
         Assert.Equal("S-2205", Sql("SELECT Evento FROM ESO_EXCL_EVENTOS")("Evento").Value)
 
