@@ -89,7 +89,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                                 ' The new exclusion is written with Salva(1), while the source
                                 ' entry above was updated with Salva(2).
                                 .Salva(1)
-                                lGerou = True
+                                If .Retorno = 0 Then lGerou = True
                             End With
                         End If
                     End With
@@ -152,7 +152,7 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                                 .idEvento = oModObj.CR_f77GetIdEvento(.tpInscricao, .nrInscricao, "S-3000")
                                 .nrReciboRetorno = ""
                                 .Salva(1)
-                                lGerou = True
+                                If .Retorno = 0 Then lGerou = True
 
                             End With
                         End If

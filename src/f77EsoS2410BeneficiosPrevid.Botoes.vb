@@ -166,7 +166,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
 
                         ' Set once any exclusion record is saved; it drives the message telling
                         ' the user to send it from the S-3000 screen.
-                        bBandGravExcl = True
+                        If .Retorno = 0 Then bBandGravExcl = True
                      End With
                   End If
                End With
@@ -231,7 +231,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                         .nrReciboRetorno = ""
                         .Salva(enumSalvaCriterio.SalvaPadrao)
 
-                        bBandGravExcl = True
+                        If .Retorno = 0 Then bBandGravExcl = True
                      End With
                   End If
                End With
@@ -296,7 +296,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                         .nrReciboRetorno = ""
                         .Salva(enumSalvaCriterio.SalvaPadrao)
 
-                        bBandGravExcl = True
+                        If .Retorno = 0 Then bBandGravExcl = True
                      End With
                   End If
                End With
@@ -363,7 +363,7 @@ Partial Friend Class f77EsoS2410BeneficiosPrevid
                         .nrReciboRetorno = ""
                         .Salva(enumSalvaCriterio.SalvaPadrao)
 
-                        bBandGravExcl = True
+                        If .Retorno = 0 Then bBandGravExcl = True
                      End With
                   End If
                End With
