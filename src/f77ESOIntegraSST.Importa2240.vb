@@ -116,8 +116,8 @@ Partial Friend Class f77ESOIntegraSST
             .NroFilial = vFilial
             .Evento = "S-2240"
             ' The event id is built from employer type, the inscription derived from legal nature
-            ' and the full CGC, and the event code.
-            .idEvento = CR77Lib.oModObj.CR_f77GetIdEvento(Val(TpEmp), CR77Lib.ESO_NrInsc_NatJur(Val(TpEmp), Val(nat_jur), ByVal6(oFilial.CGCCompleto)), ByVal6(.Evento))
+            ' and the full CGC or, for an individual employer, the CPF, and the event code.
+            .idEvento = CR77Lib.oModObj.CR_f77GetIdEvento(Val(TpEmp), CR77Lib.ESO_NrInsc_NatJur(Val(TpEmp), Val(nat_jur), ByVal6(Emp)), ByVal6(.Evento))
             ' This record keeps the environment from the file, while the work-condition header
             ' takes it from parameter 630.
             .tpAmb = eSocial2240.evtExpRisco.ideEvento.tpAmb

@@ -163,6 +163,18 @@ Public Class IntegraSSTTests
     End Sub
 
     <Fact>
+    Public Sub Importacao_ForAnIndividualEmployer_BuildsEachEventsIdFromItsCPF()
+        Sql("UPDATE EMPRESA SET empTipoEmpresa = '2'; UPDATE FILIAL SET filCPFNumero = '39053344705'")
+        Arquivo("cat.xml", "evtCAT", "52998224725", Cat)
+        Arquivo("monit.xml", "evtMonit", "52998224725", Monit)
+        Arquivo("afast.xml", "evtAfastTemp", "52998224725", Afast)
+        Arquivo("risco.xml", "evtExpRisco", "52998224725", Risco)
+        AbreImportacao().cmdImportar.PerformClick()
+        Assert.Equal(4, Conta("ESO_INTEGRA_SST"))
+        Assert.Equal(4, Conta("ESO_INTEGRA_SST", "idEvento LIKE 'ID239053344705%'"))
+    End Sub
+
+    <Fact>
     Public Sub Importacao_TheEndOfALeave_AnUnknownWorker_AnUncheckedEvent_AndTheMissingParameters()
         Arquivo("fim.xml", "evtAfastTemp", "52998224725", "<infoAfastamento><fimAfastamento><dtTermAfast>2026-12-01</dtTermAfast></fimAfastamento></infoAfastamento>")
         Arquivo("outro.xml", "evtMonit", "99999999999", Monit)
