@@ -94,7 +94,7 @@ Partial Class f77ESOIntegraSST
             .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
             .NroFilial = vFilial
             .Evento = "S-2210"
-            .idEvento = CR77Lib.oModObj.CR_f77GetIdEvento(Val(vTipoEmp), CR77Lib.ESO_NrInsc_NatJur(Val(vTipoEmp), Val(vNrseq20), VB6SpecialMethods.ByVal6(oFilial.CGCCompleto)), VB6SpecialMethods.ByVal6(.Evento))
+            .idEvento = CR77Lib.oModObj.CR_f77GetIdEvento(Val(vTipoEmp), CR77Lib.ESO_NrInsc_NatJur(Val(vTipoEmp), Val(vNrseq20), VB6SpecialMethods.ByVal6(If(Val(vTipoEmp) = 1, oFilial.CGCCompleto, oFilial.CPFNumero))), VB6SpecialMethods.ByVal6(.Evento))
             .tpAmb = evCAT.evtCAT.ideEvento.tpAmb
             .procEmi = evCAT.evtCAT.ideEvento.procEmi
             .verProc = evCAT.evtCAT.ideEvento.verProc
@@ -395,7 +395,7 @@ Trata_Erro:
             .CodEmpresa = CR77LibLogin.HSIS.CodEmpresa
             .NroFilial = vFilial
             .Evento = "S-2220"
-            .idEvento = CR77Lib.oModObj.CR_f77GetIdEvento(Val(vTipoEmp), CR77Lib.ESO_NrInsc_NatJur(Val(vTipoEmp), Val(vNrseq20), VB6SpecialMethods.ByVal6(oFilial.CGCCompleto)), VB6SpecialMethods.ByVal6(.Evento))
+            .idEvento = CR77Lib.oModObj.CR_f77GetIdEvento(Val(vTipoEmp), CR77Lib.ESO_NrInsc_NatJur(Val(vTipoEmp), Val(vNrseq20), VB6SpecialMethods.ByVal6(If(Val(vTipoEmp) = 1, oFilial.CGCCompleto, oFilial.CPFNumero))), VB6SpecialMethods.ByVal6(.Evento))
             .tpAmb = evMonit.evtMonit.ideEvento.tpAmb
             .procEmi = evMonit.evtMonit.ideEvento.procEmi
             .verProc = evMonit.evtMonit.ideEvento.verProc

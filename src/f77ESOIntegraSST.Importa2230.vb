@@ -104,9 +104,9 @@ Partial Friend Class f77ESOIntegraSST
             .Evento = "S-2230"
 
             ' This ID is built from the company type, the environment in parameter 20 and the
-            ' branch CNPJ. The leave record below reuses it, so both rows share one ID.
+            ' branch CNPJ, or CPF for an individual employer. The leave record below reuses it, so both rows share one ID.
             .idEvento = CR77Lib.oModObj.CR_f77GetIdEvento(Val(CR_TipoEmpresa),
-                                                            CR77Lib.ESO_NrInsc_NatJur(Val(CR_TipoEmpresa), Val(CR_TipoAmbiente), VB6SpecialMethods.ByVal6(oFilial.CGCCompleto)),
+                                                            CR77Lib.ESO_NrInsc_NatJur(Val(CR_TipoEmpresa), Val(CR_TipoAmbiente), VB6SpecialMethods.ByVal6(If(Val(CR_TipoEmpresa) = 1, oFilial.CGCCompleto, oFilial.CPFNumero))),
                                                             VB6SpecialMethods.ByVal6(.Evento))
 
             .tpAmb = objS2230.evtAfastTemp.ideEvento.tpAmb
