@@ -155,6 +155,8 @@ Partial Friend Class f77ESOS2100CadInicialVinc
                             viTipoCategoria = ""
                             viTipoVinculo = ""
                             viHipLeg = ""
+                            viEstadoCivil = ""
+                            viGrauInstrucao = ""
                             ' A code missing from a table leaves its column empty.
                             For iCtLinha = 1 To UBound(vtESTipoCategoria)
                                 If .ESTipoCategoria = vtESTipoCategoria(iCtLinha).CodTipo Then

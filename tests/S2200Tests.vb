@@ -76,6 +76,17 @@ Public Class S2200Tests
     End Sub
 
     <Fact>
+    Public Sub TheGridShowsEachWorkersOwnMaritalStatusAndEducation_EvenWhenNotInformed()
+        Sql("UPDATE PESSOA_FUNC SET pfuDtInicioContrato = '" & Mes & "-06' WHERE pfuCodPessoa = 20")
+        Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões")
+        Sql("UPDATE ESO_CAD_TRABALHADOR SET EstadoCivil = 0, grauInstrucao = 0 WHERE cpfTrab = '11144477735'")
+        f.SSTab1.Tab = 0
+        f.lstLista.SelectedIndex = 0
+        Dim linhas = {1, 2}.Select(Function(l) f.GridHeader.TextMatrix(l, 6) & "|" & f.GridHeader.TextMatrix(l, 32) & "|" & Left(f.GridHeader.TextMatrix(l, 33), 2)).OrderBy(Function(l) l)
+        Assert.Equal({"11144477735||", "52998224725|1 - Solteiro|09"}, linhas)
+    End Sub
+
+    <Fact>
     Public Sub Envio_WritesAStatutoryWorkersRegime_AndARowThatRaisesAnErrorIsNoSuccess()
         CR77LibWS_eSocial.vCaminhoCertificado = Certificado()
         Dim f As f77ESOS2100CadInicialVinc = Gera("S-2200 - Admissões")
