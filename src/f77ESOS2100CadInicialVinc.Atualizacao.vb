@@ -1381,7 +1381,7 @@ Sai:
         Me.MousePointer = VBLibrary.VBRUN.MousePointerConstants.vbDefault
         Exit Sub
 
-' Errors in modes 1 to 4 are shown with the line from Erl. Every path then resumes at Sai, so the
+' Errors in modes 1 to 4 and 8 are shown with the line from Erl. Every path then resumes at Sai, so the
 ' progress window is closed and the button enabled again.
 L_Err:
         If mTipoEvento = 1 Then
@@ -1392,6 +1392,8 @@ L_Err:
             iRetorno = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "S-2300 Trabalhador Sem Vínculo Lin.: " & Erl(), 0)
         ElseIf mTipoEvento = 4 Then
             iRetorno = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "S-2190 Admissões Preliminares Lin.: " & Erl(), 0)
+        ElseIf mTipoEvento = 8 Then
+            iRetorno = CR77Lib.oErr.CR_ExibeErros(Err.Number, Err.Description, 16, "S-2300 Cadastramento Inicial sem Vínculo Lin.: " & Erl(), 0)
         End If
         ' Resume Sai always runs first, so the plain Resume below it is never reached.
         Resume Sai

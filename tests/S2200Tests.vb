@@ -280,6 +280,10 @@ Public Class S2200Tests
         g.txeDataReferencia.Text = Format(Today, "dd/MM/yyyy")
         g.cmdAtualizacao.PerformClick()
         Assert.Equal(0, Conta("ESO_CAD_TRABALHADOR", "Evento = 'S-2300'"))
+        Sql("DROP TABLE PESSOA_PESS")
+        g.SSTab1.Tab = 1
+        g.cmdAtualizacao.PerformClick()
+        Assert.Contains("no such table: PESSOA_PESS", Mensagens.Last())
     End Sub
 
     <Fact>
