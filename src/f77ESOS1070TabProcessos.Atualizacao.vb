@@ -100,9 +100,9 @@ Partial Friend Class f77ESOS1070TabProcessos
         End If
 
         ' This spins for at least one second, without yielding to the form, before the generation
-        ' date and time are taken.
+        ' date and time are taken. It also ends when the clock passes midnight.
         lAguarde = Timer
-        Do While Timer <= lAguarde + 1
+        Do While Timer >= lAguarde AndAlso Timer <= lAguarde + 1
         Loop
 
         ' The formatted text is converted back into a Date, which keeps only the day. Every record
