@@ -278,9 +278,9 @@ Partial Class f77EsoS2410BeneficiosPrevid
                         End With
 
                         ' Busy-waits about one second on the UI thread before the generation time
-                        ' is read.
+                        ' is read, or until the clock passes midnight.
                         viTimer = Timer6()
-                        While Timer6() <= viTimer + 1
+                        While Timer6() >= viTimer AndAlso Timer6() <= viTimer + 1
                         End While
 
                         ' Date and time are taken once, so every event saved in this run shares
